@@ -31,6 +31,25 @@ Public Enum TransferType
   FaxUpload
   Download
   DownloadAndOpen
+  RemoteDelete
+  Upload = StandardUpload
+  SendLinkOnly = SendLink
+  SendMail = SendLink
+  SendShareLink = SendLink
+  File_Share_Send = SendLink
+  send_link = SendLink
+  CreateLinkOnly = GetLink
+  GetWebLink = GetLink
+  FileShare = GetLink
+  File_Share_Link = GetLink
+  get_link = GetLink
+  SendFax = FaxUpload
+  Fax_Send = FaxUpload
+  send_fax = FaxUpload
+  Download_Batch = Download
+  download_file = Download
+  Download_Quick = DownloadAndOpen
+  download_filespace = DownloadAndOpen
 End Enum
 
 ''' <summary>
@@ -61,6 +80,10 @@ Public Enum SortColumnID
   SizeColumn
   TypeColumn
   LastModifiedColumn
+  Name = NameColumn
+  Sizes = SizeColumn
+  FileType = TypeColumn
+  LastModified = LastModifiedColumn
 End Enum
 
 ''' <summary>
