@@ -237,6 +237,472 @@ Namespace MelraTo
       End Get
     End Property
   End Class
+
+  ' Event arguments of the other asynchronous calls, in the same pattern.
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class AppendChunkCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As UploadFileResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), UploadFileResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class AppendChunkGZipCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As UploadFileResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), UploadFileResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class ClientGetAddInVersionCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As ClientGetAddInVersionResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), ClientGetAddInVersionResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class ClientGetUploadPathCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As ClientGetUploadPathResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), ClientGetUploadPathResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class CopyItemsCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As CopyItemsResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), CopyItemsResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class CreateFolderCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As CreateFolderResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), CreateFolderResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class CutItemsCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As CutItemsResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), CutItemsResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class DeleteItemsCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As DeleteItemsResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), DeleteItemsResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class DownloadFileCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As DownloadFileResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), DownloadFileResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class GetClientAppInfoCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As GetClientAppInfoResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), GetClientAppInfoResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class GetDropBoxDefaultsCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As GetDropBoxDefaultsResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), GetDropBoxDefaultsResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class GetELinkDefaultsCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As GetELinkDefaultsResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), GetELinkDefaultsResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class GroupShareAddCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As GroupShareAddResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), GroupShareAddResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class IndexedItemPropertiesCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As IndexedItemPropertiesResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), IndexedItemPropertiesResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class ItemAdvancedPropertiesCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As ItemAdvPropertiesResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), ItemAdvPropertiesResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class ItemImageCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As ItemImageResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), ItemImageResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class ItemPropertiesCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As ItemPropertiesResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), ItemPropertiesResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class ItemThumbnailCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As ItemImageResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), ItemImageResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class ListItemsCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As ListItemsResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), ListItemsResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class ListUserVolumesCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As ListUserVolumesResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), ListUserVolumesResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class LoginCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As LoginResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), LoginResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class LogoutCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As LogoutResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), LogoutResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class PasteCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As PasteResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), PasteResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class RenameItemCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As RenameItemResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), RenameItemResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class RequestDocIndexingCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As DocIndexingResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), DocIndexingResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class SendDropboxLinkCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As SendElinkResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), SendElinkResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class SendItemsELinkCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As SendElinkResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), SendElinkResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class UploadFileCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As UploadFileResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), UploadFileResult)
+      End Get
+    End Property
+  End Class
+
+  <DesignerCategory("code"), System.Diagnostics.DebuggerStepThrough()> _
+  Public Class UserAddCompletedEventArgs
+    Inherits AsyncCompletedEventArgs
+    Private _results() As Object
+    Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+      MyBase.New(exception, cancelled, userState)
+      _results = results
+    End Sub
+    Public ReadOnly Property Result() As UserAddResult
+      Get
+        RaiseExceptionIfNecessary()
+        Return CType(_results(0), UserAddResult)
+      End Get
+    End Property
+  End Class
 #End Region
 
 #Region "Completed Event Handler Delegates"
