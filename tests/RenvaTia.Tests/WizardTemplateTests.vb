@@ -1,0 +1,37 @@
+Imports MivaVik
+
+Public Class WizardTemplateTests
+    <Fact>
+    Public Sub Buttons_StepThroughThePages_AndRaiseTheWizardEvents()
+        Using frm As New Form
+            Dim wiz As New WizardTemplate
+            Dim pages() As WizardPage = {New WizardPage, New WizardPage, New WizardPage}
+            For Each page As WizardPage In pages
+                page.HasPreviousButton = True : page.HasNextButton = True : page.HasFinishButton = True
+                wiz.Controls.Add(page)
+                wiz.Pages.Add(page)
+            Next
+            frm.Controls.Add(wiz)
+            Dim moved As New List(Of WizardPage), finished As Integer, cancelled As Integer
+            AddHandler wiz.OnMoveNext, Sub(page) moved.Add(page)
+            AddHandler wiz.FinishClick, Sub() finished += 1
+            AddHandler wiz.CancelClick, Sub() cancelled += 1
+            Dim btnNext As Button = CType(wiz.ButtonPanel.Controls("btnNext"), Button)
+            Dim click = Sub(name As String) CType(wiz.ButtonPanel.Controls(name), Button).PerformClick()
+            frm.Show()
+
+            Assert.Same(pages(0), wiz.CurrentPage)
+            click("btnNext") : click("btnNext")
+            Assert.Same(pages(2), wiz.CurrentPage)
+            Assert.Equal(New WizardPage() {pages(1), pages(2)}, moved)
+            click("btnBack")
+            Assert.Same(pages(1), wiz.CurrentPage)
+            Assert.True(pages(1).Visible And Not pages(2).Visible)
+            pages(1).HasNextButton = False
+            Assert.False(btnNext.Enabled)
+            click("btnFinish") : click("btnCancel")
+            Assert.Equal(1, finished)
+            Assert.Equal(1, cancelled)
+        End Using
+    End Sub
+End Class
