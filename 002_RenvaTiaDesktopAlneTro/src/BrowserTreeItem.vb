@@ -46,16 +46,37 @@ Public MustInherit Class BrowserTreeItem
     ''' Neither this import nor the struct sets a CharSet, so both use ANSI marshalling and must
     ''' stay consistent.
     ''' </summary>
-    <DllImport("Shell32.dll")> _
-     Protected Shared Function SHGetFileInfo(ByVal pszPath As String, ByVal dwFileAttributes As UInt32, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As UInt32, ByVal uFlags As UInt32) As IntPtr
+    <DllImport("Shell32.dll", EntryPoint:="SHGetFileInfo")> _
+     Private Shared Function ShellGetFileInfo(ByVal pszPath As String, ByVal dwFileAttributes As UInt32, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As UInt32, ByVal uFlags As UInt32) As IntPtr
+    End Function
+
+    Private Shared _blankIcon As Icon
+
+    ''' <summary>
+    ''' Off Windows there is no shell: a blank icon, the file name and a type name made from the
+    ''' extension stand in for what the shell would answer.
+    ''' </summary>
+    Protected Shared Function SHGetFileInfo(ByVal pszPath As String, ByVal dwFileAttributes As UInt32, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As UInt32, ByVal uFlags As UInt32) As IntPtr
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return ShellGetFileInfo(pszPath, dwFileAttributes, psfi, cbFileInfo, uFlags)
+        If _blankIcon Is Nothing Then _blankIcon = Icon.FromHandle(New Bitmap(16, 16).GetHicon())
+        Dim ext As String = IO.Path.GetExtension(pszPath).TrimStart("."c).ToUpper()
+        psfi.szDisplayName = IO.Path.GetFileName(pszPath.TrimEnd("\"c, "/"c))
+        psfi.szTypeName = If((dwFileAttributes And FILE_ATTRIBUTE_DIRECTORY) <> 0, "File Folder", If(ext = "", "File", ext & " File"))
+        psfi.hIcon = _blankIcon.Handle
+        Return New IntPtr(1)
     End Function
 
     ''' <summary>
     ''' When SHGFI_ICON is requested the caller owns the returned hIcon and must free it with
     ''' this.
     ''' </summary>
-    <DllImport("User32.dll")> _
-     Protected Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Integer
+    <DllImport("User32.dll", EntryPoint:="DestroyIcon")> _
+     Private Shared Function UserDestroyIcon(ByVal hIcon As IntPtr) As Integer
+    End Function
+
+    Protected Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Integer
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return UserDestroyIcon(hIcon)
+        Return 1
     End Function
 
     Protected Const MAX_PATH As Integer = 260

@@ -164,7 +164,7 @@ Public Class FAGlobalStore
     End Property
 
     Public Shared Function LoginToRenvaTia(ByVal UserName As String, ByVal Password As String, ByVal useLoginData As Boolean) As String
-        Dim objLoginsvc As New MELRATO
+        Dim objLoginsvc As New MelraTo.MELRATO
         Dim objLoginObj As New LoginResult
         Dim nOrgID As Integer
         Dim sToken As String
@@ -239,7 +239,7 @@ Public Class FAGlobalStore
     End Function
 
     Private Shared Function GetValFromUserParam(ByVal UserParamPos As Integer, ByVal token As String) As String
-        Dim svc As New MELRATO
+        Dim svc As New MelraTo.MELRATO
         Dim objUserParam As UserParamResult
         Dim sUserParamVal As String
         objUserParam = svc.GetUserParam(token)
@@ -407,7 +407,7 @@ Public Class FAGlobalStore
 
     Public Shared Function GetVolumes() As UserVolume()
 
-        Dim objProxy As MELRATO = New MELRATO
+        Dim objProxy As MelraTo.MELRATO = New MelraTo.MELRATO
         Dim sToken As String = VerifyCurrentToken()
 
         If String.IsNullOrEmpty(sToken) Then
@@ -430,7 +430,7 @@ Public Class FAGlobalStore
             Return Nothing
         End If
 
-        Dim objProxy As MELRATO = New MELRATO
+        Dim objProxy As MelraTo.MELRATO = New MelraTo.MELRATO
         Dim liResult As ListItemsResult = Nothing
         Dim exceptionID As String = Nothing
 
@@ -511,7 +511,7 @@ Public Class FAGlobalStore
             Return Nothing
         End If
 
-        Dim objProxy As MELRATO = New MELRATO
+        Dim objProxy As MelraTo.MELRATO = New MelraTo.MELRATO
         Dim rnResult As RenameItemResult = Nothing
         retval = Nothing
 
@@ -536,7 +536,7 @@ Public Class FAGlobalStore
             Return Nothing
         End If
 
-        Dim objProxy As MELRATO = New MELRATO
+        Dim objProxy As MelraTo.MELRATO = New MelraTo.MELRATO
         Dim delItemList As ItemToDelete() = New ItemToDelete() {New ItemToDelete}
         delItemList(0).Path = itemToDelete.Path & itemToDelete.Name
         delItemList(0).Type = itemToDelete.Type
@@ -598,7 +598,7 @@ Public Class FAGlobalStore
 
     Public Shared Function CreateNewFolder(ByVal parentPath As String, ByVal newFolderName As String) As Boolean
         Dim sToken As String
-        Dim objProxy As MELRATO = New MELRATO
+        Dim objProxy As MelraTo.MELRATO = New MelraTo.MELRATO
 
         sToken = VerifyCurrentToken()
 
@@ -793,7 +793,7 @@ Public Class FAGlobalStore
 
         Dim sToken As String
 
-        Dim svc As New MELRATO
+        Dim svc As New MelraTo.MELRATO
 
         sToken = gsToken
 
@@ -1009,6 +1009,7 @@ Public Class FAGlobalStore
         Dim lpBuff, sTmp As String
         Dim ns, lpBuffLen As Integer
 
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return Environment.UserName
         ' Allocate some buffer space to store the user name
         lpBuff$ = New String(CChar(" "), 50)
         lpBuffLen% = 50

@@ -233,7 +233,7 @@ Public Class SendLinkWorker
     End Property
 
     Protected Overrides Function AsyncWork(sender As System.ComponentModel.BackgroundWorker, e As System.ComponentModel.DoWorkEventArgs) As Boolean
-        Dim apiClient As New MELRATO
+        Dim apiClient As New MelraTo.MELRATO
 
         If String.IsNullOrEmpty(CurrentToken) Then
             _errorMessage = "Login Error"

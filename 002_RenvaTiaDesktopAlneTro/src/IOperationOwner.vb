@@ -27,4 +27,8 @@ Public Interface IOperationOwner
   ''' the worker's Owner. When the work is finished, the Owner is notified by this
   ''' procedure</remarks>
   Sub OperationFinished(ByVal worker As TransferWorker)
+  ''' <Summary>
+  ''' Completes a move: removes the originals once the transfer of a cut selection succeeded
+  ''' </Summary>
+  Function CompleteCutOperation(ByVal worker As TransferWorker) As Boolean
 End Interface

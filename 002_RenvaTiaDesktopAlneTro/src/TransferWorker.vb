@@ -129,11 +129,11 @@ Public MustInherit Class TransferWorker
   Protected _transferType As TransferType
 
 
-  Public Property TransferType() As String
+  Public Property TransferType() As TransferType
     Get
       Return _transferType
     End Get
-    Set(ByVal Value As String)
+    Set(ByVal Value As TransferType)
       _transferType = Value
     End Set
   End Property
