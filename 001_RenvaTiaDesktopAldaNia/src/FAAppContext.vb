@@ -22,7 +22,7 @@ Partial Public Class FAAppContext
 
     'watch for context menu calls
     Private contextMenuFSWatcher As FileSystemWatcher
-    Private Shared contextMenuFSDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RenvaTia\FAContextMenu\Commands")
+    Private Shared contextMenuFSDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RenvaTia", "FAContextMenu", "Commands")
     Private Shared ctxMenuFiles() As String
     Private Shared ctxMenuUploadAction As TransferType
     Private Shared _isFirstAction As Boolean = False
@@ -705,7 +705,11 @@ Partial Public Class FAAppContext
 
                 Dim method As System.Reflection.MethodInfo = iconType.GetMethod("ShowContextMenu", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.FlattenHierarchy Or System.Reflection.BindingFlags.Instance)
 
-                method.Invoke(appNotifyIcon, Nothing)
+                If method Is Nothing Then
+                    appNotifyIcon.ContextMenuStrip.Show(Cursor.Position)
+                Else
+                    method.Invoke(appNotifyIcon, Nothing)
+                End If
             End If
         End If
     End Sub

@@ -27,9 +27,18 @@ Public Class FAWindowIPC
 #End Region    'Attributes
 
 #Region "API Functions"
-    Private Declare Function RegisterWindowMessage Lib "user32" Alias "RegisterWindowMessageA" (ByVal lpString As String) As IntPtr
+    Private Declare Function RegisterWindowMessageA Lib "user32" (ByVal lpString As String) As IntPtr
     Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
     Private Declare Function PostMessage Lib "user32" Alias "PostMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As IntPtr, ByVal wParam As Int32, ByVal lParam As Int32) As IntPtr
+
+    ''' <summary>
+    ''' Off Windows there is no message registry: the name gives a fixed id in the range that
+    ''' Windows hands out for registered messages.
+    ''' </summary>
+    Private Shared Function RegisterWindowMessage(ByVal lpString As String) As IntPtr
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return RegisterWindowMessageA(lpString)
+        Return New IntPtr(&HC000 Or (lpString.GetHashCode() And &H3FFF))
+    End Function
 #End Region    'API Functions
 
 #Region "Public Functions"
