@@ -1,0 +1,18 @@
+#!/bin/bash
+# Builds every part and runs all tests under mono (with a virtual display where none is set).
+set -eo pipefail
+cd "$(dirname "$0")"
+dotnet build RenvaTia.slnx -nologo -v q
+export MONO_IOMAP=all
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+run=(mono "$runner" tests/RenvaTia.Tests/bin/Debug/net48/RenvaTia.Tests.dll -noshadow -parallel none "$@")
+[ -n "$DISPLAY" ] || run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}")
+set +e
+"${run[@]}" | tee /tmp/renvatia-tests.log
+rc=${PIPESTATUS[0]}
+summary=$(grep -oE "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" /tmp/renvatia-tests.log | tail -1)
+if [ -n "$summary" ]; then
+  read -r total errors failed skipped <<<"$(echo "$summary" | grep -oE "[0-9]+" | tr '\n' ' ')"
+  echo "tests: $((total - failed - skipped)) passed, $((failed + errors)) failed, $skipped skipped"
+fi
+exit $rc
