@@ -122,6 +122,11 @@ Public Class ClippedForm
             Throw New ArgumentException("The passed bitmap must be 32bpp with alpha-channel")
         End If
 
+        ' Without user32/gdi32 the bitmap is the background of a plain window its size.
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+            Me.Size = bitmap.Size : Me.BackgroundImage = bitmap : Me.Opacity = opacity / 255 : _clipBitmap = bitmap
+            Return
+        End If
 
         Dim screenDC As IntPtr = Win32Api.GetDC(IntPtr.Zero)
         Dim memDC As IntPtr = Win32Api.CreateCompatibleDC(screenDC)

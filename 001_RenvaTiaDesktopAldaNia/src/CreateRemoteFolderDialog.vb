@@ -32,10 +32,22 @@ Public Class CreateRemoteFolderDialog
     ''' <summary>
     ''' Read after the dialog returns OK; gives the text exactly as typed, with no trimming.
     ''' </summary>
-    Public ReadOnly Property NewFolderName() As String
+    Public Property NewFolderName() As String
         Get
             Return txtNewFolderName.Text
         End Get
+        Set(ByVal value As String)
+            txtNewFolderName.Text = value
+        End Set
+    End Property
+
+    Public Property Caption() As String
+        Get
+            Return lblNewFolder.Text
+        End Get
+        Set(ByVal value As String)
+            lblNewFolder.Text = value
+        End Set
     End Property
 
 End Class
