@@ -17,7 +17,7 @@ Public Class FileBrowserControl
     Public Event SelectionChanged As EventHandler
 
     Protected _cutLocalSelection As String() = Nothing
-    Protected _cutRemoteSelection As MelraTo.Item() = Nothing
+    Protected _cutRemoteSelection As AlneTro.MelraTo.Item() = Nothing
 
 #End Region
 
@@ -241,7 +241,7 @@ Public Class FileBrowserControl
     ''' </summary>
     Public Function SortFileListing(ByVal sourceList As List(Of AlneTro.IBrowserTreeItem), _
                                     ByVal sourceArray() As AlneTro.IBrowserTreeItem) _
-                                    As AlneTro.IBrowserTreeItem()
+                                    As AlneTro.IBrowserTreeItem() Implements IOperationOwner.SortFileListing
         If (sourceList Is Nothing) AndAlso (sourceArray Is Nothing) Then
             Return Nothing
         End If

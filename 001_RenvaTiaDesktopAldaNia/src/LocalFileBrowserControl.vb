@@ -301,7 +301,7 @@ Public Class LocalFileBrowserControl
     ''' </summary>
     Public Overrides Function PasteToSelectedNode() As Boolean
         Dim currentTreeItem As IBrowserTreeItem
-        Dim copiedRemoteSouces As MelraTo.Item()
+        Dim copiedRemoteSouces As AlneTro.MelraTo.Item()
         Dim downloadSources As List(Of DownloadFileItem)
         Dim numSelected As Integer = 0
         Dim numCheckedFiles As Integer = 0
@@ -427,7 +427,7 @@ Public Class LocalFileBrowserControl
 
         ' Copy item should have a parent folder as a target
         downloadSources = New List(Of DownloadFileItem)
-        For Each sourceFile As MelraTo.Item In copiedRemoteSouces
+        For Each sourceFile As AlneTro.MelraTo.Item In copiedRemoteSouces
             downloadSources.Add(New DownloadFileItem(sourceFile, Nothing))
         Next
         Dim DirInfo As System.IO.DirectoryInfo = Nothing

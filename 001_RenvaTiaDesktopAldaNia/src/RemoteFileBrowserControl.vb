@@ -184,21 +184,21 @@ Public Class RemoteFileBrowserControl
             ' VERY IMPORTANT!
             ' We _substitute_ the class type for CType() here to that we call the RootItem for
             ' the appropriate class!
-            CType(TreeControl.RootItem, RemoteComputerTreeItem).RemoveItem(CType(deletedItem, MelraTo.Item))
+            CType(TreeControl.RootItem, RemoteComputerTreeItem).RemoveItem(CType(deletedItem, AlneTro.MelraTo.Item))
         Next
         ' Now that the items have been deleted update the toolbar icons
         CType(Me.ParentForm, FileBrowserForm).UpdateInterface()
     End Sub
 
     ' Flatten our tree to search (non-recursively) for existing entries
-    Friend Shared Function ListContainsFileItem(ByVal listOfFiles As List(Of MelraTo.Item), _
-                                                ByVal searchItem As MelraTo.Item) As Boolean
+    Friend Shared Function ListContainsFileItem(ByVal listOfFiles As List(Of AlneTro.MelraTo.Item), _
+                                                ByVal searchItem As AlneTro.MelraTo.Item) As Boolean
 
         ' Two entries match only when both Path and Name are equal under ordinal, case-sensitive
         ' comparison. Each lookup is a linear scan, so collecting n entries takes on the order of
         ' n squared comparisons.
-        Dim retVal As MelraTo.Item = Nothing
-        For Each listFile As MelraTo.Item In listOfFiles
+        Dim retVal As AlneTro.MelraTo.Item = Nothing
+        For Each listFile As AlneTro.MelraTo.Item In listOfFiles
             If listFile.Path.Equals(searchItem.Path) And _
                 listFile.Name.Equals(searchItem.Name) Then
                 retVal = listFile
@@ -209,8 +209,8 @@ Public Class RemoteFileBrowserControl
     End Function
 
     ' Flatten our tree to recursively descend to children for existing entries
-    Friend Shared Sub CollectFileSystemInfoEntries(ByVal folder As MelraTo.Item, _
-                                                 ByVal listOfFileSystemInfo As List(Of MelraTo.Item), _
+    Friend Shared Sub CollectFileSystemInfoEntries(ByVal folder As AlneTro.MelraTo.Item, _
+                                                 ByVal listOfFileSystemInfo As List(Of AlneTro.MelraTo.Item), _
                                                  ByVal reverseDirection As Boolean)
         ' A null folder adds nothing. The list is shared across all recursive calls and gains each
         ' item at most once, keyed by Path and Name.
@@ -223,7 +223,7 @@ Public Class RemoteFileBrowserControl
         ' after whatever entries were gathered before the failure.
         Try
             ' Collect SubFolder contents FIRST
-            Dim subFolders() As MelraTo.Item = FAGlobalStore.GetFolders( _
+            Dim subFolders() As AlneTro.MelraTo.Item = FAGlobalStore.GetFolders( _
                             folder.Path & folder.Name, Nothing)
             ' With reverseDirection True the order is deepest contents first: subfolder contents,
             ' then this folder's files, then the folder. With False the folder comes before its
@@ -231,7 +231,7 @@ Public Class RemoteFileBrowserControl
             ' relies on the True order.
             If reverseDirection = True Then
                 ' Add SubFolder contents FIRST
-                For Each subFolder As MelraTo.Item In subFolders
+                For Each subFolder As AlneTro.MelraTo.Item In subFolders
                     CollectFileSystemInfoEntries(subFolder, listOfFileSystemInfo, reverseDirection)
                 Next
             Else
@@ -241,9 +241,9 @@ Public Class RemoteFileBrowserControl
             End If
 
             ' Collect files contained in this folder 
-            Dim containedFiles() As MelraTo.Item = FAGlobalStore.GetFiles( _
+            Dim containedFiles() As AlneTro.MelraTo.Item = FAGlobalStore.GetFiles( _
                                    folder.Path & folder.Name, Nothing)
-            For Each containedFile As MelraTo.Item In containedFiles
+            For Each containedFile As AlneTro.MelraTo.Item In containedFiles
                 If ListContainsFileItem(listOfFileSystemInfo, containedFile) = False Then
                     listOfFileSystemInfo.Add(containedFile)
                 End If
@@ -255,7 +255,7 @@ Public Class RemoteFileBrowserControl
                 End If
             Else
                 ' Add SubFolder contents LAST
-                For Each subFolder As MelraTo.Item In subFolders
+                For Each subFolder As AlneTro.MelraTo.Item In subFolders
                     CollectFileSystemInfoEntries(subFolder, listOfFileSystemInfo, reverseDirection)
                 Next
             End If
@@ -544,7 +544,7 @@ Public Class RemoteFileBrowserControl
                 folderCount, fileCount, _
                 hasSelectedFiles, True, False)
 
-        Dim itemList As New List(Of MelraTo.Item)
+        Dim itemList As New List(Of AlneTro.MelraTo.Item)
 
         For Each targetNode As IBrowserTreeItem In targetSelection
             If targetNode.IsProtectedItem = True Then
@@ -568,25 +568,25 @@ Public Class RemoteFileBrowserControl
 
             ' Make the appropriate MELRATO call
             If isCut = True Then
-                Dim itemsToCut As New List(Of MelraTo.ItemToCut)
+                Dim itemsToCut As New List(Of AlneTro.MelraTo.ItemToCut)
                 For Each targetNode As IBrowserTreeItem In targetSelection
-                    Dim copySourceItem As New MelraTo.ItemToCut
+                    Dim copySourceItem As New AlneTro.MelraTo.ItemToCut
                     ' The server identifies an item by Path and Name concatenated directly.
                     copySourceItem.Path = targetNode.MelratoItem.Path & targetNode.MelratoItem.Name
                     copySourceItem.Type = targetNode.MelratoItem.Type
                     itemsToCut.Add(copySourceItem)
                 Next
-                Dim myResult As MelraTo.CutItemsResult = myMELRATO.CutItems(token, itemsToCut.ToArray)
+                Dim myResult As AlneTro.MelraTo.CutItemsResult = myMELRATO.CutItems(token, itemsToCut.ToArray)
                 messageString = myResult.ErrorMessage
             Else
-                Dim itemsToCopy As New List(Of MelraTo.ItemToCopy)
+                Dim itemsToCopy As New List(Of AlneTro.MelraTo.ItemToCopy)
                 For Each targetNode As IBrowserTreeItem In targetSelection
-                    Dim copySourceItem As New MelraTo.ItemToCopy
+                    Dim copySourceItem As New AlneTro.MelraTo.ItemToCopy
                     copySourceItem.Path = targetNode.MelratoItem.Path & targetNode.MelratoItem.Name
                     copySourceItem.Type = targetNode.MelratoItem.Type
                     itemsToCopy.Add(copySourceItem)
                 Next
-                Dim myResult As MelraTo.CopyItemsResult = myMELRATO.CopyItems(token, itemsToCopy.ToArray)
+                Dim myResult As AlneTro.MelraTo.CopyItemsResult = myMELRATO.CopyItems(token, itemsToCopy.ToArray)
                 messageString = myResult.ErrorMessage
             End If
 
@@ -618,22 +618,22 @@ Public Class RemoteFileBrowserControl
         If isCopy = True Then
             Dim itemsToCopy As New List(Of ItemToCopy)
             For Each targetNode As IBrowserTreeItem In srcFiles
-                Dim copySourceItem As New MelraTo.ItemToCopy
+                Dim copySourceItem As New AlneTro.MelraTo.ItemToCopy
                 copySourceItem.Path = targetNode.MelratoItem.Path & targetNode.MelratoItem.Name
                 copySourceItem.Type = targetNode.MelratoItem.Type
                 itemsToCopy.Add(copySourceItem)
             Next
-            Dim myResult As MelraTo.CopyItemsResult = myMelrato.CopyItems(token, itemsToCopy.ToArray)
+            Dim myResult As AlneTro.MelraTo.CopyItemsResult = myMelrato.CopyItems(token, itemsToCopy.ToArray)
             messageString = myResult.ErrorMessage
         Else
             Dim itemsToCut As New List(Of ItemToCut)
             For Each targetNode As IBrowserTreeItem In srcFiles
-                Dim copySourceItem As New MelraTo.ItemToCut
+                Dim copySourceItem As New AlneTro.MelraTo.ItemToCut
                 copySourceItem.Path = targetNode.MelratoItem.Path & targetNode.MelratoItem.Name
                 copySourceItem.Type = targetNode.MelratoItem.Type
                 itemsToCut.Add(copySourceItem)
             Next
-            Dim myResult As MelraTo.CutItemsResult = myMelrato.CutItems(token, itemsToCut.ToArray)
+            Dim myResult As AlneTro.MelraTo.CutItemsResult = myMelrato.CutItems(token, itemsToCut.ToArray)
             messageString = myResult.ErrorMessage
         End If
         If String.IsNullOrEmpty(messageString) = False Then
@@ -800,7 +800,7 @@ Public Class RemoteFileBrowserControl
 
         Protected Overrides Sub PerformDelete()
             Dim err_Message As New System.Text.StringBuilder
-            Dim recursiveItemsToDelete As New List(Of MelraTo.Item)
+            Dim recursiveItemsToDelete As New List(Of AlneTro.MelraTo.Item)
 
             ' reverseDirection True collects each folder's contents before the folder itself, so
             ' every folder is already empty when its own delete request is sent. An item reached
@@ -820,10 +820,10 @@ Public Class RemoteFileBrowserControl
 
             Dim startTime As DateTime = DateTime.Now
             Dim timeRemaining As System.Nullable(Of TimeSpan) = Nothing
-            Dim myItem As MelraTo.Item
+            Dim myItem As AlneTro.MelraTo.Item
             Dim deletedItemCount As Integer
 
-            Dim itemsDeleted As New List(Of MelraTo.Item)
+            Dim itemsDeleted As New List(Of AlneTro.MelraTo.Item)
 
             For Each myItem In recursiveItemsToDelete
                 ' Cancelling stops before the next item, but the loop still falls through to the
@@ -842,7 +842,7 @@ Public Class RemoteFileBrowserControl
                 ReportProgress(fileName, String.Format("From '{0}'", displayPath), _
                                CInt(deletedItemCount / recursiveItemsToDelete.Count * 100), _
                                timeRemaining)
-                Dim deleteResult As MelraTo.DeleteItemsResult = _
+                Dim deleteResult As AlneTro.MelraTo.DeleteItemsResult = _
                     FAGlobalStore.DeleteItem(myItem, _
                                              Nothing)
                 ' Update the "items deleted" with the result
@@ -897,13 +897,13 @@ Public Class RemoteFileBrowserControl
     End Class
 
     ''' <summary>
-    ''' Carries a MelraTo.Item array and a combined error string, both exposed as Object, so handlers
+    ''' Carries a AlneTro.MelraTo.Item array and a combined error string, both exposed as Object, so handlers
     ''' cast them. Error_Message is an empty string when every item succeeded.
     ''' </summary>
     Public Class RemoteItemDeletedEventArgs : Inherits EventArgs
-        Private _deletedItems As MelraTo.Item()
+        Private _deletedItems As AlneTro.MelraTo.Item()
         Private _error_Message As String
-        Public Sub New(ByVal items As MelraTo.Item(), ByVal err As String)
+        Public Sub New(ByVal items As AlneTro.MelraTo.Item(), ByVal err As String)
             _deletedItems = items
             _error_Message = err
         End Sub
