@@ -1,0 +1,38 @@
+Imports System.Configuration
+
+''' <summary>
+''' Starts the stub MELRATO server once for the test run, on a free port with a fresh storage
+''' folder, points the program's MelratoUrl setting at it and signs in as alice.
+''' </summary>
+Public NotInheritable Class StubServer
+    Private Shared _process As Process
+    Public Shared ReadOnly Property Store As String = Path.Combine(Path.GetTempPath(), "renvatia-store-" & Guid.NewGuid().ToString("N"))
+    Public Shared ReadOnly Property Url As String = Start()
+
+    Private Shared Function Start() As String
+        Dim exe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/MelratoServer/bin/Debug/net48/MelratoServer.exe"))
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ 0 """ & Store & """ 9.9.9.9") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        info.EnvironmentVariables.Remove("MONO_IOMAP")
+        _process = Process.Start(info)
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() _process.Kill()
+        Dim line As String = _process.StandardOutput.ReadLine()
+        Dim address As String = line.Substring(line.IndexOf("http://"))
+        Dim config As Configuration = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
+        config.AppSettings.Settings.Remove("MelratoUrl")
+        config.AppSettings.Settings.Add("MelratoUrl", address)
+        config.Save(ConfigurationSaveMode.Modified)
+        ConfigurationManager.RefreshSection("appSettings")
+        Return address
+    End Function
+
+    ''' <summary>Signs in through the program's own login and returns the token.</summary>
+    Public Shared Function Login(Optional ByVal user As String = "alice", Optional ByVal password As String = "secret") As String
+        If Url Is Nothing Then Return Nothing
+        Return FAGlobalStore.LoginToRenvaTia(user, password, True)
+    End Function
+
+    ''' <summary>The folder on the server's disk that holds a remote path such as \alice\docs.</summary>
+    Public Shared Function Local(ByVal remotePath As String) As String
+        Return Path.Combine(Store, "volumes", remotePath.Trim("\"c).Replace("\"c, Path.DirectorySeparatorChar))
+    End Function
+End Class
