@@ -10,17 +10,22 @@ Public NotInheritable Class StubServer
     Public Shared ReadOnly Property Url As String = Start()
 
     Private Shared Function Start() As String
-        Dim exe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/MelratoServer/bin/Debug/net48/MelratoServer.exe"))
-        Dim info As New ProcessStartInfo("mono", """" & exe & """ 0 """ & Store & """ 9.9.9.9") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim exe As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(StubServer).Assembly.Location), "../../../../../stubs/MelratoServer/bin/Debug/net48/MelratoServer.exe"))
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ 0 """ & Store & """ 9.9.9.9") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         info.EnvironmentVariables.Remove("MONO_IOMAP")
         _process = Process.Start(info)
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() _process.Kill()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() _process.Kill()
         Dim line As String = _process.StandardOutput.ReadLine()
         Dim address As String = line.Substring(line.IndexOf("http://"))
-        Dim config As Configuration = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
-        config.AppSettings.Settings.Remove("MelratoUrl")
-        config.AppSettings.Settings.Add("MelratoUrl", address)
-        config.Save(ConfigurationSaveMode.Modified)
+        ' The setting is written into this process's configuration file, then re-read.
+        Dim file As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
+        Dim doc As XDocument = If(IO.File.Exists(file), XDocument.Load(file), New XDocument(New XElement("configuration")))
+        Dim settings As XElement = doc.Root.Element("appSettings")
+        If settings Is Nothing Then settings = New XElement("appSettings") : doc.Root.AddFirst(settings)
+        settings.Elements("add").Where(Function(a) CStr(a.Attribute("key")) = "MelratoUrl").Remove()
+        settings.Add(New XElement("add", New XAttribute("key", "MelratoUrl"), New XAttribute("value", address)))
+        doc.Save(file)
         ConfigurationManager.RefreshSection("appSettings")
         Return address
     End Function
