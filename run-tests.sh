@@ -10,10 +10,11 @@ bin=tests/RenvaTia.Tests/bin/Debug/net48
 cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* $bin/
 run=(mono $bin/xunit.console.exe $bin/RenvaTia.Tests.dll -noshadow -parallel none -appdomains denied "$@")
 [ -n "$DISPLAY" ] || run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}")
+log=$(mktemp)
 set +e
-timeout 1800 "${run[@]}" | tee /tmp/renvatia-tests.log
+timeout 1800 "${run[@]}" | tee "$log"
 rc=${PIPESTATUS[0]}
-summary=$(grep -oE "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" /tmp/renvatia-tests.log | tail -1)
+summary=$(grep -oE "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" "$log" | tail -1)
 if [ -n "$summary" ]; then
   read -r total errors failed skipped <<<"$(echo "$summary" | grep -oE "[0-9]+" | tr '\n' ' ')"
   echo "tests: $((total - failed - skipped)) passed, $((failed + errors)) failed, $skipped skipped"
