@@ -5,10 +5,10 @@ cd "$(dirname "$0")"
 dotnet build RenvaTia.slnx -nologo -v q
 export MONO_IOMAP=all
 bin=tests/RenvaTia.Tests/bin/Debug/net48
-# The runner runs from the tests' folder, in its own domain, so its configuration file there is
+# The runner runs from the tests' folder, with a fresh home folder (a fresh registry and profile), in its own domain, so its configuration file there is
 # the one the program's code reads (the tests point the service URL setting in it).
 cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* $bin/
-run=(mono $bin/xunit.console.exe $bin/RenvaTia.Tests.dll -noshadow -parallel none -appdomains denied "$@")
+run=(env HOME="$(mktemp -d)" mono $bin/xunit.console.exe $bin/RenvaTia.Tests.dll -noshadow -parallel none -appdomains denied "$@")
 [ -n "$DISPLAY" ] || run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}")
 log=$(mktemp)
 set +e
