@@ -570,13 +570,13 @@ Public Class VirtualTree
 
     Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
         Select Case keyData And Keys.KeyCode
-            Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
+            Case Keys.Up, Keys.Down, Keys.Left, Keys.Right
                 Return True
         End Select
         Return MyBase.IsInputKey(keyData)
     End Function
 
-    ''' <summary>Arrows, Home, End and the page keys move the selection (Shift stretches it); Left and Right collapse and expand; Space ticks.</summary>
+    ''' <summary>Up and Down move the selection (Shift stretches it), Left and Right collapse and expand, Space ticks.</summary>
     Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
         MyBase.OnKeyDown(e)
         Dim row As Row = Me._focusRow
@@ -586,14 +586,6 @@ Public Class VirtualTree
                 index -= 1
             Case Keys.Down
                 index += 1
-            Case Keys.PageUp
-                index -= Me.PageRows
-            Case Keys.PageDown
-                index += Me.PageRows
-            Case Keys.Home
-                index = 0
-            Case Keys.End
-                index = Me._visible.Count - 1
             Case Keys.Left
                 If row Is Nothing Then Return
                 If row.IsExpanded AndAlso Me.CanExpand(row) Then
