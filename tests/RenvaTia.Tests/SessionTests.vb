@@ -8,6 +8,17 @@ Public Class SessionTests
     End Sub
 
     <Fact>
+    Public Sub ListingShowsWhatTheServerHolds()
+        StubServer.Login()
+        Directory.CreateDirectory(StubServer.Local("\alice\listing\sub"))
+        File.WriteAllBytes(StubServer.Local("\alice\listing\a.txt"), New Byte(1233) {})
+        Dim items As RenvaTia.Desktop.AlneTro.MelraTo.Item() = FAGlobalStore.GetItems("\alice\listing\")
+        Assert.Equal({"sub", "a.txt"}, items.Select(Function(i) i.Name))
+        Assert.Equal("1234", items(1).Size)
+        Assert.Equal("\alice\listing\", items(1).Path)
+    End Sub
+
+    <Fact>
     Public Sub WrongPasswordIsRefused()
         Assert.Throws(Of InvalidUserNameOrPasswordException)(Function() StubServer.Login("alice", "wrong"))
     End Sub
