@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 
 ''' <summary>
-''' A folder of the online storage: a user volume (its path is "\volume\") or a folder listed
+''' A folder of the online storage: a user volume (its path is "\volume") or a folder listed
 ''' inside one (its path is the listed Path and Name). Children come from FAGlobalStore.GetItems.
 ''' </summary>
 Public Class RemoteFolderTreeItem
@@ -19,7 +19,7 @@ Public Class RemoteFolderTreeItem
     _userVolume = volume
     _controlObject = control
     _name = volume.Username
-    _path = "\" & volume.Username & "\"
+    _path = "\" & volume.Username
     _itemType = SystemFolderType
     SetIcons()
   End Sub
