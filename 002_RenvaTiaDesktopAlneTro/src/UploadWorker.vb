@@ -268,7 +268,7 @@ Public Class UploadWorker : Inherits TransferWorker
             ' The buffered error text is taken only if errors were counted and the buffer
             ' holds more than one character.
             If _errorBuffer.Length > 1 Then
-                errorMessage = _errorBuffer.ToString()
+                _errorMessage = _errorBuffer.ToString()
             End If
         End If
 

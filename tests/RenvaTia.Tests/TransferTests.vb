@@ -1,0 +1,152 @@
+Imports System.ComponentModel
+Imports RenvaTia.Desktop.AlneTro.MelraTo
+Imports RenvaTia.Desktop.AldaNia
+
+''' <summary>Upload, download, cancel and the upload record, through FAGlobalStore and the workers with the program's progress form.</summary>
+Public Class TransferTests
+    Private Shared ReadOnly Random As New Random(7)
+
+    Private Shared Function LocalDir() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "renvatia-local-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    Private Shared Function Write(ByVal file As String, ByVal size As Integer, Optional ByVal compressible As Boolean = False) As Byte()
+        Dim bytes(size - 1) As Byte
+        If compressible Then
+            For i As Integer = 0 To size - 1 : bytes(i) = CByte(Asc("a"c) + (i \ 100) Mod 26) : Next
+        Else
+            Random.NextBytes(bytes)
+        End If
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        IO.File.WriteAllBytes(file, bytes)
+        Return bytes
+    End Function
+
+    ''' <summary>A fresh remote folder under alice's volume; returns its path with a trailing backslash.</summary>
+    Private Shared Function RemoteDir() As String
+        StubServer.Login()
+        Dim name As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Assert.True(FAGlobalStore.CreateNewFolder("\alice\", name))
+        Return "\alice\" & name & "\"
+    End Function
+
+    ''' <summary>Runs start, pumping messages until FAGlobalStore reports the end; answers a message box with answer.</summary>
+    Private Shared Function Run(ByVal start As Action, Optional ByVal answer As DialogResult = DialogResult.None, Optional ByVal onProgress As Action(Of ProgressForm) = Nothing) As RunWorkerCompletedEventArgs
+        Dim done As RunWorkerCompletedEventArgs = Nothing
+        Dim finished As RunWorkerCompletedEventHandler = Sub(s, e) done = e
+        Dim reported As ProgressChangedEventHandler = Sub(s, e) If onProgress IsNot Nothing Then onProgress(DirectCast(FAGlobalStore.CurrentWorker.TransferControl, ProgressForm))
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                       If f.GetType().Name.Contains("MessageBox") Then f.DialogResult = answer
+                                   Next
+                               End Sub
+        AddHandler FAGlobalStore.ProgressFinished, finished
+        AddHandler FAGlobalStore.ProgressReported, reported
+        timer.Start()
+        Try
+            start()
+            Dim limit As DateTime = DateTime.Now.AddSeconds(120)
+            While done Is Nothing AndAlso FAGlobalStore.CurrentWorker IsNot Nothing AndAlso DateTime.Now < limit
+                Application.DoEvents()
+                Threading.Thread.Sleep(5)
+            End While
+        Finally
+            timer.Dispose()
+            RemoveHandler FAGlobalStore.ProgressFinished, finished
+            RemoveHandler FAGlobalStore.ProgressReported, reported
+        End Try
+        Return done
+    End Function
+
+    Private Shared Function Upload(ByVal target As String, ByVal ParamArray files() As String) As UploadWorker
+        FAGlobalStore.CurrentWorker = Nothing
+        Dim e As RunWorkerCompletedEventArgs = Run(Sub() FAGlobalStore.UploadFiles(files.Select(Function(f) New UploadFileItem(f)).ToArray(), target, New UploadProgressForm(), Nothing, False, Nothing), DialogResult.Yes)
+        Assert.False(e.Cancelled)
+        Return DirectCast(e.Result, UploadWorker)
+    End Function
+
+    <Fact>
+    Public Sub UploadPutsEachSizeAndTreeOnTheServerByteForByte()
+        Dim local As String = LocalDir(), remote As String = RemoteDir()
+        Dim sizes As New Dictionary(Of String, Byte()) From {
+            {"empty.bin", Write(Path.Combine(local, "empty.bin"), 0)},
+            {"one.bin", Write(Path.Combine(local, "one.bin"), 32768)},
+            {"many.bin", Write(Path.Combine(local, "many.bin"), 32768 * 3 + 5)},
+            {"many.txt", Write(Path.Combine(local, "many.txt"), 32768 * 3 + 5, True)},
+            {"tree/a.txt", Write(Path.Combine(local, "tree", "a.txt"), 10)},
+            {"tree/sub/b.bin", Write(Path.Combine(local, "tree", "sub", "b.bin"), 40000)}}
+        Dim worker As UploadWorker = Upload(remote, {"empty.bin", "one.bin", "many.bin", "many.txt", "tree"}.Select(Function(n) Path.Combine(local, n)).ToArray())
+        Assert.True(worker.IsTotalSuccess, worker.ErrorMessage)
+        Assert.Equal(6, worker.NumberOfTransferredFiles)
+        For Each pair In sizes
+            Assert.Equal(pair.Value, IO.File.ReadAllBytes(Path.Combine(StubServer.Local(remote), pair.Key)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DownloadBringsBackAFileAndAFolderTree()
+        Dim local As String = LocalDir(), remote As String = RemoteDir()
+        Dim one As Byte() = Write(Path.Combine(local, "one.bin"), 70000)
+        Dim deep As Byte() = Write(Path.Combine(local, "tree", "sub", "deep.txt"), 5, True)
+        Assert.True(Upload(remote, Path.Combine(local, "one.bin"), Path.Combine(local, "tree")).IsTotalSuccess)
+
+        Dim target As String = LocalDir()
+        Dim items As DownloadFileItem() = FAGlobalStore.GetItems(remote).Select(Function(i) New DownloadFileItem(i)).ToArray()
+        FAGlobalStore.CurrentWorker = Nothing
+        Dim e As RunWorkerCompletedEventArgs = Run(Sub() FAGlobalStore.DownloadFiles(items, New DirectoryInfo(target), New DownloadProgressForm(), Nothing, False, False, Nothing))
+        Dim worker As DownloadWorker = DirectCast(e.Result, DownloadWorker)
+        Assert.True(worker.IsTotalSuccess, worker.ErrorMessage)
+        Assert.Equal(2, worker.NumberOfTransferredFiles)
+        Assert.Equal(one, IO.File.ReadAllBytes(Path.Combine(target, "one.bin")))
+        Assert.Equal(deep, IO.File.ReadAllBytes(Path.Combine(target, "tree", "sub", "deep.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub CancelStopsAnUploadInTheMiddle()
+        Dim local As String = LocalDir(), remote As String = RemoteDir()
+        Write(Path.Combine(local, "big.bin"), 32768 * 300)
+        ' The preference shows the window, whose Cancel Transfer button is clicked after the first chunk.
+        FAGlobalStore.SettingsStore.DisplayProgressDialog = True
+        FAGlobalStore.CurrentWorker = Nothing
+        Dim clicked As Boolean = False
+        Dim e As RunWorkerCompletedEventArgs = Run(Sub() FAGlobalStore.UploadFiles({New UploadFileItem(Path.Combine(local, "big.bin"))}, remote, New UploadProgressForm(), Nothing, False, Nothing),
+            onProgress:=Sub(form)
+                            If clicked OrElse FAGlobalStore.CurrentWorker.TotalTransferredBytes = 0 Then Return
+                            clicked = True
+                            DirectCast(form.Controls.Find("btnCancelUpload", True).Single(), Button).PerformClick()
+                        End Sub)
+        Assert.True(e.Cancelled)
+        Assert.False(IO.File.Exists(Path.Combine(StubServer.Local(remote), "big.bin")))
+    End Sub
+
+    <Fact>
+    Public Sub RefusedFileIsCountedAsAnErrorWithTheServersText()
+        Dim local As String = LocalDir()
+        StubServer.Login()
+        Write(Path.Combine(local, "x.txt"), 3)
+        ' bob's volume is outside alice's: the server refuses the file.
+        Dim worker As UploadWorker = Upload("\bob\", Path.Combine(local, "x.txt"))
+        Assert.False(worker.IsTotalSuccess)
+        Assert.Equal(0, worker.NumberOfTransferredFiles)
+        Assert.Contains("12020", worker.ErrorMessage)
+    End Sub
+
+    <Fact>
+    Public Sub UnchangedFileIsSkippedTheSecondTimeAndAChangedOneUploadedAgain()
+        Call New AldaNiaDBWrapper().InitUpoadDB()
+        Dim local As String = LocalDir(), remote As String = RemoteDir()
+        Dim file As String = Path.Combine(local, "doc.txt")
+        Write(file, 100)
+        Assert.Equal(1, Upload(remote, file).NumberOfTransferredFiles)
+        Dim again As UploadWorker = Upload(remote, file)
+        Assert.Equal(1, again.NumberOfSkippedFiles)
+        Dim changed As Byte() = Write(file, 120)
+        IO.File.SetLastWriteTime(file, DateTime.Now.AddMinutes(1))
+        Dim third As UploadWorker = Upload(remote, file)
+        Assert.Equal(0, third.NumberOfSkippedFiles)
+        Assert.Equal(changed, IO.File.ReadAllBytes(Path.Combine(StubServer.Local(remote), "doc.txt")))
+    End Sub
+End Class
