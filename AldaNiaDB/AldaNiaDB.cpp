@@ -130,6 +130,8 @@ int freeHelloString(int ptr) {
 int set_upload_db_config_dir(const uint16_t* dir) {
     std::lock_guard<std::mutex> g(db_lock);
     config_dir = utf8(dir);
+    // The wrapper joins the folder Windows-style (...\RenvaTia\AldaNia): backslashes are separators here.
+    for (char& c : config_dir) if (c == '\\') c = '/';
     load();
     return 0;
 }

@@ -143,6 +143,8 @@ Public Class TransferTests
         Assert.Equal(1, Upload(remote, file).NumberOfTransferredFiles)
         Dim again As UploadWorker = Upload(remote, file)
         Assert.Equal(1, again.NumberOfSkippedFiles)
+        ' The record lies in the program's folder, so the next start finds it.
+        Assert.True(IO.File.Exists(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RenvaTia", "AldaNia", "FA_UPLOAD_DB.tsv")))
         Dim changed As Byte() = Write(file, 120)
         IO.File.SetLastWriteTime(file, DateTime.Now.AddMinutes(1))
         Dim third As UploadWorker = Upload(remote, file)
