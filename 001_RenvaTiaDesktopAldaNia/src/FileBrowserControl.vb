@@ -1168,7 +1168,7 @@ Public Class FileBrowserControl
 
     ''' <summary>
     ''' Searches only rows whose children are already loaded, so a path under a folder never
-    ''' expanded returns Nothing. At each level it follows the first child whose Path is a
+    ''' expanded returns Nothing. At each level it follows the child with the longest Path that is a
     ''' case-insensitive prefix of aPath. The final match uses Object.Equals, which is
     ''' case-sensitive.
     ''' </summary>
@@ -1203,9 +1203,9 @@ Public Class FileBrowserControl
                     Dim child As IBrowserTreeItem = Nothing
                     Dim iIndex As Integer
                     For iIndex = 0 To rowAsSelection.ChildItems.Count - 1
-                        If (aPath.StartsWith(CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem).Path, StringComparison.OrdinalIgnoreCase)) Then
+                        ' The longest matching path wins, so a root such as "/" does not hide the home folder beside it.
+                        If (aPath.StartsWith(CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem).Path, StringComparison.OrdinalIgnoreCase)) AndAlso (child Is Nothing OrElse CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem).Path.Length > child.Path.Length) Then
                             child = CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem)
-                            Exit For
                         End If
                     Next
                     If (child Is Nothing = False) Then
