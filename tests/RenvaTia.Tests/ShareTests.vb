@@ -66,6 +66,9 @@ Public Class ShareTests
         Dim worker As FaxUploadWorker = DirectCast(RunJob(Sub(p) FAGlobalStore.FaxFile({item}, p)), FaxUploadWorker)
         Dim remote As String = worker.RemotePath & Path.GetFileName(item.FileName)
         Dim number As String = "555" & Now.Ticks Mod 100000
+        ' An error box (a failed send) is closed after 10 s, so the run goes on and the asserts fail.
+        Dim guard As New Timer With {.Interval = 10000, .Enabled = True}
+        AddHandler guard.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
         Using dialog As New FaxDialog(remote)
             dialog.Show()
             Application.DoEvents()
@@ -75,6 +78,7 @@ Public Class ShareTests
             Application.DoEvents()
             Assert.False(dialog.Visible)
         End Using
+        guard.Dispose()
         Dim job As String = Directory.GetDirectories(Path.Combine(StubServer.Store, "outbox", "fax")).Select(Function(d) Path.Combine(d, "job.txt")).
             Select(Function(f) File.ReadAllText(f)).Single(Function(t) t.Contains(number))
         Assert.Contains("Files: " & remote, job)
