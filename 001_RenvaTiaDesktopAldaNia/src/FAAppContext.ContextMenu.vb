@@ -3,6 +3,13 @@ Imports System.IO
 
 Partial Public Class FAAppContext
 
+    ''' <summary>The command file given on the command line, run once start-up is done.</summary>
+    Friend Shared WriteOnly Property CommandFilePath() As String
+        Set(ByVal value As String)
+            ctxCommandFilePath = value
+        End Set
+    End Property
+
     ''' <summary>
     ''' Runs one Explorer context-menu command file (*.cmc): the first line is one of the
     ''' CommandLineArguments words, each further line one local path. The file is deleted, and the

@@ -210,10 +210,25 @@ Partial Public Class FAAppContext
 
 #End Region
 
+    ' Under mono every program's process is named mono (or mono-sgen), so off Windows a copy is a
+    ' process whose command line runs <name>.exe from the same user profile (HOME).
+    Private Shared Function GetProcessesByName(ByVal name As String) As Process()
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return Process.GetProcessesByName(name)
+        Dim home As String = "HOME=" & Environment.GetEnvironmentVariable("HOME") & ControlChars.NullChar
+        Return Process.GetProcesses().Where(Function(p)
+                                                Try
+                                                    Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains(name & ".exe" & ControlChars.NullChar) AndAlso
+                                                        (ControlChars.NullChar & File.ReadAllText("/proc/" & p.Id & "/environ")).Contains(ControlChars.NullChar & home)
+                                                Catch ex As Exception
+                                                    Return False
+                                                End Try
+                                            End Function).ToArray()
+    End Function
+
     Public Shared Function IsAnotherCopyRunning(ByVal sendMessage As Boolean) As Boolean
 
         Dim countProc As Integer = 0
-        Dim thisProc As Process() = Process.GetProcessesByName("AldaNia")
+        Dim thisProc As Process() = GetProcessesByName("AldaNia")
         If Not (thisProc Is Nothing) Then
 
 

@@ -28,8 +28,41 @@ Public Class FAWindowIPC
 
 #Region "API Functions"
     Private Declare Function RegisterWindowMessageA Lib "user32" (ByVal lpString As String) As IntPtr
-    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
-    Private Declare Function PostMessage Lib "user32" Alias "PostMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As IntPtr, ByVal wParam As Int32, ByVal lParam As Int32) As IntPtr
+    Private Declare Function FindWindowA Lib "user32" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
+    Private Declare Function PostMessageA Lib "user32" (ByVal hwnd As IntPtr, ByVal wMsg As IntPtr, ByVal wParam As Int32, ByVal lParam As Int32) As IntPtr
+
+    ' Off Windows no window list or message queue is shared between processes. Stand-in: a window
+    ' registered under a caption is a file of that name in the user's profile holding its handle, and
+    ' a message posted to it is a file "<handle>.<message>" there, which the owner's watcher hands to
+    ' WndProc on the thread that created the window.
+    Private Shared ReadOnly WindowsFolder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RenvaTia", "Windows")
+    Private _messageWatcher As IO.FileSystemWatcher
+
+    Private Shared Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return FindWindowA(lpClassName, lpWindowName)
+        Dim windowFile As String = IO.Path.Combine(WindowsFolder, lpWindowName)
+        If Not IO.File.Exists(windowFile) Then Return IntPtr.Zero
+        Return New IntPtr(CLng(IO.File.ReadAllText(windowFile)))
+    End Function
+
+    Private Shared Function PostMessage(ByVal hwnd As IntPtr, ByVal wMsg As IntPtr, ByVal wParam As Int32, ByVal lParam As Int32) As IntPtr
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return PostMessageA(hwnd, wMsg, wParam, lParam)
+        IO.File.WriteAllText(IO.Path.Combine(WindowsFolder, hwnd.ToString() & "." & wMsg.ToString()), "")
+        Return New IntPtr(1)
+    End Function
+
+    Private Sub RegisterWindowFile(ByVal caption As String)
+        IO.Directory.CreateDirectory(WindowsFolder)
+        IO.File.WriteAllText(IO.Path.Combine(WindowsFolder, caption), Handle.ToString())
+        Dim owner As Threading.SynchronizationContext = If(Threading.SynchronizationContext.Current, New WindowsFormsSynchronizationContext())
+        _messageWatcher = New IO.FileSystemWatcher(WindowsFolder, Handle.ToString() & ".*")
+        AddHandler _messageWatcher.Created, Sub(sender As Object, e As IO.FileSystemEventArgs)
+                                                IO.File.Delete(e.FullPath)
+                                                Dim msg As Integer = CInt(IO.Path.GetExtension(e.Name).Substring(1))
+                                                owner.Post(Sub(state As Object) WndProc(Message.Create(Handle, msg, IntPtr.Zero, IntPtr.Zero)), Nothing)
+                                            End Sub
+        _messageWatcher.EnableRaisingEvents = True
+    End Sub
 
     ''' <summary>
     ''' Off Windows there is no message registry: the name gives a fixed id in the range that
@@ -90,6 +123,7 @@ Public Class FAWindowIPC
             ' later launch finds it only while caption and constant match.
             cp.Caption = FA_REGISTER_EXPL_WINDOW
             CreateHandle(cp)
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then RegisterWindowFile(cp.Caption)
         End If
     End Sub
 #End Region    'Construtor

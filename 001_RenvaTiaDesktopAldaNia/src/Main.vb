@@ -18,6 +18,9 @@ Module Main
                 proc.StartInfo.FileName = "msiexec.exe"
                 proc.Start()
                 Return
+            ElseIf IO.File.Exists(com.Trim(""""c)) Then
+                ' A command file (*.cmc) given at start runs once start-up is done.
+                FAAppContext.CommandFilePath = com.Trim(""""c)
             End If
         End If
         ' Only one copy may run, so a second start ends here.
