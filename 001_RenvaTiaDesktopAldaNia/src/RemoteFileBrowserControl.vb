@@ -807,7 +807,7 @@ Public Class RemoteFileBrowserControl
             ' through overlapping selections, such as a folder and a file inside it, is collected
             ' once.
             For Each treeItem As IBrowserTreeItem In TreeItems
-                CollectFileSystemInfoEntries(treeItem, _
+                CollectFileSystemInfoEntries(treeItem.MelratoItem, _
                             recursiveItemsToDelete, True)
             Next
 

@@ -64,4 +64,99 @@ Public Class PanesTests
             Assert.NotNull(Panes.RowOf(p.Remote, r & "\rmade"))
         End Using
     End Sub
+    <Fact>
+    Public Sub J26_RenameInBothPanesButNotTheVolume()
+        Dim d As String = LocalDir("j26")
+        File.WriteAllText(Path.Combine(d, "old.txt"), "x")
+        Dim r As String = RemoteDir("j26")
+        Directory.CreateDirectory(Path.Combine(StubServer.Local(r), "rold"))
+        Using p As New Panes()
+            p.Pick(p.Local, Path.Combine(d, "old.txt"))
+            p.Names.Enqueue("new.txt")
+            p.Click("mnuFile_Rename")
+            Assert.True(File.Exists(Path.Combine(d, "new.txt")))
+            p.Pick(p.Remote, r & "\rold")
+            p.Names.Enqueue("rnew")
+            p.Click("rctxMenu_Rename")
+            Assert.True(Directory.Exists(Path.Combine(StubServer.Local(r), "rnew")))
+            Assert.NotNull(Panes.RowOf(p.Remote, r & "\rnew"))
+            p.Pick(p.Remote, "\alice")
+            p.Click("RenameRToolStripButton")
+            Assert.Contains(p.Messages, Function(m) m.Contains("cannot be renamed"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J27_DeleteInBothPanesRemoteFoldersRecursively()
+        Dim d As String = LocalDir("j27")
+        File.WriteAllText(Path.Combine(d, "gone.txt"), "x")
+        Dim r As String = RemoteDir("j27")
+        Directory.CreateDirectory(Path.Combine(StubServer.Local(r), "sub", "deeper"))
+        File.WriteAllText(Path.Combine(StubServer.Local(r), "sub", "deeper", "f.txt"), "x")
+        Using p As New Panes()
+            p.Pick(p.Local, Path.Combine(d, "gone.txt"))
+            p.Click("deleteToolStripButton")
+            Assert.True(Panes.WaitFor(Function() Not File.Exists(Path.Combine(d, "gone.txt"))))
+            Panes.WaitFor(Function() p.Form.Enabled)
+            p.Pick(p.Remote, r & "\sub")
+            p.Click("mnuFile_Delete")
+            Assert.True(Panes.WaitFor(Function() Not Directory.Exists(Path.Combine(StubServer.Local(r), "sub"))), String.Join("|", p.Messages))
+            Assert.True(Panes.WaitFor(Function() p.Form.Enabled AndAlso Panes.RowOf(p.Remote, r & "\sub") Is Nothing), String.Join("|", p.Messages))
+            p.Pick(p.Remote, "\alice")
+            p.Click("rctxMenu_Delete")
+            Assert.Contains(p.Messages, Function(m) m.Contains("cannot be deleted"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J30_PropertiesShowNameSizeAndDates()
+        Dim d As String = LocalDir("j30")
+        File.WriteAllBytes(Path.Combine(d, "p.bin"), New Byte(1535) {})
+        Dim r As String = RemoteDir("j30")
+        File.WriteAllBytes(Path.Combine(StubServer.Local(r), "rp.bin"), New Byte(9) {})
+        Using p As New Panes()
+            p.Pick(p.Local, Path.Combine(d, "p.bin"))
+            p.Click("mnuFile_Properties")
+            Assert.Equal("p.bin", p.Dialogs.Last()("txtFileName"))
+            Assert.Contains("1536", p.Dialogs.Last()("txtSize"))
+            Assert.NotEqual("", p.Dialogs.Last()("txtUpdated"))
+            p.Pick(p.Remote, r & "\rp.bin")
+            p.Click("rctxMenu_Properties")
+            Assert.Equal("rp.bin", p.Dialogs.Last()("txtFileName"))
+            Assert.Contains("10", p.Dialogs.Last()("txtSize"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J31_RefreshShowsWhatChangedOnTheServer()
+        Dim r As String = RemoteDir("j31")
+        Using p As New Panes()
+            Assert.NotNull(Panes.RowOf(p.Remote, r))
+            File.WriteAllText(Path.Combine(StubServer.Local(r), "late.txt"), "x")
+            p.Form.SetActiveBrowserControl(p.Remote)
+            p.Click("mnuTools_Refresh")
+            Assert.NotNull(Panes.RowOf(p.Remote, r & "\late.txt"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J32_TickedItemsAreWhatTheOperationsActOn()
+        Dim d As String = LocalDir("j32")
+        For Each n As String In {"t1.txt", "t2.txt", "keep.txt"}
+            File.WriteAllText(Path.Combine(d, n), n)
+        Next
+        Using p As New Panes()
+            p.Form.HasCheckBoxes = True
+            p.Pick(p.Local)
+            For Each n As String In {"t1.txt", "t2.txt"}
+                CType(Panes.RowOf(p.Local, Path.Combine(d, n)).Item, IBrowserTreeItem).CheckState = CheckState.Checked
+            Next
+            p.Click("mnuFile_Delete")
+            Assert.True(Panes.WaitFor(Function() Not File.Exists(Path.Combine(d, "t1.txt")) AndAlso Not File.Exists(Path.Combine(d, "t2.txt"))))
+            Assert.True(File.Exists(Path.Combine(d, "keep.txt")))
+            Panes.WaitFor(Function() p.Form.Enabled)
+            p.Click("rctxMenu_CheckAll")
+            Assert.Equal(CheckState.Checked, CType(Panes.RowOf(p.Remote, "\alice").Item, IBrowserTreeItem).CheckState)
+        End Using
+    End Sub
 End Class
