@@ -264,11 +264,10 @@ Public Class LocalFileBrowserControl
             Dim strDirs As String() = System.IO.Directory.GetDirectories(sourceDir)
             Dim i, j As Int32
             Dim dirName As String
-            ' get positition in string of the last '\'
+            ' get positition in string of the last separator
             For i = 0 To strDirs.GetUpperBound(0)
-                ' Takes the text after the last backslash, so "C:\src\docs" gives "docs". Only "\"
-                ' is treated as a separator.
-                j = strDirs(i).LastIndexOf("\")
+                ' Takes the text after the last separator, so "C:\src\docs" gives "docs".
+                j = strDirs(i).LastIndexOf(System.IO.Path.DirectorySeparatorChar)
                 dirName = strDirs(i).Substring(j + 1, strDirs(i).Length - (j + 1))
                 ' create the destination directory 
                 System.IO.Directory.CreateDirectory(destDir + dirName)
@@ -282,7 +281,7 @@ Public Class LocalFileBrowserControl
         Dim m, n As Int32
         Dim fileName As String
         For m = 0 To strFiles.GetUpperBound(0)
-            n = strFiles(m).LastIndexOf("\")
+            n = strFiles(m).LastIndexOf(System.IO.Path.DirectorySeparatorChar)
             fileName = strFiles(m).Substring(n + 1, strFiles(m).Length - (n + 1))
             Try
                 ' With overWrite True, an existing file of the same name in the destination is

@@ -159,4 +159,55 @@ Public Class PanesTests
             Assert.Equal(CheckState.Checked, CType(Panes.RowOf(p.Remote, "\alice").Item, IBrowserTreeItem).CheckState)
         End Using
     End Sub
+    <Fact>
+    Public Sub J28_CopyAndMoveOnTheLocalDisk()
+        Dim src As String = LocalDir("j28s"), dst As String = LocalDir("j28d")
+        Directory.CreateDirectory(Path.Combine(src, "f", "s"))
+        File.WriteAllText(Path.Combine(src, "f", "s", "x.txt"), "x")
+        File.WriteAllText(Path.Combine(src, "a.txt"), "a")
+        File.WriteAllText(Path.Combine(src, "b.txt"), "b")
+        Using p As New Panes()
+            p.Pick(p.Local, Path.Combine(src, "f"))
+            p.Click("mnuEdit_Copy")
+            p.Pick(p.Local, dst)
+            p.Click("PasteToolStripButton")
+            Assert.True(File.Exists(Path.Combine(dst, "f", "s", "x.txt")))
+            p.Pick(p.Local, Path.Combine(src, "a.txt"))
+            p.Click("ctxMenu_Cut")
+            p.Pick(p.Local, dst)
+            p.Click("ctxMenu_Paste")
+            Assert.True(File.Exists(Path.Combine(dst, "a.txt")))
+            Assert.True(Panes.WaitFor(Function() p.Form.Enabled AndAlso Not File.Exists(Path.Combine(src, "a.txt"))))
+            p.Local.DragDropped(False, Panes.RowOf(p.Local, dst).Item, {Panes.RowOf(p.Local, Path.Combine(src, "b.txt")).Item})
+            Assert.True(File.Exists(Path.Combine(dst, "b.txt")))
+            Assert.True(Panes.WaitFor(Function() p.Form.Enabled AndAlso Not File.Exists(Path.Combine(src, "b.txt"))))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J29_CopyAndMoveOnTheServer()
+        Dim src As String = RemoteDir("j29s"), dst As String = RemoteDir("j29d")
+        Directory.CreateDirectory(Path.Combine(StubServer.Local(src), "f"))
+        File.WriteAllText(Path.Combine(StubServer.Local(src), "f", "in.txt"), "x")
+        File.WriteAllText(Path.Combine(StubServer.Local(src), "a.txt"), "a")
+        File.WriteAllText(Path.Combine(StubServer.Local(src), "b.txt"), "b")
+        Using p As New Panes()
+            p.Pick(p.Remote, src & "\f")
+            p.Click("CopyRToolStripButton")
+            p.Pick(p.Remote, dst)
+            p.Click("rctxMenu_Paste")
+            Assert.True(Panes.WaitFor(Function() p.Form.Enabled AndAlso File.Exists(Path.Combine(StubServer.Local(dst), "f", "in.txt"))))
+            Assert.True(File.Exists(Path.Combine(StubServer.Local(src), "f", "in.txt")))
+            p.Pick(p.Remote, src & "\a.txt")
+            p.Click("mnuEdit_Cut")
+            p.Pick(p.Remote, dst)
+            p.Click("mnuEdit_Paste")
+            Assert.True(Panes.WaitFor(Function() p.Form.Enabled AndAlso File.Exists(Path.Combine(StubServer.Local(dst), "a.txt"))))
+            Assert.False(File.Exists(Path.Combine(StubServer.Local(src), "a.txt")))
+            Assert.NotNull(Panes.RowOf(p.Remote, dst & "\a.txt"))
+            p.Remote.DragDropped(False, Panes.RowOf(p.Remote, dst).Item, {Panes.RowOf(p.Remote, src & "\b.txt").Item})
+            Assert.True(Panes.WaitFor(Function() p.Form.Enabled AndAlso File.Exists(Path.Combine(StubServer.Local(dst), "b.txt"))))
+            Assert.False(File.Exists(Path.Combine(StubServer.Local(src), "b.txt")))
+        End Using
+    End Sub
 End Class
