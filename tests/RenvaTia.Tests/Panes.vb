@@ -13,6 +13,8 @@ Public NotInheritable Class Panes
     Public ReadOnly Names As New Queue(Of String)
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Dialogs As New List(Of Dictionary(Of String, String))
+    ''' <summary>Windows the test opened itself, left alone.</summary>
+    Public ReadOnly Kept As New List(Of Form)
     Private WithEvents _timer As New Timer With {.Interval = 100}
 
     Public Sub New()
@@ -93,7 +95,7 @@ Public NotInheritable Class Panes
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If f Is Form OrElse Not f.Visible OrElse f.GetType().Name = "DeleteProgressDialog" Then Continue For
+            If f Is Form OrElse Kept.Contains(f) OrElse Not f.Visible OrElse f.GetType().Name.Contains("Progress") Then Continue For
             Dim texts As New Dictionary(Of String, String) From {{"", f.Text}}
             For Each c As Control In AllControls(f)
                 If c.Name <> "" AndAlso Not texts.ContainsKey(c.Name) Then texts(c.Name) = c.Text

@@ -2,6 +2,11 @@
 ''' through the window's own menus, toolbar and context menus against the local disk and the stub server.</summary>
 Public Class PanesTests
     Private Shared ReadOnly Docs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+    ''' <summary>The file was handed to the system's opener by FAGlobalStore.OpenLocalFiles: on a host
+    ''' without a desktop opener, Mono refuses, and the program lists it as "Could not open".</summary>
+    Private Shared Function WasOpened(ByVal p As Panes, ByVal file As String) As Boolean
+        Return Panes.WaitFor(Function() p.Messages.Any(Function(m) m.Contains("Could not open " & file)))
+    End Function
 
     ''' <summary>A fresh local folder under Documents.</summary>
     Private Shared Function LocalDir(ByVal name As String) As String
@@ -208,6 +213,43 @@ Public Class PanesTests
             p.Remote.DragDropped(False, Panes.RowOf(p.Remote, dst).Item, {Panes.RowOf(p.Remote, src & "\b.txt").Item})
             Assert.True(Panes.WaitFor(Function() p.Form.Enabled AndAlso File.Exists(Path.Combine(StubServer.Local(dst), "b.txt"))))
             Assert.False(File.Exists(Path.Combine(StubServer.Local(src), "b.txt")))
+        End Using
+    End Sub
+    <Fact>
+    Public Sub J23_LocalFileOpensWithItsProgram()
+        Dim d As String = LocalDir("j23")
+        File.WriteAllText(Path.Combine(d, "o.txt"), "x")
+        Using p As New Panes()
+            p.Pick(p.Local, Path.Combine(d, "o.txt"))
+            p.Click("OpenToolStripButton")
+            Assert.True(WasOpened(p, Path.Combine(d, "o.txt")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J24_RemoteFileIsDownloadedToDocumentsAndOpened()
+        Dim r As String = RemoteDir("j24")
+        Dim name As String = "o" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".txt"
+        File.WriteAllText(Path.Combine(StubServer.Local(r), name), "remote")
+        Using p As New Panes()
+            p.Pick(p.Remote, r & "\" & name)
+            p.Click("OpenRToolStripButton")
+            Assert.True(WasOpened(p, Path.Combine(Docs, name)))
+            Assert.Equal("remote", File.ReadAllText(Path.Combine(Docs, name)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J25_NewFolderInTheUploadFolderChooser()
+        Dim r As String = RemoteDir("j25c")
+        Using p As New Panes(), chooser As New RenvaTia.Desktop.AldaNia.BrowseRemoteFolder()
+            p.Kept.Add(chooser)
+            chooser.Show()
+            chooser.LoadPath(r)
+            p.Names.Enqueue("chosen")
+            CType(chooser.Controls.Find("btnCreateNew", True)(0), Button).PerformClick()
+            Assert.True(Directory.Exists(Path.Combine(StubServer.Local(r), "chosen")))
+            Assert.Equal(r.TrimStart("\"c) & "\chosen", chooser.SelectedPath)
         End Using
     End Sub
 End Class
