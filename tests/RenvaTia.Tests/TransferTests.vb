@@ -151,4 +151,40 @@ Public Class TransferTests
         Assert.Equal(0, third.NumberOfSkippedFiles)
         Assert.Equal(changed, IO.File.ReadAllBytes(Path.Combine(StubServer.Local(remote), "doc.txt")))
     End Sub
+    <Fact>
+    Public Sub MoveLeavesTheFilesOnlyAtTheDestinationAndDeletesNothingWhenOneFailed()
+        Dim local As String = LocalDir(), remote As String = RemoteDir()
+        Dim a As Byte() = Write(Path.Combine(local, "a.bin"), 70000)
+        Write(Path.Combine(local, "tree", "b.txt"), 10)
+        Write(Path.Combine(local, "c.bin"), 10)
+        Write(Path.Combine(local, "clash"), 10)
+        Assert.True(FAGlobalStore.CreateNewFolder(remote, "clash"))
+        Using form As New FileBrowserForm()
+            form.Show()
+            ' The remote pane shows the target folder, as when it was picked for the paste; the cut nodes are the local pane's.
+            Dim remotePane As RemoteFileBrowserControl = DirectCast(form.Controls.Find("remoteFileBrowserControl", True).Single(), RemoteFileBrowserControl)
+            remotePane.GetTreeRowByPath("\alice").Expanded = True
+            Dim move As Action(Of String()) = Sub(names)
+                                                   Dim paths As String() = names.Select(Function(n) Path.Combine(local, n)).ToArray()
+                                                   FAGlobalStore.CurrentWorker = Nothing
+                                                   Run(Sub() FAGlobalStore.UploadFiles(paths.Select(Function(p) New UploadFileItem(p)).ToArray(), remote, New UploadProgressForm(), remotePane, True,
+                                                       paths.Select(Function(p) If(Directory.Exists(p), New FolderTreeItem(p, Nothing, Nothing), CType(New FileTreeItem(p, Nothing), IBrowserTreeItem))).ToArray()), DialogResult.Yes)
+                                               End Sub
+            move({"a.bin", "tree"})
+            Dim limit As DateTime = DateTime.Now.AddSeconds(30)
+            While (IO.File.Exists(Path.Combine(local, "a.bin")) OrElse Directory.Exists(Path.Combine(local, "tree"))) AndAlso DateTime.Now < limit
+                Application.DoEvents()
+            End While
+            Assert.False(IO.File.Exists(Path.Combine(local, "a.bin")))
+            Assert.False(Directory.Exists(Path.Combine(local, "tree")))
+            Assert.Equal(a, IO.File.ReadAllBytes(Path.Combine(StubServer.Local(remote), "a.bin")))
+            Assert.True(IO.File.Exists(Path.Combine(StubServer.Local(remote), "tree", "b.txt")))
+            ' A folder on the server has the name of "clash": that file fails, so c.bin stays too.
+            move({"c.bin", "clash"})
+            limit = DateTime.Now.AddSeconds(1)
+            While DateTime.Now < limit : Application.DoEvents() : End While
+            Assert.True(IO.File.Exists(Path.Combine(local, "c.bin")))
+            Assert.True(IO.File.Exists(Path.Combine(local, "clash")))
+        End Using
+    End Sub
 End Class
