@@ -180,7 +180,11 @@ Public Class BrowseRemoteFolder
         InitRootVolumes()
     End Sub
 
+    ' The path chosen at OK: Mono drops the tree's selection when the closed dialog's handle goes.
+    Private _chosenPath As String = Nothing
+
     Private Sub btnOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOk.Click
+        _chosenPath = SelectedPath
         ' Unchecking clears only the flag. The stored PermanentRemoteFolder is kept.
         If btnRememberFolder.Checked = True Then
             With RenvaTia.Desktop.AlneTro.FAGlobalStore.SettingsStore
@@ -275,6 +279,7 @@ Public Class BrowseRemoteFolder
     ''' </summary>
     Public Property SelectedPath() As String
         Get
+            If _chosenPath IsNot Nothing Then Return _chosenPath
             If Me.tvwFolders.SelectedNode Is Nothing Then
                 Return Nothing
             End If
