@@ -187,4 +187,28 @@ Public Class TransferTests
             Assert.True(IO.File.Exists(Path.Combine(local, "clash")))
         End Using
     End Sub
+    <Fact>
+    Public Sub DownloadDialogAddsAFolderRecursivelyForTheDownload()
+        Dim local As String = LocalDir(), remote As String = RemoteDir()
+        Dim deep As Byte() = Write(Path.Combine(local, "tree", "sub", "deep.bin"), 40000)
+        Assert.True(Upload(remote, Path.Combine(local, "tree")).IsTotalSuccess)
+        Dim target As String = LocalDir()
+        Using dialog As New DownloadDialog()
+            dialog.Show()
+            Dim list As ListView = DirectCast(dialog.Controls.Find("lvwRemoteFiles", True).Single(), ListView)
+            Dim open As Action(Of String) = Sub(name)
+                                                list.SelectedItems.Clear() : list.Items(name).Selected = True
+                                                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {EventArgs.Empty})
+                                            End Sub
+            ' The volumes list, then the folder the test made; "Add selected" takes the tree below it.
+            open("alice")
+            list.SelectedItems.Clear() : list.Items(remote.Split("\"c)(2)).Selected = True
+            DirectCast(dialog.Controls.Find("btnAdd", True).Single(), Button).PerformClick()
+            dialog.Controls.Find("txtLocalFolder", True).Single().Text = target
+            FAGlobalStore.CurrentWorker = Nothing
+            Dim e As RunWorkerCompletedEventArgs = Run(Sub() FAGlobalStore.DownloadFiles(dialog.SelectedFiles, dialog.TargetDirectory, New DownloadProgressForm(), Nothing, False, False, Nothing))
+            Assert.True(DirectCast(e.Result, DownloadWorker).IsTotalSuccess)
+        End Using
+        Assert.Equal(deep, IO.File.ReadAllBytes(Directory.GetFiles(target, "deep.bin", SearchOption.AllDirectories).Single()))
+    End Sub
 End Class
