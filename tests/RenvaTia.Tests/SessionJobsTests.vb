@@ -15,7 +15,7 @@ Public Class SessionJobsTests
         FAGlobalStore.SettingsStore.UsePermanentRemoteFolder = True
     End Sub
 
-    <Fact(Skip:="Passes alone; after SessionTests in the same run the command is not acted on within 20 s (cause not yet found)")>
+    <Fact>
     Public Sub J21_CommandFile_StartsTheUpload_AndIsRemoved()
         Dim unused As FAAppContext = RunningApp.Context
         UsePermanentFolder("\alice\cmc")
