@@ -65,7 +65,7 @@ Public Class ShareTests
         Dim item As UploadFileItem = LocalFile("fax-" & Guid.NewGuid().ToString("N") & ".txt", "faxed bytes")
         Dim worker As FaxUploadWorker = DirectCast(RunJob(Sub(p) FAGlobalStore.FaxFile({item}, p)), FaxUploadWorker)
         Dim remote As String = worker.RemotePath & Path.GetFileName(item.FileName)
-        Dim number As String = "555" & Now.Ticks Mod 100000
+        Dim number As String = "555" & Now.Ticks Mod 10000000
         ' An error box (a failed send) is closed after 10 s, so the run goes on and the asserts fail.
         Dim guard As New Timer With {.Interval = 10000, .Enabled = True}
         AddHandler guard.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
@@ -80,8 +80,8 @@ Public Class ShareTests
         End Using
         guard.Dispose()
         Dim job As String = Directory.GetDirectories(Path.Combine(StubServer.Store, "outbox", "fax")).Select(Function(d) Path.Combine(d, "job.txt")).
-            Select(Function(f) File.ReadAllText(f)).Single(Function(t) t.Contains(number))
-        Assert.Contains("Files: " & remote, job)
+            Select(Function(f) File.ReadAllText(f)).Single(Function(t) t.Contains("Files: " & remote))
+        Assert.Contains("RecipientFaxNumbers: " & number, job)
         Using dialog As New FaxDialog(remote)
             dialog.Show()
             Assert.Equal(number, Control(Of TextBox)(dialog, "txtFaxNumber").Text)
