@@ -1,95 +1,93 @@
-Imports System.ComponentModel
 Imports System.Net
 Imports RenvaTia.Desktop.AldaNia
 
-''' <summary>Web links (J16), e-mailed links (J17) and faxes (J18) through FAGlobalStore and FaxDialog against the stub server.</summary>
+''' <summary>Web links (J16), e-mailed links (J17) and faxes (J18) in the running program, from ReallyUploadFiles as a drop or the tray starts them.</summary>
 Public Class ShareTests
-    ''' <summary>Starts a job as ReallyUploadFiles does, with an UploadProgressForm, and pumps messages until the worker finishes.</summary>
-    Private Shared Function RunJob(ByVal start As Action(Of ProgressForm)) As TransferWorker
-        Assert.False(String.IsNullOrEmpty(StubServer.Login()))
-        Dim finished As RunWorkerCompletedEventArgs = Nothing
-        Dim handler As RunWorkerCompletedEventHandler = Sub(s, e) finished = e
-        AddHandler FAGlobalStore.ProgressFinished, handler
-        Try
-            start(New UploadProgressForm())
-            Dim deadline As Date = Now.AddSeconds(30)
-            While finished Is Nothing AndAlso Now < deadline
-                Application.DoEvents()
-                Threading.Thread.Sleep(10)
-            End While
-        Finally
-            RemoveHandler FAGlobalStore.ProgressFinished, handler
-        End Try
-        Assert.NotNull(finished)
-        Assert.Null(finished.Error)
-        Dim worker As TransferWorker = DirectCast(finished.Result, TransferWorker)
-        Assert.Null(worker.ErrorMessage)
-        Return worker
-    End Function
-
-    Private Shared Function LocalFile(ByVal name As String, ByVal text As String) As UploadFileItem
+    Private Shared Function LocalFile(ByVal text As String) As UploadFileItem
         Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(folder, name), text)
-        Return New UploadFileItem(Path.Combine(folder, name))
+        File.WriteAllText(Path.Combine(folder, "share-" & Guid.NewGuid().ToString("N") & ".txt"), text)
+        Return New UploadFileItem(Directory.GetFiles(folder).Single())
     End Function
 
+    ''' <summary>Starts the job as a drop with that action does, and returns the first dialog it opens.</summary>
+    Private Shared Function Start(Of T As Form)(ByVal item As UploadFileItem, ByVal mode As TransferType) As T
+        Dim app As FAAppContext = RunningApp.Context
+        RunningApp.Post(Sub() app.ReallyUploadFiles({item}, mode))
+        Return RunningApp.Dialog(Of T)()
+    End Function
+
+    Private Shared Function Read(Of T)(ByVal form As Form, ByVal name As String, ByVal value As Func(Of Control, T)) As T
+        Return RunningApp.Send(Function() value(form.Controls.Find(name, True).Single()))
+    End Function
+
+    ''' <summary>Types a text, or ticks a check box.</summary>
+    Private Shared Sub SetValue(ByVal form As Form, ByVal name As String, ByVal value As Object)
+        RunningApp.Send(Function()
+                            Dim c As Control = form.Controls.Find(name, True).Single()
+                            If TypeOf c Is CheckBox Then CType(c, CheckBox).Checked = CBool(value) Else c.Text = CStr(value)
+                            Return True
+                        End Function)
+    End Sub
+
+    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
+        RunningApp.Post(Sub() CType(form.Controls.Find(name, True).Single(), Button).PerformClick())
+    End Sub
+
     <Fact>
-    Public Sub GetLinkUploadsAndServesTheFileWithItsPassword()
-        Dim item As UploadFileItem = LocalFile("link-" & Guid.NewGuid().ToString("N") & ".txt", "linked bytes")
-        Dim worker As GetLinkWorker = DirectCast(RunJob(Sub(p) FAGlobalStore.GetLinkFiles({item}, "guest", p)), GetLinkWorker)
+    Public Sub J16_CreateLinkOnly_UploadsAndGivesALinkThatAsksForTheGuestPassword()
+        FAGlobalStore.SettingsStore.AlwaysCopyFileShareLinkToClipboard = True
+        Dim item As UploadFileItem = LocalFile("linked bytes")
+        Dim share As ShareFilesDialog = Start(Of ShareFilesDialog)(item, TransferType.SendLink)
+        SetValue(share, "txtGuestPasswd", "guest")
+        Click(share, "btnCreateLinkOnly")
+        Dim result As GetLinkResultDialog = RunningApp.Dialog(Of GetLinkResultDialog)()
+        Dim url As String = Read(result, "txtSendLinkUrl", Function(c) c.Text)
+        Assert.Equal(url, RunningApp.Send(Function() Clipboard.GetText()))
+        Assert.True(Read(result, "lblLinkCopied", Function(c) c.Visible))
+        RunningApp.Answer(result)
         Assert.True(File.Exists(StubServer.Local("\alice\Uploads\" & Path.GetFileName(item.FileName))))
         Using web As New WebClient
-            Assert.Equal("linked bytes", web.DownloadString(worker.UploadURL & "?pw=guest"))
-            Assert.Throws(Of WebException)(Function() web.DownloadString(worker.UploadURL))
+            Assert.Equal("linked bytes", web.DownloadString(url & "?pw=guest"))
+            Assert.Throws(Of WebException)(Function() web.DownloadString(url))
         End Using
     End Sub
 
     <Fact>
-    Public Sub SendLinkMailsEachRecipient()
-        Dim item As UploadFileItem = LocalFile("mail-" & Guid.NewGuid().ToString("N") & ".txt", "mailed bytes")
+    Public Sub J17_SendLink_ChecksTheAddresses_ThenMailsEachRecipient()
+        Dim item As UploadFileItem = LocalFile("mailed bytes")
         Dim a As String = "a" & Guid.NewGuid().ToString("N") & "@example.com", b As String = "b" & Guid.NewGuid().ToString("N") & "@example.com"
-        Dim worker As SendLinkWorker = DirectCast(RunJob(Sub(p) FAGlobalStore.SendLinkFiles({item}, "", a & "," & b, "hello", p)), SendLinkWorker)
-        Assert.Equal(a & "," & b, worker.EmailAddress)
+        Dim share As ShareFilesDialog = Start(Of ShareFilesDialog)(item, TransferType.SendLink)
+        SetValue(share, "txtEmailAddress", a & ",bad-address")
+        Click(share, "btnOK")
+        Assert.Equal("""bad-address"" does not appear to be a valid email address!", RunningApp.MessageBoxText())
+        SetValue(share, "txtEmailAddress", a & ", " & b)
+        Click(share, "btnOK")
+        Dim result As GetLinkResultDialog = RunningApp.Dialog(Of GetLinkResultDialog)()
+        Assert.Equal("The link has been sent to " & a & "," & b, Read(result, "lblLinkCopied", Function(c) c.Text))
+        RunningApp.Answer(result)
         Dim messages As String() = Directory.GetFiles(Path.Combine(StubServer.Store, "outbox", "mail")).Select(Function(f) File.ReadAllText(f)).
             Where(Function(t) t.Contains(a) OrElse t.Contains(b)).ToArray()
         Assert.Equal(2, messages.Length)
-        Dim url As String = messages(0).Split(ChrW(10)).First(Function(l) l.StartsWith("http"))
         Using web As New WebClient
-            Assert.Equal("mailed bytes", web.DownloadString(url))
+            Assert.Equal("mailed bytes", web.DownloadString(messages(0).Split(ChrW(10)).First(Function(l) l.StartsWith("http"))))
         End Using
     End Sub
 
     <Fact>
-    Public Sub FaxUploadThenFaxDialogSendsAndSavesDefaults()
-        Dim item As UploadFileItem = LocalFile("fax-" & Guid.NewGuid().ToString("N") & ".txt", "faxed bytes")
-        Dim worker As FaxUploadWorker = DirectCast(RunJob(Sub(p) FAGlobalStore.FaxFile({item}, p)), FaxUploadWorker)
-        Dim remote As String = worker.RemotePath & Path.GetFileName(item.FileName)
+    Public Sub J18_Fax_UploadsThenFaxDialogSendsAndSavesTheRecipient()
+        Dim item As UploadFileItem = LocalFile("faxed bytes")
         Dim number As String = "555" & Now.Ticks Mod 10000000
-        ' An error box (a failed send) is closed after 10 s, so the run goes on and the asserts fail.
-        Dim guard As New Timer With {.Interval = 10000, .Enabled = True}
-        AddHandler guard.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
-        Using dialog As New FaxDialog(remote)
-            dialog.Show()
-            Application.DoEvents()
-            Control(Of TextBox)(dialog, "txtFaxNumber").Text = number
-            Control(Of CheckBox)(dialog, "btnSaveASDefaultRecipient").Checked = True
-            Control(Of Button)(dialog, "btnSendFax").PerformClick()
-            Application.DoEvents()
-            Assert.False(dialog.Visible)
-        End Using
-        guard.Dispose()
-        Dim job As String = Directory.GetDirectories(Path.Combine(StubServer.Store, "outbox", "fax")).Select(Function(d) Path.Combine(d, "job.txt")).
-            Select(Function(f) File.ReadAllText(f)).Single(Function(t) t.Contains("Files: " & remote))
+        Dim fax As FaxDialog = Start(Of FaxDialog)(item, TransferType.SendFax)
+        Dim remote As String = Read(fax, "txtSelectFile", Function(c) c.Text)
+        SetValue(fax, "txtFaxNumber", number)
+        SetValue(fax, "btnSaveASDefaultRecipient", True)
+        Click(fax, "btnSendFax")
+        Assert.True(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() fax.Visible)))
+        Assert.Equal("\alice\Uploads\" & Path.GetFileName(item.FileName), remote)
+        Dim job As String = Directory.GetDirectories(Path.Combine(StubServer.Store, "outbox", "fax")).Select(Function(d) File.ReadAllText(Path.Combine(d, "job.txt"))).
+            Single(Function(t) t.Contains("Files: " & remote & vbLf))
         Assert.Contains("RecipientFaxNumbers: " & number, job)
-        Using dialog As New FaxDialog(remote)
-            dialog.Show()
-            Assert.Equal(number, Control(Of TextBox)(dialog, "txtFaxNumber").Text)
-            dialog.Close()
-        End Using
+        Assert.Equal(number, New MelraTo.MELRATO().FaxGetDefaults(FAGlobalStore.VerifyCurrentToken()).RecipientFaxNumbers)
     End Sub
-
-    Private Shared Function Control(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return DirectCast(form.Controls.Find(name, True).Single(), T)
-    End Function
 End Class
