@@ -39,11 +39,21 @@ Public NotInheritable Class RunningApp
         Return DialogResult.OK
     End Function
 
-    ''' <summary>Runs a step on the UI thread and waits for it.</summary>
+    ''' <summary>Runs a step on the UI thread and waits for it, at most 30 seconds.</summary>
     Public Shared Function Send(Of T)(ByVal fn As Func(Of T)) As T
         Dim result As T = Nothing
-        Dim unused As FAAppContext = Context
-        _ui.Send(Sub(s) result = fn(), Nothing)
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEvent(False)
+        Post(Sub()
+                 Try
+                     result = fn()
+                 Catch ex As Exception
+                     failure = ex
+                 End Try
+                 done.Set()
+             End Sub)
+        If Not done.WaitOne(30000) Then Throw New TimeoutException("The program's UI thread did not run a step")
+        If failure IsNot Nothing Then Throw New InvalidOperationException(failure.Message, failure)
         Return result
     End Function
 

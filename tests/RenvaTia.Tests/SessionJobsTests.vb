@@ -16,6 +16,21 @@ Public Class SessionJobsTests
     End Sub
 
     <Fact>
+    Public Sub J3_LoginAgain_RefusesWrongCredentials_SwitchesUser_AndRemembersThem()
+        RunningApp.Tray("Automatic Login...")
+        RunningApp.Answer(RunningApp.Dialog(Of LoginForm)(), "txtUserName", "alice", "txtPassword", "wrong")
+        Assert.Equal("The user name or password is not valid. Please try again.", RunningApp.MessageBoxText())
+        RunningApp.Answer(RunningApp.Dialog(Of LoginForm)(), "txtUserName", "bob", "txtPassword", "password2", "chRememberUserName", True, "chRememberUserNameAndPassword", True)
+        Assert.True(RunningApp.WaitFor(Function() RunningApp.Send(Function() RunningApp.Context.FileBrowser IsNot Nothing AndAlso RunningApp.Context.FileBrowser.Text.Contains("bob"))))
+        ' The remembered credentials, written at the login, fill the next login form.
+        RunningApp.Tray("Automatic Login...")
+        Dim form As LoginForm = RunningApp.Dialog(Of LoginForm)()
+        Assert.Equal("bob password2", RunningApp.Send(Function() form.UserName & " " & form.Password))
+        RunningApp.Answer(form, "txtUserName", "alice", "txtPassword", "secret")
+        Assert.True(RunningApp.WaitFor(Function() RunningApp.Send(Function() RunningApp.Context.FileBrowser IsNot Nothing AndAlso RunningApp.Context.FileBrowser.Text.Contains("alice"))))
+    End Sub
+
+    <Fact>
     Public Sub J21_CommandFile_StartsTheUpload_AndIsRemoved()
         Dim unused As FAAppContext = RunningApp.Context
         UsePermanentFolder("\alice\cmc")
