@@ -272,7 +272,8 @@ Partial Public Class FAAppContext
         ' **********
         ' Sometimes this event may never be raised. Don't know why!
         ' **********
-        ExecuteContextMenu(e.FullPath)
+        ' Mono's polling watcher (used when no inotify instance is left) gives the full path as Name.
+        ExecuteContextMenu(Path.Combine(contextMenuFSDir, e.Name))
     End Sub
 
     Private Shared Function FileToArray(ByVal filePath As String) As String()
