@@ -46,4 +46,21 @@ Public Class SessionJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub J19_DroppedFiles_AskForTheAction_ThenTheRememberedActionIsReused()
+        Dim unused As FAAppContext = RunningApp.Context
+        UsePermanentFolder("\alice\drop")
+        Try
+            For Each name As String In {"drop1.txt", "drop2.txt"}
+                Dim data As New DataObject(DataFormats.FileDrop, New String() {LocalFile(name)})
+                RunningApp.Post(Sub() RunningApp.Context.UploadFiles(data))
+                If name = "drop1.txt" Then RunningApp.Answer(RunningApp.Dialog(Of UploadActionDialog)(), "rbtnUpload", True, "chkRemember", True)
+                RunningApp.Dialog(Of ResultDialog)().DialogResult = DialogResult.OK
+                Assert.Equal("content of " & name, File.ReadAllText(StubServer.Local("\alice\drop\" & name)))
+            Next
+            Assert.True(FAGlobalStore.SettingsStore.RememberUploadAction)
+        Finally
+            FAGlobalStore.SettingsStore.UsePermanentRemoteFolder = False
+        End Try
+    End Sub
 End Class
