@@ -1,3 +1,5 @@
+Imports Microsoft.Win32
+
 ''' <summary>Session, tray, desktop uploader, command file and preference jobs, run in the running program.</summary>
 Public Class SessionJobsTests
     Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "renvatia-session-" & Guid.NewGuid().ToString("N"))
@@ -62,5 +64,19 @@ Public Class SessionJobsTests
         Finally
             FAGlobalStore.SettingsStore.UsePermanentRemoteFolder = False
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub J9_Preferences_CreateTheMissingPermanentFolder_AndStoreTheSettings()
+        Dim unused As FAAppContext = RunningApp.Context
+        RunningApp.Tray("Preferences...")
+        RunningApp.Answer(RunningApp.Dialog(Of PreferencesDialog)(), "chUseRemoteFolder", True, "txtRemoteFolder", "\alice\prefs\deep", "chkHasCheckboxes", True)
+        Assert.Equal("The specified path doesn't exist. Would you like to create it?", RunningApp.MessageBoxText(DialogResult.Yes))
+        Assert.True(RunningApp.WaitFor(Function() RunningApp.Send(Function() Application.OpenForms.OfType(Of PreferencesDialog)().Count() = 0)))
+        Assert.True(Directory.Exists(StubServer.Local("\alice\prefs\deep")))
+        Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey)
+        Assert.Equal("\alice\prefs\deep", key.GetValue("Permanent remote folder"))
+        Assert.Equal(1, key.GetValue("Has CheckBoxes"))
+        Assert.True(RunningApp.Send(Function() RunningApp.Context.FileBrowser.HasCheckBoxes))
     End Sub
 End Class
