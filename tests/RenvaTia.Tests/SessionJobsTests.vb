@@ -1,3 +1,5 @@
+Imports Microsoft.Win32
+
 ''' <summary>Session, tray, desktop uploader, command file and preference jobs, run in the running program.</summary>
 Public Class SessionJobsTests
     Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "renvatia-session-" & Guid.NewGuid().ToString("N"))
@@ -16,6 +18,21 @@ Public Class SessionJobsTests
     End Sub
 
     <Fact>
+    Public Sub J3_LoginAgain_RefusesWrongCredentials_SwitchesUser_AndRemembersThem()
+        RunningApp.Tray("Automatic Login...")
+        RunningApp.Answer(RunningApp.Dialog(Of LoginForm)(), "txtUserName", "alice", "txtPassword", "wrong")
+        Assert.Equal("The user name or password is not valid. Please try again.", RunningApp.MessageBoxText())
+        RunningApp.Answer(RunningApp.Dialog(Of LoginForm)(), "txtUserName", "bob", "txtPassword", "password2", "chRememberUserName", True, "chRememberUserNameAndPassword", True)
+        Assert.True(RunningApp.WaitFor(Function() RunningApp.Send(Function() RunningApp.Context.FileBrowser IsNot Nothing AndAlso RunningApp.Context.FileBrowser.Text.Contains("bob"))))
+        ' The remembered credentials, written at the login, fill the next login form.
+        RunningApp.Tray("Automatic Login...")
+        Dim form As LoginForm = RunningApp.Dialog(Of LoginForm)()
+        Assert.Equal("bob password2", RunningApp.Send(Function() form.UserName & " " & form.Password))
+        RunningApp.Answer(form, "txtUserName", "alice", "txtPassword", "secret")
+        Assert.True(RunningApp.WaitFor(Function() RunningApp.Send(Function() RunningApp.Context.FileBrowser IsNot Nothing AndAlso RunningApp.Context.FileBrowser.Text.Contains("alice"))))
+    End Sub
+
+    <Fact>
     Public Sub J21_CommandFile_StartsTheUpload_AndIsRemoved()
         Dim unused As FAAppContext = RunningApp.Context
         UsePermanentFolder("\alice\cmc")
@@ -31,4 +48,35 @@ Public Class SessionJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub J19_DroppedFiles_AskForTheAction_ThenTheRememberedActionIsReused()
+        Dim unused As FAAppContext = RunningApp.Context
+        UsePermanentFolder("\alice\drop")
+        Try
+            For Each name As String In {"drop1.txt", "drop2.txt"}
+                Dim data As New DataObject(DataFormats.FileDrop, New String() {LocalFile(name)})
+                RunningApp.Post(Sub() RunningApp.Context.UploadFiles(data))
+                If name = "drop1.txt" Then RunningApp.Answer(RunningApp.Dialog(Of UploadActionDialog)(), "rbtnUpload", True, "chkRemember", True)
+                RunningApp.Dialog(Of ResultDialog)().DialogResult = DialogResult.OK
+                Assert.Equal("content of " & name, File.ReadAllText(StubServer.Local("\alice\drop\" & name)))
+            Next
+            Assert.True(FAGlobalStore.SettingsStore.RememberUploadAction)
+        Finally
+            FAGlobalStore.SettingsStore.UsePermanentRemoteFolder = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J9_Preferences_CreateTheMissingPermanentFolder_AndStoreTheSettings()
+        Dim unused As FAAppContext = RunningApp.Context
+        RunningApp.Tray("Preferences...")
+        RunningApp.Answer(RunningApp.Dialog(Of PreferencesDialog)(), "chUseRemoteFolder", True, "txtRemoteFolder", "\alice\prefs\deep", "chkHasCheckboxes", True)
+        Assert.Equal("The specified path doesn't exist. Would you like to create it?", RunningApp.MessageBoxText(DialogResult.Yes))
+        Assert.True(RunningApp.WaitFor(Function() RunningApp.Send(Function() Application.OpenForms.OfType(Of PreferencesDialog)().Count() = 0)))
+        Assert.True(Directory.Exists(StubServer.Local("\alice\prefs\deep")))
+        Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey)
+        Assert.Equal("\alice\prefs\deep", key.GetValue("Permanent remote folder"))
+        Assert.Equal(1, key.GetValue("Has CheckBoxes"))
+        Assert.True(RunningApp.Send(Function() RunningApp.Context.FileBrowser.HasCheckBoxes))
+    End Sub
 End Class
