@@ -4,6 +4,7 @@
 # profile), since the program keeps its session in static state.
 set -eo pipefail
 cd "$(dirname "$0")"
+[ -n "$DISPLAY" ] || exec xvfb-run -a -s "-screen 0 1280x1024x24" "$0" "$@"
 dotnet build RenvaTia.slnx -nologo -v q
 export MONO_IOMAP=all
 bin=tests/RenvaTia.Tests/bin/Debug/net48
@@ -16,7 +17,6 @@ passed=0; failed=0; skipped=0; rc=0
 for class in $classes; do
   log=$(mktemp)
   run=(env HOME="$(mktemp -d)" timeout 900 mono $bin/xunit.console.exe $bin/RenvaTia.Tests.dll -noshadow -parallel none -appdomains denied -class "$class")
-  [ -n "$DISPLAY" ] || run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}")
   set +e
   "${run[@]}" 2>&1 | grep --line-buffered -v "NOT IMPLEMENTED YET" | tee "$log"
   [ "${PIPESTATUS[0]}" = 0 ] || rc=1
