@@ -775,6 +775,8 @@ Public Class FAGlobalStore
             Try
                 Dim proc As New Process
                 Dim startInfo As New ProcessStartInfo(fileName)
+                ' Off Windows the desktop's opener, xdg-open, stands for the shell's "open".
+                If Environment.OSVersion.Platform <> PlatformID.Win32NT Then startInfo = New ProcessStartInfo("xdg-open", """" & fileName & """")
                 startInfo.UseShellExecute = True
                 startInfo.WindowStyle = ProcessWindowStyle.Normal
                 proc.StartInfo = startInfo
