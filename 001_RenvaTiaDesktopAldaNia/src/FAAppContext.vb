@@ -601,7 +601,7 @@ Partial Public Class FAAppContext
         ' this code must be here, or else the left-click won't work!
         AddHandler appNotifyIcon.MouseClick, AddressOf OnAppNotifyIconClick
 
-        dropTargetForm.Show()
+        If settingStore.ShowDesktopUploader Then dropTargetForm.Show()
 
         'add THIS instance as a listener to the fagobal static instance
         AddHandler FAGlobalStore.ProgressReported, AddressOf FAGlobalStore_ProgressReported

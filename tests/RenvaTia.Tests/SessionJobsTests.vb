@@ -79,4 +79,28 @@ Public Class SessionJobsTests
         Assert.Equal(1, key.GetValue("Has CheckBoxes"))
         Assert.True(RunningApp.Send(Function() RunningApp.Context.FileBrowser.HasCheckBoxes))
     End Sub
+
+    <Fact>
+    Public Sub J20_TrayToggle_HidesAndShowsTheUploader_AndADragPlacesIt()
+        Dim menu As ContextMenuStrip = RunningApp.Context.operationHandlerForm.NotifyContextMenu
+        Dim uploader As DropTargetForm = RunningApp.Send(Function() Application.OpenForms.OfType(Of DropTargetForm)().Single())
+        For Each shown As Boolean In {False, True}
+            ' The menu reads the check mark from the setting when it opens.
+            RunningApp.Send(Function()
+                                menu.Show(Point.Empty)
+                                menu.Items.OfType(Of ToolStripItem)().Single(Function(i) i.Text = "Show Desktop Uploader").PerformClick()
+                                Return True
+                            End Function)
+            Assert.Equal(shown, RunningApp.Send(Function() uploader.Visible))
+            Assert.Equal(If(shown, 1, 0), Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("Show desktop uploader"))
+        Next
+        RunningApp.Send(Function()
+                            uploader.Location = New Point(200, 300)
+                            For Each m As String In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+                                GetType(Form).GetMethod(m, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(uploader, {New MouseEventArgs(MouseButtons.Left, 1, If(m = "OnMouseDown", 5, 15), If(m = "OnMouseDown", 5, 25), 0)})
+                            Next
+                            Return True
+                        End Function)
+        Assert.Equal(New Byte() {0, 210, 1, 64}, Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("DesktopUploader location"))
+    End Sub
 End Class
