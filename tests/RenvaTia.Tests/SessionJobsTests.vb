@@ -103,4 +103,12 @@ Public Class SessionJobsTests
                         End Function)
         Assert.Equal(New Byte() {0, 210, 1, 64}, Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("DesktopUploader location"))
     End Sub
+
+    <Fact>
+    Public Sub J10_MapDrive_KeepsOneMappingOfTheAccount()
+        Dim unused As FAAppContext = RunningApp.Context
+        ' A second call finds the mapping and maps no other letter.
+        Assert.True(RunningApp.Send(Function() FAGlobalStore.MapFADrive() AndAlso FAGlobalStore.MapFADrive()))
+        Assert.Equal({"Z:", "https://webfolder.renvatia.com/alice"}, New IWshRuntimeLibrary.IWshNetwork_Class().EnumNetworkDrives())
+    End Sub
 End Class
