@@ -114,7 +114,11 @@ Public Class AldaNiaDBWrapper
             "FA_UPLOAD_DB.txt")
         ' The dump has to finish before Notepad opens the file.
         FADumpUploadDB(0)
-        System.Diagnostics.Process.Start("Notepad.exe", outputFilePath)
+        ' Notepad is a Windows program; where it can't be started the dump file is left to read.
+        Try
+            System.Diagnostics.Process.Start("Notepad.exe", outputFilePath)
+        Catch ex As System.ComponentModel.Win32Exception
+        End Try
 
         Return True
 

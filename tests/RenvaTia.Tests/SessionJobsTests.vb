@@ -111,4 +111,16 @@ Public Class SessionJobsTests
         Assert.True(RunningApp.Send(Function() FAGlobalStore.MapFADrive() AndAlso FAGlobalStore.MapFADrive()))
         Assert.Equal({"Z:", "https://webfolder.renvatia.com/alice"}, New IWshRuntimeLibrary.IWshNetwork_Class().EnumNetworkDrives())
     End Sub
+
+    <Fact>
+    Public Sub J35_DumpUploadDatabase_WritesTheDumpFile()
+        Dim menu As ContextMenuStrip = RunningApp.Context.operationHandlerForm.NotifyContextMenu
+        ' Sent, not posted, so that an exception of the click reaches the test.
+        RunningApp.Send(Function()
+                            menu.Items.OfType(Of ToolStripItem)().Single(Function(i) i.Text = "debug - Dump Upload DB").PerformClick()
+                            Return True
+                        End Function)
+        Dim dump As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RenvaTia", "AldaNia", "FA_UPLOAD_DB.txt")
+        Assert.StartsWith("local path" & vbTab & "remote path", File.ReadAllText(dump))
+    End Sub
 End Class
