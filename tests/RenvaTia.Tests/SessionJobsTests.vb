@@ -79,4 +79,48 @@ Public Class SessionJobsTests
         Assert.Equal(1, key.GetValue("Has CheckBoxes"))
         Assert.True(RunningApp.Send(Function() RunningApp.Context.FileBrowser.HasCheckBoxes))
     End Sub
+
+    <Fact>
+    Public Sub J20_TrayToggle_HidesAndShowsTheUploader_AndADragPlacesIt()
+        Dim menu As ContextMenuStrip = RunningApp.Context.operationHandlerForm.NotifyContextMenu
+        Dim uploader As DropTargetForm = RunningApp.Send(Function() Application.OpenForms.OfType(Of DropTargetForm)().Single())
+        For Each shown As Boolean In {False, True}
+            ' The menu reads the check mark from the setting when it opens.
+            RunningApp.Send(Function()
+                                menu.Show(Point.Empty)
+                                menu.Items.OfType(Of ToolStripItem)().Single(Function(i) i.Text = "Show Desktop Uploader").PerformClick()
+                                Return True
+                            End Function)
+            Assert.Equal(shown, RunningApp.Send(Function() uploader.Visible))
+            Assert.Equal(If(shown, 1, 0), Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("Show desktop uploader"))
+        Next
+        RunningApp.Send(Function()
+                            uploader.Location = New Point(200, 300)
+                            For Each m As String In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+                                GetType(Form).GetMethod(m, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(uploader, {New MouseEventArgs(MouseButtons.Left, 1, If(m = "OnMouseDown", 5, 15), If(m = "OnMouseDown", 5, 25), 0)})
+                            Next
+                            Return True
+                        End Function)
+        Assert.Equal(New Byte() {0, 210, 1, 64}, Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("DesktopUploader location"))
+    End Sub
+
+    <Fact>
+    Public Sub J10_MapDrive_KeepsOneMappingOfTheAccount()
+        Dim unused As FAAppContext = RunningApp.Context
+        ' A second call finds the mapping and maps no other letter.
+        Assert.True(RunningApp.Send(Function() FAGlobalStore.MapFADrive() AndAlso FAGlobalStore.MapFADrive()))
+        Assert.Equal({"Z:", "https://webfolder.renvatia.com/alice"}, New IWshRuntimeLibrary.IWshNetwork_Class().EnumNetworkDrives())
+    End Sub
+
+    <Fact>
+    Public Sub J35_DumpUploadDatabase_WritesTheDumpFile()
+        Dim menu As ContextMenuStrip = RunningApp.Context.operationHandlerForm.NotifyContextMenu
+        ' Sent, not posted, so that an exception of the click reaches the test.
+        RunningApp.Send(Function()
+                            menu.Items.OfType(Of ToolStripItem)().Single(Function(i) i.Text = "debug - Dump Upload DB").PerformClick()
+                            Return True
+                        End Function)
+        Dim dump As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RenvaTia", "AldaNia", "FA_UPLOAD_DB.txt")
+        Assert.StartsWith("local path" & vbTab & "remote path", File.ReadAllText(dump))
+    End Sub
 End Class
