@@ -4,7 +4,7 @@
 # profile), since the program keeps its session in static state.
 set -eo pipefail
 cd "$(dirname "$0")"
-[ -n "$DISPLAY" ] || exec xvfb-run -a -s "-screen 0 1280x1024x24" "$0" "$@"
+[ -n "$DISPLAY" ] || exec xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" "$0" "$@"
 dotnet build RenvaTia.slnx -nologo -v q
 export MONO_IOMAP=all
 bin=tests/RenvaTia.Tests/bin/Debug/net48
