@@ -204,6 +204,6 @@ Public Class FAStartupWizard
     End Sub
 
     Private Sub newAccountLinkLabel_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles newAccountLinkLabel.LinkClicked
-        Process.Start(My.Resources.FANewAccountURL)
+        RenvaTia.Desktop.AlneTro.FAGlobalStore.OpenLocalFiles({My.Resources.FANewAccountURL})
     End Sub
 End Class

@@ -91,11 +91,11 @@ Public Class LoginForm
 
     Private Sub newAccountLinkLabel_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles newAccountLinkLabel.LinkClicked
         ' Opens the address from resources with the shell, normally in the default browser.
-        System.Diagnostics.Process.Start(My.Resources.FANewAccountURL)
+        RenvaTia.Desktop.AlneTro.FAGlobalStore.OpenLocalFiles({My.Resources.FANewAccountURL})
     End Sub
 
     Private Sub renvaTiaLinkLabel_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles renvaTiaLinkLabel.LinkClicked
-        System.Diagnostics.Process.Start(My.Resources.FAURLBase)
+        RenvaTia.Desktop.AlneTro.FAGlobalStore.OpenLocalFiles({My.Resources.FAURLBase})
     End Sub
 
     Private Sub LoginForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

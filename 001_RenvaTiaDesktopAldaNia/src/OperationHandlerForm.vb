@@ -141,7 +141,7 @@ Public Class OperationHandlerForm
         Dim infoURL As String = My.Resources.FileBrowserResources.HomeWebsiteURL
         ' An empty resource means nothing is opened.
         If (Not String.IsNullOrEmpty(infoURL)) Then
-            Process.Start(infoURL)
+            FAGlobalStore.OpenLocalFiles({infoURL})
         End If
     End Sub
 
@@ -150,28 +150,28 @@ Public Class OperationHandlerForm
         ' Each page URL is the home website URL with a path resource appended.
         Dim infoURL As String = My.Resources.FileBrowserResources.HomeWebsiteURL + My.Resources.FileBrowserResources.HomeHelpURL
         If (Not String.IsNullOrEmpty(infoURL)) Then
-            Process.Start(infoURL)
+            FAGlobalStore.OpenLocalFiles({infoURL})
         End If
     End Sub
 
     Public Shared Sub OpenNewAccountPage()
         Dim infoURL As String = My.Resources.FileBrowserResources.HomeWebsiteURL + My.Resources.FileBrowserResources.HomeNewAccountURL
         If (Not String.IsNullOrEmpty(infoURL)) Then
-            Process.Start(infoURL)
+            FAGlobalStore.OpenLocalFiles({infoURL})
         End If
     End Sub
 
     Public Shared Sub OpenAppUsagePage()
         Dim infoURL As String = My.Resources.FileBrowserResources.HomeWebsiteURL + My.Resources.FileBrowserResources.HomeAppUsageURL
         If (Not String.IsNullOrEmpty(infoURL)) Then
-            Process.Start(infoURL)
+            FAGlobalStore.OpenLocalFiles({infoURL})
         End If
     End Sub
 
     Public Shared Sub OpenHelpDeskPage()
         Dim infoURL As String = My.Resources.FileBrowserResources.HomeWebsiteURL + My.Resources.FileBrowserResources.HomeHelpdesk
         If (Not String.IsNullOrEmpty(infoURL)) Then
-            Process.Start(infoURL)
+            FAGlobalStore.OpenLocalFiles({infoURL})
         End If
     End Sub
     Private Sub RenvaTiacomToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RenvaTiacomToolStripMenuItem.Click

@@ -123,4 +123,32 @@ Public Class SessionJobsTests
         Dim dump As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RenvaTia", "AldaNia", "FA_UPLOAD_DB.txt")
         Assert.StartsWith("local path" & vbTab & "remote path", File.ReadAllText(dump))
     End Sub
+
+    <Fact>
+    Public Sub J4_NewerVersion_IsDownloadedToTheDesktop_AndStarted()
+        Dim unused As FAAppContext = RunningApp.Context
+        ' The server offers 9.9.9.9; any small managed program stands for its setup file (the runner's
+        ' copy, started from the Desktop, leaves its missing-library error in the log as its trace).
+        Directory.CreateDirectory(Path.Combine(StubServer.Store, "clientapp"))
+        Dim setup As String = Path.Combine(StubServer.Store, "clientapp", "AldaNiaSetup.exe")
+        File.Copy(Path.Combine(AppContext.BaseDirectory, "xunit.console.exe"), setup, True)
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
+        Dim started As Boolean? = Nothing
+        RunningApp.Post(Sub() started = CBool(GetType(FAAppContext).GetMethod("CheckCurrentVersion", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(RunningApp.Context, Nothing)))
+        Assert.StartsWith("There is a newer version available: 9.9.9.9", RunningApp.MessageBoxText(DialogResult.Yes))
+        Assert.True(RunningApp.WaitFor(Function() started.HasValue, 60))
+        Assert.True(started.Value)
+        Assert.Equal(File.ReadAllBytes(setup), File.ReadAllBytes(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "AldaNiaSetup.exe")))
+    End Sub
+
+    <Fact>
+    Public Sub J33_TrayWebPage_IsHandedToTheDesktopsOpener()
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Folder, "opener")).FullName
+        File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & dir & "/opened" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(dir, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
+        RunningApp.Tray("RenvaTia.com...")
+        Assert.True(RunningApp.WaitFor(Function() File.Exists(Path.Combine(dir, "opened"))))
+        Assert.Equal(New Resources.ResourceManager("RenvaTia.Desktop.AldaNia.FileBrowserResources", GetType(FAAppContext).Assembly).GetString("HomeWebsiteURL"), File.ReadAllText(Path.Combine(dir, "opened")).Trim())
+    End Sub
 End Class
