@@ -753,7 +753,8 @@ Partial Public Class FAAppContext
     'uploads the files of a drag and drop data object
     Public Sub UploadFiles(ByVal dataObject As IDataObject)
         If dataObject.GetDataPresent(DataFormats.FileDrop) Then
-            Dim droppedFiles As Array = CType(dataObject.GetData(DataFormats.FileDrop), Array)
+            ' A string array from a drop; Mono's clipboard hands over a StringCollection.
+            Dim droppedFiles As IEnumerable = CType(dataObject.GetData(DataFormats.FileDrop), IEnumerable)
             Dim fileNames As New System.Collections.Generic.List(Of String)
 
             For Each droppedFile As Object In droppedFiles

@@ -67,6 +67,26 @@ Public Class SessionJobsTests
     End Sub
 
     <Fact>
+    Public Sub J19_PastedFiles_AreOfferedInTheTrayMenu_AndUploaded()
+        Dim unused As FAAppContext = RunningApp.Context
+        UsePermanentFolder("\alice\paste")
+        FAGlobalStore.SettingsStore.RememberUploadAction = False
+        Try
+            Dim files As New Specialized.StringCollection From {LocalFile("paste1.txt")}
+            RunningApp.Post(Sub()
+                                Clipboard.SetFileDropList(files)
+                                RunningApp.Context.operationHandlerForm.NotifyContextMenu.Show(0, 0)
+                            End Sub)
+            RunningApp.Tray("Paste Files from Clipboard")
+            RunningApp.Answer(RunningApp.Dialog(Of UploadActionDialog)(), "rbtnUpload", True)
+            RunningApp.Dialog(Of ResultDialog)().DialogResult = DialogResult.OK
+            Assert.Equal("content of paste1.txt", File.ReadAllText(StubServer.Local("\alice\paste\paste1.txt")))
+        Finally
+            FAGlobalStore.SettingsStore.UsePermanentRemoteFolder = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J9_Preferences_CreateTheMissingPermanentFolder_AndStoreTheSettings()
         Dim unused As FAAppContext = RunningApp.Context
         RunningApp.Tray("Preferences...")
