@@ -89,6 +89,7 @@ Public Class SessionJobsTests
     <Fact>
     Public Sub J9_Preferences_CreateTheMissingPermanentFolder_AndStoreTheSettings()
         Dim unused As FAAppContext = RunningApp.Context
+        Dim sessionBefore As String = FAGlobalStore.VerifyCurrentToken()
         RunningApp.Tray("Preferences...")
         RunningApp.Answer(RunningApp.Dialog(Of PreferencesDialog)(), "chUseRemoteFolder", True, "txtRemoteFolder", "\alice\prefs\deep", "chkHasCheckboxes", True)
         Assert.Equal("The specified path doesn't exist. Would you like to create it?", RunningApp.MessageBoxText(DialogResult.Yes))
@@ -98,6 +99,7 @@ Public Class SessionJobsTests
         Assert.Equal("\alice\prefs\deep", key.GetValue("Permanent remote folder"))
         Assert.Equal(1, key.GetValue("Has CheckBoxes"))
         Assert.True(RunningApp.Send(Function() RunningApp.Context.FileBrowser.HasCheckBoxes))
+        Assert.True(RunningApp.WaitFor(Function() Not String.IsNullOrEmpty(FAGlobalStore.gsToken) AndAlso FAGlobalStore.gsToken <> sessionBefore))
     End Sub
 
     <Fact>
