@@ -1,6 +1,3 @@
-Imports RenvaTia.Desktop.AlneTro
-Imports System.ComponentModel
-
 ''' <summary>
 ''' The desktop uploader: a small window drawn from the DesktopUploader bitmaps that takes file
 ''' drops and hands them to FAAppContext.UploadFiles. It can be dragged anywhere, and its place is

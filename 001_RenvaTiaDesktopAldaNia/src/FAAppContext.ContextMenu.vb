@@ -1,6 +1,3 @@
-Imports RenvaTia.Desktop.AlneTro
-Imports System.IO
-
 Partial Public Class FAAppContext
 
     ''' <summary>The command file given on the command line, run once start-up is done.</summary>

@@ -1,5 +1,3 @@
-Imports RenvaTia.Desktop.AlneTro
-
 ''' <summary>
 ''' Asks which action to run on dropped or pasted files. OK also stores the "Remember Upload Action"
 ''' setting, which lets later drops of the session reuse the choice without asking.

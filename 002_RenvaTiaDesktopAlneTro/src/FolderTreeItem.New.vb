@@ -1,5 +1,3 @@
-Imports System.IO
-
 Partial Public Class FolderTreeItem
 
     Public Sub New(ByVal directory As DirectoryInfo, ByVal parentItem As IBrowserTreeItem, ByVal control As IOperationOwner)

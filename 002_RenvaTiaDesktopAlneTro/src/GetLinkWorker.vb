@@ -1,6 +1,3 @@
-Imports System.IO
-Imports RenvaTia.Desktop.AlneTro.MelraTo
-
 ''' <summary>
 ''' Uploads the items to the upload path the server returns, then creates a share link to them
 ''' without sending it, and keeps the first link in UploadURL. Failures are reported through

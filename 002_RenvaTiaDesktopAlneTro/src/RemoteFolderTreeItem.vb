@@ -1,5 +1,3 @@
-Imports System.ComponentModel
-
 ''' <summary>
 ''' A folder of the online storage: a user volume (its path is "\volume") or a folder listed
 ''' inside one (its path is the listed Path and Name). Children come from FAGlobalStore.GetItems.

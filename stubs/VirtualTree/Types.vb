@@ -1,8 +1,6 @@
 ' Stand-in for the commercial Infralution.Controls.VirtualTree assembly, which no registry serves:
 ' the rows, columns, enums and event data of the tree, with only the members that 001 and 002
 ' use. The control itself is VirtualTree.vb.
-Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 
 ''' <summary>When the tree asks a row for its children.</summary>
 Public Enum RowChildPolicy

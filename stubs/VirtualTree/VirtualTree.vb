@@ -4,7 +4,6 @@
 ' hands in the root item, and every child list, child policy, icon and cell value comes from the
 ' Get* events. The items sort themselves: a header click only sets SortColumn and raises
 ' SortColumnChanged.
-Imports System.ComponentModel
 
 Public Class VirtualTree
     Inherits Control

@@ -2,8 +2,6 @@
 ' "WScript.Network" and "WScript.Shell"). Network drives and shortcuts are Windows host
 ' features: this keeps what it is told (the mapped drives, the shortcut file) so the code runs
 ' and its result can be seen.
-Imports System.IO
-Imports System.Runtime.InteropServices
 
 <ProgId("WScript.Network")>
 Public Class IWshNetwork_Class

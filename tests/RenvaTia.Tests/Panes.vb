@@ -1,6 +1,3 @@
-Imports Infralution.Controls.VirtualTree
-Imports RenvaTia.Desktop.AldaNia
-
 ''' <summary>
 ''' Test helper: the program's Explorer window (FileBrowserForm) shown for a test, signed in as
 ''' alice, with a timer that answers its dialogs: name prompts take the next queued name, message

@@ -1,5 +1,3 @@
-Imports Infralution.RichText
-
 Public Class RichTextRendererTests
     <Fact>
     Public Sub NaturalSize_GrowsWithWiderText_AndWithWordWrapAtANarrowWidth()

@@ -1,6 +1,4 @@
 Imports System.Threading
-Imports Microsoft.Win32
-
 ''' <summary>
 ''' The program as it runs after a start with alice's remembered credentials: an FAAppContext built
 ''' and run by Application.Run on a UI thread of its own, as Main does. Tests send their steps to that

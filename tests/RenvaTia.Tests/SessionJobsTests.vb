@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 ''' <summary>Session, tray, desktop uploader, command file and preference jobs, run in the running program.</summary>
 Public Class SessionJobsTests
     Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "renvatia-session-" & Guid.NewGuid().ToString("N"))

@@ -1,6 +1,3 @@
-Imports System.Net
-Imports RenvaTia.Desktop.AldaNia
-
 ''' <summary>Web links (J16), e-mailed links (J17) and faxes (J18) in the running program, from ReallyUploadFiles as a drop or the tray starts them.</summary>
 Public Class ShareTests
     Private Shared Function LocalFile(ByVal text As String) As UploadFileItem

@@ -1,5 +1,3 @@
-Imports System.Configuration
-
 ''' <summary>
 ''' Starts the stub MELRATO server once for the test run, on a free port with a fresh storage
 ''' folder, points the program's MelratoUrl setting at it and signs in as alice.

@@ -1,7 +1,4 @@
-Imports System.ComponentModel
 Imports RenvaTia.Desktop.AlneTro.MelraTo
-Imports RenvaTia.Desktop.AldaNia
-
 ''' <summary>Upload, download, cancel and the upload record, through FAGlobalStore and the workers with the program's progress form.</summary>
 Public Class TransferTests
     Private Shared ReadOnly Random As New Random(7)

@@ -1,5 +1,3 @@
-Imports MivaVik
-
 Public Class WizardTemplateTests
     <Fact>
     Public Sub Buttons_StepThroughThePages_AndRaiseTheWizardEvents()
