@@ -2,18 +2,7 @@
 ''' through the window's own menus, toolbar and context menus against the local disk and the stub server.</summary>
 Public Class PanesTests
     Private Shared ReadOnly Docs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-    ''' <summary>The file was handed to the system's opener by FAGlobalStore.OpenLocalFiles: on a host
-    ''' without a desktop opener, Mono refuses, and the program lists it as "Could not open".</summary>
-    ''' <summary>The desktop's opener, xdg-open, is a host program: one on PATH records what it is given.</summary>
-    Private Shared ReadOnly Opened As String = OpenerRecord()
-
-    Private Shared Function OpenerRecord() As String
-        Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "opener-" & Guid.NewGuid().ToString("N"))).FullName
-        File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & dir & "/opened" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(dir, "xdg-open")).WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Return Path.Combine(dir, "opened")
-    End Function
+    Private Shared ReadOnly Opened As String = StubServer.RecordingOpener()
 
     Private Shared Function WasOpened(ByVal p As Panes, ByVal file As String) As Boolean
         Return Panes.WaitFor(Function() IO.File.Exists(Opened) AndAlso IO.File.ReadAllLines(Opened).Contains(file))

@@ -163,12 +163,9 @@ Public Class SessionJobsTests
 
     <Fact>
     Public Sub J33_TrayWebPage_IsHandedToTheDesktopsOpener()
-        Dim dir As String = Directory.CreateDirectory(Path.Combine(Folder, "opener")).FullName
-        File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & dir & "/opened" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(dir, "xdg-open")).WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim opened As String = StubServer.RecordingOpener()
         RunningApp.Tray("RenvaTia.com...")
-        Assert.True(RunningApp.WaitFor(Function() File.Exists(Path.Combine(dir, "opened"))))
-        Assert.Equal(New Resources.ResourceManager("RenvaTia.Desktop.AldaNia.FileBrowserResources", GetType(FAAppContext).Assembly).GetString("HomeWebsiteURL"), File.ReadAllText(Path.Combine(dir, "opened")).Trim())
+        Assert.True(RunningApp.WaitFor(Function() File.Exists(opened)))
+        Assert.Equal(New Resources.ResourceManager("RenvaTia.Desktop.AldaNia.FileBrowserResources", GetType(FAAppContext).Assembly).GetString("HomeWebsiteURL"), File.ReadAllText(opened).Trim())
     End Sub
 End Class

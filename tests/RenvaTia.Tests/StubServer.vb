@@ -34,6 +34,18 @@ Public NotInheritable Class StubServer
         Return FAGlobalStore.LoginToRenvaTia(user, password, True)
     End Function
 
+    ''' <summary>
+    ''' The desktop's opener, xdg-open, is a host program: puts one first on PATH that records each
+    ''' path or address it is given, and returns the record file.
+    ''' </summary>
+    Public Shared Function RecordingOpener() As String
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "opener-" & Guid.NewGuid().ToString("N"))).FullName
+        File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & dir & "/opened" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(dir, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return Path.Combine(dir, "opened")
+    End Function
+
     ''' <summary>The folder on the server's disk that holds a remote path such as \alice\docs.</summary>
     Public Shared Function Local(ByVal remotePath As String) As String
         Return Path.Combine(Store, "volumes", remotePath.Trim("\"c).Replace("\"c, Path.DirectorySeparatorChar))
