@@ -691,7 +691,10 @@ Partial Public Class FileBrowserForm
     End Sub
 
     Private Sub mnuEdit_CheckAll_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles mnuEdit_CheckAll.Click
-
+        Dim currentNodeControl As FileBrowserControl = ActiveBrowserControl()
+        If currentNodeControl IsNot Nothing Then
+            currentNodeControl.CheckAllNodes()
+        End If
     End Sub
 
     Private Sub mnuHelp_Tips_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp_Tips.Click

@@ -562,10 +562,10 @@ Public Class LocalFileBrowserControl
 
         Dim selectedNodePaths As New List(Of String)
         For Each selectedNode As IBrowserTreeItem In selectedItems
-            ' Folders are passed to Process.Start, which opens them with the shell. Files are
-            ' gathered and opened together in one call below.
+            ' Folders are handed to the opener one at a time. Files are gathered and opened
+            ' together in one call below.
             If selectedNode.IsFolder Then
-                Diagnostics.Process.Start(selectedNode.Path)
+                FAGlobalStore.OpenLocalFiles({selectedNode.Path})
             Else
                 selectedNodePaths.Add(selectedNode.Path)
             End If

@@ -104,7 +104,8 @@ Public Class RemoteFolderTreeItem
   End Property
 
   ''' <summary>
-  ''' Lists the folder again; children that are still there keep their items.
+  ''' Lists the folder again; folders that are still there keep their items (and so stay
+  ''' expanded), files take the fresh listing's size and date.
   ''' </summary>
   Public Overrides Sub Refresh(ByVal updateInterface As Boolean)
     If _children IsNot Nothing Then
@@ -112,7 +113,7 @@ Public Class RemoteFolderTreeItem
       If fresh Is Nothing Then Return
       For i As Integer = 0 To fresh.Length - 1
         For Each old As IBrowserTreeItem In _children
-          If old.Path = fresh(i).Path AndAlso old.IsFolder = fresh(i).IsFolder Then fresh(i) = old : Exit For
+          If old.Path = fresh(i).Path AndAlso old.IsFolder AndAlso fresh(i).IsFolder Then fresh(i) = old : Exit For
         Next
       Next
       _children = fresh

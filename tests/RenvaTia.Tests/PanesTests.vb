@@ -135,12 +135,15 @@ Public Class PanesTests
     <Fact>
     Public Sub J31_RefreshShowsWhatChangedOnTheServer()
         Dim r As String = RemoteDir("j31")
+        File.WriteAllText(Path.Combine(StubServer.Local(r), "changed.txt"), "eleven byte")
         Using p As New Panes()
-            Assert.NotNull(Panes.RowOf(p.Remote, r))
+            Assert.Equal(11L, CType(Panes.RowOf(p.Remote, r & "\changed.txt").Item, IBrowserTreeItem).Size)
             File.WriteAllText(Path.Combine(StubServer.Local(r), "late.txt"), "x")
+            File.WriteAllText(Path.Combine(StubServer.Local(r), "changed.txt"), "now twenty-four bytes...")
             p.Form.SetActiveBrowserControl(p.Remote)
             p.Click("mnuTools_Refresh")
             Assert.NotNull(Panes.RowOf(p.Remote, r & "\late.txt"))
+            Assert.Equal(24L, CType(Panes.RowOf(p.Remote, r & "\changed.txt").Item, IBrowserTreeItem).Size)
         End Using
     End Sub
 
@@ -160,7 +163,8 @@ Public Class PanesTests
             Assert.True(Panes.WaitFor(Function() Not File.Exists(Path.Combine(d, "t1.txt")) AndAlso Not File.Exists(Path.Combine(d, "t2.txt"))))
             Assert.True(File.Exists(Path.Combine(d, "keep.txt")))
             Panes.WaitFor(Function() p.Form.Enabled)
-            p.Click("rctxMenu_CheckAll")
+            p.Form.SetActiveBrowserControl(p.Remote)
+            p.Click("mnuEdit_CheckAll")
             Assert.Equal(CheckState.Checked, CType(Panes.RowOf(p.Remote, "\alice").Item, IBrowserTreeItem).CheckState)
         End Using
     End Sub
@@ -223,6 +227,10 @@ Public Class PanesTests
             p.Pick(p.Local, Path.Combine(d, "o.txt"))
             p.Click("OpenToolStripButton")
             Assert.True(WasOpened(p, Path.Combine(d, "o.txt")))
+            ' A folder goes to the opener too, and the program goes on.
+            p.Pick(p.Local, d)
+            p.Click("ctxMenu_Open")
+            Assert.True(WasOpened(p, d))
         End Using
     End Sub
 
