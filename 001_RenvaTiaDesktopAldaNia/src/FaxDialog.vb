@@ -74,7 +74,7 @@ Public Class FaxDialog
             Dim faxResult As FaxSendResult = api.FaxSend(currToken, remotePath, Me.txtFaxNumber.Text, Me.txtName.Text, _
                 Me.txtCompanyName.Text, Me.txtEmail.Text, Me.txtAlternateNumber.Text, Me.txtVoiceNumber.Text, _
                 Me.txtCoverMessage.Text, Me.txtSenderName.Text, Me.txtSenderVoice.Text, Me.txtSenderFax.Text, _
-                Me.txtSenderEmail.Text, Me.txtSenderCompany.Text, Me.cmbCoverSensitivity.SelectedText, _
+                Me.txtSenderEmail.Text, Me.txtSenderCompany.Text, Me.cmbCoverSensitivity.Text, _
                 Me.txtCoverReference.Text, IIf(Me.btnSaveSentFax.Checked, "Y", "N"), _
                 IIf(Me.btnSaveAsDefaultCover.Checked, "Y", "N"), IIf(Me.btnSaveASDefaultRecipient.Checked, "Y", "N"), _
                 IIf(Me.btnSenderSaveAsDefaultSender.Checked, "Y", "N"), IIf(Me.btnCoverSendSheet.Checked, "Y", "N"), _
@@ -154,7 +154,7 @@ Public Class FaxDialog
         Me.txtCoverSubject.Text = faxDefaults.CoverPageSubject
         Me.txtCoverMessage.Text = faxDefaults.RecipientCoverSheet
         Me.btnSaveAsDefaultCover.Checked = (faxDefaults.SaveCoverPageAsDefault = "Y")
-        Me.cmbCoverSensitivity.SelectedText = faxDefaults.FaxSensitivityCode
+        Me.cmbCoverSensitivity.Text = faxDefaults.FaxSensitivityCode
         Me.txtCoverReference.Text = faxDefaults.FaxReferenceNumber
         Me.txtSenderName.Text = faxDefaults.SendersName
         Me.txtSenderEmail.Text = faxDefaults.SendersEmailAddress

@@ -650,9 +650,9 @@ Public Class UploadWorker : Inherits TransferWorker
                         If timeInterval.TotalMilliseconds <= 0 Then
                             avgSpeed = 0  '-- lets assume 0 for now
                         Else
-                            ' This speed is averaged over bytes sent so far divided by the
-                            ' time since the last chunk started. For example, 3,000,000 bytes
-                            ' with 1000 ms gives 3,000,000 bytes/s.
+                            ' This speed is the file's bytes sent so far divided by the time
+                            ' since its first chunk was read. For example, 3,000,000 bytes
+                            ' in 1000 ms gives 3,000,000 bytes/s.
                             avgSpeed = (1000 / timeInterval.TotalMilliseconds) * (numberOfBytesWritten * 1.0F)
                         End If
 
@@ -670,7 +670,6 @@ Public Class UploadWorker : Inherits TransferWorker
 
 
                         ReDim fileNameByte(0 To ChunkSize - 1)
-                        transferStartTime = DateTime.Now
                         ' ReDim gives a fresh zero-filled buffer. A short final read therefore
                         ' leaves zeros in the tail rather than bytes from the previous chunk,
                         ' and nBytesRead carries the real length.

@@ -29,10 +29,12 @@ Public Class MelratoService
     End Class
 
     ''' <summary>
-    ''' A download ticket or a share link: the file a GET on its id serves.
+    ''' A download ticket or a share link: the file a GET on its id serves. A share link of
+    ''' several files serves a page that links each file.
     ''' </summary>
     Private Class Ticket
         Public File As String
+        Public Files As String()
         Public Expires As Date
         Public Password As String = ""
         Public DownloadsLeft As Integer = -1
@@ -278,12 +280,13 @@ Public Class MelratoService
 
     ''' <summary>
     ''' The file a GET of url serves, or Nothing with status 404 (unknown), 401 (password wanted)
-    ''' or 410 (expired or used up).
+    ''' or 410 (expired or used up). A share link of several files gives its page instead, which
+    ''' links each file as /elink/&lt;id&gt;/&lt;index&gt;.
     ''' </summary>
-    Public Function FileForGet(ByVal url As Uri, ByRef status As Integer) As String
+    Public Function FileForGet(ByVal url As Uri, ByRef status As Integer, ByRef page As String) As String
         Dim parts As String() = url.AbsolutePath.Trim("/"c).Split("/"c)
         status = 404
-        If parts.Length <> 2 Then Return Nothing
+        If parts.Length <> 2 AndAlso Not (parts.Length = 3 AndAlso parts(0) = "elink") Then Return Nothing
         Dim id As String = Uri.UnescapeDataString(parts(1))
         SyncLock Me
             If parts(0) = "clientapp" Then
@@ -295,15 +298,25 @@ Public Class MelratoService
             Dim ticket As Ticket = Nothing
             If parts(0) = "download" Then _downloads.TryGetValue(id, ticket)
             If parts(0) = "elink" Then _links.TryGetValue(id, ticket)
-            If ticket Is Nothing OrElse Not IO.File.Exists(ticket.File) Then Return Nothing
+            If ticket Is Nothing Then Return Nothing
+            Dim file As String = ticket.File, index As Integer
+            If parts.Length = 3 Then
+                If Not Integer.TryParse(parts(2), index) OrElse index < 0 OrElse index >= ticket.Files.Length Then Return Nothing
+                file = ticket.Files(index)
+            End If
+            If Not IO.File.Exists(file) Then Return Nothing
             If ticket.Expires < Now OrElse ticket.DownloadsLeft = 0 Then
                 status = 410
             ElseIf ticket.Password <> "" AndAlso QueryValue(url, "pw") <> ticket.Password Then
                 status = 401
+            ElseIf parts.Length = 2 AndAlso ticket.Files IsNot Nothing AndAlso ticket.Files.Length > 1 Then
+                status = 200
+                page = "<html><body><ul>" & String.Concat(ticket.Files.Select(Function(f, i) "<li><a href=""/elink/" & id & "/" & i & url.Query & """>" &
+                    WebUtility.HtmlEncode(IO.Path.GetFileName(f)) & "</a></li>")) & "</ul></body></html>"
             Else
                 If ticket.DownloadsLeft > 0 Then ticket.DownloadsLeft -= 1
                 status = 200
-                Return ticket.File
+                Return file
             End If
             Return Nothing
         End SyncLock
@@ -318,9 +331,9 @@ Public Class MelratoService
     End Function
 
     ''' <summary>
-    ''' One link per item, at /elink/, kept for shareDays (0: no end) and downloadLimit GETs (0: no
-    ''' limit); a password is asked as ?pw=. Unless emailAddresses is empty or GENERALLINK, a
-    ''' message with the links goes to the mail outbox for each address.
+    ''' One link for the share, at /elink/, kept for shareDays (0: no end) and downloadLimit file
+    ''' GETs (0: no limit); a password is asked as ?pw=. Unless emailAddresses is empty or
+    ''' GENERALLINK, a message with the link goes to the mail outbox for each address.
     ''' </summary>
     Public Function SendItemsELink(ByVal token As String, ByVal items As ItemDetails(), ByVal emailAddresses As String, ByVal linkType As String, ByVal shareDays As Integer,
                                    ByVal flagLog As String, ByVal flagEmail As String, ByVal flagMediaView As String, ByVal flagAttachment As String, ByVal flagViewOnly As String,
@@ -329,19 +342,16 @@ Public Class MelratoService
         Dim user As String = UserOf(token)
         If items Is Nothing OrElse items.Length = 0 Then Throw New ServiceError("10007", "No items to share")
         Dim files As List(Of String) = items.Select(Function(i) ExistingFile(user, i.Path)).ToList()
-        Dim urls As New List(Of ElinkURL)
-        For Each local As String In files
-            Dim link As New Ticket With {.File = local, .Password = If(password, ""), .Expires = If(shareDays > 0, Now.AddDays(shareDays), Date.MaxValue),
-                                         .DownloadsLeft = If(downloadLimit > 0, downloadLimit, -1)}
-            urls.Add(New ElinkURL With {.URL = _baseUrl & "/elink/" & NewTicket(_links, link)})
-        Next
+        Dim link As New Ticket With {.File = files(0), .Files = files.ToArray(), .Password = If(password, ""), .Expires = If(shareDays > 0, Now.AddDays(shareDays), Date.MaxValue),
+                                     .DownloadsLeft = If(downloadLimit > 0, downloadLimit, -1)}
+        Dim urls As New List(Of ElinkURL) From {New ElinkURL With {.URL = _baseUrl & "/elink/" & NewTicket(_links, link)}}
         If Not String.IsNullOrEmpty(emailAddresses) AndAlso emailAddresses <> "GENERALLINK" Then
             Dim outbox As String = IO.Path.Combine(_root, "outbox", "mail")
             Directory.CreateDirectory(outbox)
             For Each address As String In emailAddresses.Split({","c, ";"c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(a) a.Trim()).Where(Function(a) a <> "")
                 IO.File.WriteAllText(IO.Path.Combine(outbox, Now.ToString("yyyyMMdd-HHmmss-") & Guid.NewGuid().ToString("N").Substring(0, 8) & ".txt"),
                     "From: " & user & vbLf & "To: " & address & vbLf & "Subject: " & emailSubject & vbLf & vbLf & emailBody & vbLf & vbLf &
-                    String.Join(vbLf, urls.Select(Function(u) u.URL)) & vbLf & If(String.IsNullOrEmpty(password), "", "The links ask for a password." & vbLf))
+                    String.Join(vbLf, urls.Select(Function(u) u.URL)) & vbLf & If(String.IsNullOrEmpty(password), "", "The link asks for a password." & vbLf))
             Next
         End If
         Return New SendElinkResult With {.ELinkSent = True, .ELinkURLs = urls.ToArray()}

@@ -147,12 +147,18 @@ Module Program
     End Function
 
     ''' <summary>
-    ''' GET /download/&lt;ticket&gt;, /elink/&lt;id&gt;[?pw=] and /clientapp/&lt;file&gt; stream a file.
+    ''' GET /download/&lt;ticket&gt;, /elink/&lt;id&gt;[/&lt;index&gt;][?pw=] and /clientapp/&lt;file&gt; stream a file,
+    ''' or a share link's page.
     ''' </summary>
     Private Sub HandleGet(ByVal context As HttpListenerContext)
-        Dim status As Integer = 404
-        Dim file As String = _service.FileForGet(context.Request.Url, status)
+        Dim status As Integer = 404, page As String = Nothing
+        Dim file As String = _service.FileForGet(context.Request.Url, status, page)
         context.Response.StatusCode = status
+        If page IsNot Nothing Then
+            Dim html As Byte() = Text.Encoding.UTF8.GetBytes(page)
+            context.Response.ContentType = "text/html; charset=utf-8"
+            context.Response.OutputStream.Write(html, 0, html.Length)
+        End If
         If file Is Nothing Then Return
         context.Response.ContentType = "application/octet-stream"
         Using input As FileStream = IO.File.OpenRead(file)

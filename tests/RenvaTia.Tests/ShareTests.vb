@@ -8,9 +8,9 @@ Public Class ShareTests
     End Function
 
     ''' <summary>Starts the job as a drop with that action does, and returns the first dialog it opens.</summary>
-    Private Shared Function Start(Of T As Form)(ByVal item As UploadFileItem, ByVal mode As TransferType) As T
+    Private Shared Function Start(Of T As Form)(ByVal mode As TransferType, ByVal ParamArray items As UploadFileItem()) As T
         Dim app As FAAppContext = RunningApp.Context
-        RunningApp.Post(Sub() app.ReallyUploadFiles({item}, mode))
+        RunningApp.Post(Sub() app.ReallyUploadFiles(items, mode))
         Return RunningApp.Dialog(Of T)()
     End Function
 
@@ -32,10 +32,10 @@ Public Class ShareTests
     End Sub
 
     <Fact>
-    Public Sub J16_CreateLinkOnly_UploadsAndGivesALinkThatAsksForTheGuestPassword()
+    Public Sub J16_CreateLinkOnly_UploadsAndGivesALinkToEachFileThatAsksForTheGuestPassword()
         FAGlobalStore.SettingsStore.AlwaysCopyFileShareLinkToClipboard = True
-        Dim item As UploadFileItem = LocalFile("linked bytes")
-        Dim share As ShareFilesDialog = Start(Of ShareFilesDialog)(item, TransferType.SendLink)
+        Dim item As UploadFileItem = LocalFile("linked bytes"), other As UploadFileItem = LocalFile("other bytes")
+        Dim share As ShareFilesDialog = Start(Of ShareFilesDialog)(TransferType.SendLink, item, other)
         SetValue(share, "txtGuestPasswd", "guest")
         Click(share, "btnCreateLinkOnly")
         Dim result As GetLinkResultDialog = RunningApp.Dialog(Of GetLinkResultDialog)()
@@ -45,7 +45,11 @@ Public Class ShareTests
         RunningApp.Answer(result)
         Assert.True(File.Exists(StubServer.Local("\alice\Uploads\" & Path.GetFileName(item.FileName))))
         Using web As New WebClient
-            Assert.Equal("linked bytes", web.DownloadString(url & "?pw=guest"))
+            ' The link of the share is a page that links each file.
+            Dim page As String = web.DownloadString(url & "?pw=guest")
+            Dim links As IEnumerable(Of String) = Text.RegularExpressions.Regex.Matches(page, "href=""([^""]+)""").Cast(Of Text.RegularExpressions.Match)().
+                Select(Function(m) New Uri(New Uri(url), WebUtility.HtmlDecode(m.Groups(1).Value)).ToString())
+            Assert.Equal({"linked bytes", "other bytes"}, links.Select(Function(l) web.DownloadString(l)).OrderBy(Function(t) t))
             Assert.Throws(Of WebException)(Function() web.DownloadString(url))
         End Using
     End Sub
@@ -54,7 +58,7 @@ Public Class ShareTests
     Public Sub J17_SendLink_ChecksTheAddresses_ThenMailsEachRecipient()
         Dim item As UploadFileItem = LocalFile("mailed bytes")
         Dim a As String = "a" & Guid.NewGuid().ToString("N") & "@example.com", b As String = "b" & Guid.NewGuid().ToString("N") & "@example.com"
-        Dim share As ShareFilesDialog = Start(Of ShareFilesDialog)(item, TransferType.SendLink)
+        Dim share As ShareFilesDialog = Start(Of ShareFilesDialog)(TransferType.SendLink, item)
         SetValue(share, "txtEmailAddress", a & ",bad-address")
         Click(share, "btnOK")
         Assert.Equal("""bad-address"" does not appear to be a valid email address!", RunningApp.MessageBoxText())
@@ -72,19 +76,31 @@ Public Class ShareTests
     End Sub
 
     <Fact>
-    Public Sub J18_Fax_UploadsThenFaxDialogSendsAndSavesTheRecipient()
+    Public Sub J18_Fax_UploadsThenFaxDialogSendsAndSavesTheRecipientAndCover()
         Dim item As UploadFileItem = LocalFile("faxed bytes")
         Dim number As String = "555" & Now.Ticks Mod 10000000
-        Dim fax As FaxDialog = Start(Of FaxDialog)(item, TransferType.SendFax)
+        Dim fax As FaxDialog = Start(Of FaxDialog)(TransferType.SendFax, item)
         Dim remote As String = Read(fax, "txtSelectFile", Function(c) c.Text)
         SetValue(fax, "txtFaxNumber", number)
         SetValue(fax, "btnSaveASDefaultRecipient", True)
+        SetValue(fax, "btnSaveAsDefaultCover", True)
+        ' On the cover tab the sensitivity is picked from the list, as a user picks it, then Send takes the focus.
+        Read(fax, "cmbCoverSensitivity", Function(c)
+                                              CType(c.Parent.Parent, TabControl).SelectedTab = CType(c.Parent, TabPage)
+                                              c.Focus()
+                                              CType(c, ComboBox).SelectedItem = "Urgent"
+                                              Return fax.Controls.Find("btnSendFax", True).Single().Focus()
+                                          End Function)
         Click(fax, "btnSendFax")
         Assert.True(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() fax.Visible)))
         Assert.Equal("\alice\Uploads\" & Path.GetFileName(item.FileName), remote)
         Dim job As String = Directory.GetDirectories(Path.Combine(StubServer.Store, "outbox", "fax")).Select(Function(d) File.ReadAllText(Path.Combine(d, "job.txt"))).
             Single(Function(t) t.Contains("Files: " & remote & vbLf))
         Assert.Contains("RecipientFaxNumbers: " & number, job)
-        Assert.Equal(number, New MelraTo.MELRATO().FaxGetDefaults(FAGlobalStore.VerifyCurrentToken()).RecipientFaxNumbers)
+        Assert.Contains("FaxSensitivityCode: Urgent" & vbLf, job)
+        ' The next fax starts from the stored recipient and cover.
+        Dim nextFax As FaxDialog = Start(Of FaxDialog)(TransferType.SendFax, LocalFile("next fax"))
+        Assert.Equal(number & " Urgent", Read(nextFax, "txtFaxNumber", Function(c) c.Text) & " " & Read(nextFax, "cmbCoverSensitivity", Function(c) c.Text))
+        Click(nextFax, "btnCancelFax")
     End Sub
 End Class

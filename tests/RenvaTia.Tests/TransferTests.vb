@@ -66,6 +66,23 @@ Public Class TransferTests
     End Function
 
     <Fact>
+    Public Sub J22_UploadSpeedShownIsTheFilesBytesOverItsTime()
+        Dim local As String = LocalDir(), remote As String = RemoteDir()
+        Write(Path.Combine(local, "big.bin"), 32768 * 60)
+        Dim speeds As New List(Of Double)
+        Dim reported As ProgressChangedEventHandler = Sub(s, e) If TypeOf e.UserState Is ProgressInfo Then speeds.Add(CType(e.UserState, ProgressInfo).CurrentSpeed)
+        AddHandler FAGlobalStore.ProgressReported, reported
+        Dim clock As Stopwatch = Stopwatch.StartNew()
+        Try
+            Assert.True(Upload(remote, Path.Combine(local, "big.bin")).IsTotalSuccess)
+        Finally
+            RemoveHandler FAGlobalStore.ProgressReported, reported
+        End Try
+        ' The last speed shown is close to the file's size over the time it took, not a multiple of it.
+        Assert.InRange(speeds.Last(Function(v) v > 0), 1, 3 * 32768 * 60 / clock.Elapsed.TotalSeconds)
+    End Sub
+
+    <Fact>
     Public Sub UploadPutsEachSizeAndTreeOnTheServerByteForByte()
         Dim local As String = LocalDir(), remote As String = RemoteDir()
         Dim sizes As New Dictionary(Of String, Byte()) From {
