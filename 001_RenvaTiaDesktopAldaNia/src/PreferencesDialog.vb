@@ -14,12 +14,10 @@ Public Class PreferencesDialog
     ''' <remarks></remarks>
     Public Shared Function GetStartupLinkPath() As String
         Dim applicationPath As String = Application.ExecutablePath
-        Dim array As String() = applicationPath.Split(New Char() {"\"c}, StringSplitOptions.RemoveEmptyEntries)
         Dim linkpath As String
-        Dim filename As String = array(array.Length - 1)
+        Dim filename As String = IO.Path.GetFileName(applicationPath)
 
-        ' With RemoveEmptyEntries, empty segments are dropped, so the last entry is the
-        ' executable's file name.
+        ' The executable's file name, whatever the platform's separator.
         If filename.Length < 1 Then
             Return String.Empty
         End If
@@ -28,7 +26,7 @@ Public Class PreferencesDialog
 
         ' The link is named after the executable file, e.g. "App.exe.lnk", and placed in the
         ' current user's Startup folder.
-        linkpath = shellObject.SpecialFolders("Startup") & "\" & filename & ".lnk"
+        linkpath = IO.Path.Combine(shellObject.SpecialFolders("Startup"), filename & ".lnk")
 
         Return linkpath
     End Function

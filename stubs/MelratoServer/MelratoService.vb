@@ -104,11 +104,12 @@ Public Class MelratoService
     End Function
 
     ''' <summary>
-    ''' Account flags; the 13th, "Y" for WebDAV, is off.
+    ''' Account flags; the 13th, "Y" for WebDAV, is on for a user marked "webdav" in users.txt.
     ''' </summary>
     Public Function GetUserParam(ByVal token As String) As UserParamResult
-        UserOf(token)
-        Return New UserParamResult With {.UserParam = New String("N"c, 13)}
+        Dim user As String = UserOf(token)
+        Dim fields As String() = IO.File.ReadAllLines(_usersFile).Select(Function(l) l.TrimEnd(ControlChars.Cr).Split(ControlChars.Tab)).First(Function(f) f(0) = user)
+        Return New UserParamResult With {.UserParam = New String("N"c, 12) & If(fields.Length > 2 AndAlso fields(2) = "webdav", "Y", "N")}
     End Function
 
     Public Function GetClientAppInfo(ByVal appName As String) As GetClientAppInfoResult

@@ -1,7 +1,8 @@
 ' Stand-in for the Windows Script Host object model (IWshRuntimeLibrary, the ProgIds
 ' "WScript.Network" and "WScript.Shell"). Network drives and shortcuts are Windows host
 ' features: this keeps what it is told (the mapped drives, the shortcut file) so the code runs
-' and its result can be seen.
+' and its result can be seen. Each drive mapped or removed is written, like the msiexec
+' stand-in's request, to stdout and to ~/WScript.Network.log.
 
 <ProgId("WScript.Network")>
 Public Class IWshNetwork_Class
@@ -13,6 +14,7 @@ Public Class IWshNetwork_Class
             _drives.Add(localName)
             _drives.Add(remoteName)
         End SyncLock
+        Say("MapNetworkDrive " & localName & " " & remoteName)
     End Sub
 
     Public Sub RemoveNetworkDrive(ByVal name As String, Optional ByVal force As Object = Nothing, Optional ByVal updateProfile As Object = Nothing)
@@ -21,6 +23,12 @@ Public Class IWshNetwork_Class
             If i < 0 OrElse i Mod 2 = 1 Then Throw New IOException("This network connection does not exist.")
             _drives.RemoveRange(i, 2)
         End SyncLock
+        Say("RemoveNetworkDrive " & name)
+    End Sub
+
+    Private Shared Sub Say(ByVal request As String)
+        Console.WriteLine("WScript.Network " & request)
+        File.AppendAllText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "WScript.Network.log"), request & Environment.NewLine)
     End Sub
 
     ''' <summary>Local names and remote names in pairs, as the host lists them.</summary>

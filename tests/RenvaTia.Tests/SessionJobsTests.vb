@@ -89,7 +89,7 @@ Public Class SessionJobsTests
         Dim unused As FAAppContext = RunningApp.Context
         Dim sessionBefore As String = FAGlobalStore.VerifyCurrentToken()
         RunningApp.Tray("Preferences...")
-        RunningApp.Answer(RunningApp.Dialog(Of PreferencesDialog)(), "chUseRemoteFolder", True, "txtRemoteFolder", "\alice\prefs\deep", "chkHasCheckboxes", True)
+        RunningApp.Answer(RunningApp.Dialog(Of PreferencesDialog)(), "chUseRemoteFolder", True, "txtRemoteFolder", "\alice\prefs\deep", "chkHasCheckboxes", True, "chLaunchAtStartup", True)
         Assert.Equal("The specified path doesn't exist. Would you like to create it?", RunningApp.MessageBoxText(DialogResult.Yes))
         Assert.True(RunningApp.WaitFor(Function() RunningApp.Send(Function() Application.OpenForms.OfType(Of PreferencesDialog)().Count() = 0)))
         Assert.True(Directory.Exists(StubServer.Local("\alice\prefs\deep")))
@@ -98,6 +98,12 @@ Public Class SessionJobsTests
         Assert.Equal(1, key.GetValue("Has CheckBoxes"))
         Assert.True(RunningApp.Send(Function() RunningApp.Context.FileBrowser.HasCheckBoxes))
         Assert.True(RunningApp.WaitFor(Function() Not String.IsNullOrEmpty(FAGlobalStore.gsToken) AndAlso FAGlobalStore.gsToken <> sessionBefore))
+        ' The start-up shortcut lies in the Startup folder itself, and goes when the box is unticked.
+        Dim link As String = Path.Combine(CreateObject("WScript.Shell").SpecialFolders("Startup"), Path.GetFileName(Application.ExecutablePath) & ".lnk")
+        Assert.True(File.Exists(link))
+        RunningApp.Tray("Preferences...")
+        RunningApp.Answer(RunningApp.Dialog(Of PreferencesDialog)(), "chLaunchAtStartup", False)
+        Assert.True(RunningApp.WaitFor(Function() Not File.Exists(link)))
     End Sub
 
     <Fact>
@@ -124,12 +130,25 @@ Public Class SessionJobsTests
         Assert.Equal(New Byte() {0, 210, 1, 64}, Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("DesktopUploader location"))
     End Sub
 
+    ''' <summary>Signs in from the tray's login form, as a user switches accounts.</summary>
+    Private Shared Sub SignIn(ByVal user As String, ByVal password As String)
+        RunningApp.Tray("Automatic Login...")
+        RunningApp.Answer(RunningApp.Dialog(Of LoginForm)(), "txtUserName", user, "txtPassword", password)
+        Assert.True(RunningApp.WaitFor(Function() RunningApp.Send(Function() RunningApp.Context.FileBrowser IsNot Nothing AndAlso RunningApp.Context.FileBrowser.Text.Contains(user))))
+    End Sub
+
     <Fact>
-    Public Sub J10_MapDrive_KeepsOneMappingOfTheAccount()
-        Dim unused As FAAppContext = RunningApp.Context
+    Public Sub J10_WebDavAccount_MapsItsDriveFromPreferences_Once()
+        SignIn("bob", "password2")
+        RunningApp.Tray("Preferences...")
+        RunningApp.Answer(RunningApp.Dialog(Of PreferencesDialog)(), "chUseRemoteFolder", False, "chkMapDrive", True)
+        Assert.True(RunningApp.WaitFor(Function() RunningApp.Send(Function() Application.OpenForms.OfType(Of PreferencesDialog)().Count() = 0)))
+        Dim mapped As String() = {"Z:", "https://webfolder.renvatia.com/bob"}
+        Assert.Equal(mapped, New IWshRuntimeLibrary.IWshNetwork_Class().EnumNetworkDrives())
         ' A second call finds the mapping and maps no other letter.
-        Assert.True(RunningApp.Send(Function() FAGlobalStore.MapFADrive() AndAlso FAGlobalStore.MapFADrive()))
-        Assert.Equal({"Z:", "https://webfolder.renvatia.com/alice"}, New IWshRuntimeLibrary.IWshNetwork_Class().EnumNetworkDrives())
+        Assert.True(RunningApp.Send(Function() FAGlobalStore.MapFADrive()))
+        Assert.Equal(mapped, New IWshRuntimeLibrary.IWshNetwork_Class().EnumNetworkDrives())
+        SignIn("alice", "secret")
     End Sub
 
     <Fact>
