@@ -672,6 +672,7 @@ Partial Public Class FAAppContext
                 Dim faxDialogResult As FaxDialog = New FaxDialog(fileSet)
 
                 Dim dialogResult2 As DialogResult = faxDialogResult.ShowDialog()
+                faxDialogResult.Dispose()
                 Exit Sub
 
             Case Else

@@ -18,7 +18,11 @@ Public Class OperationHandlerForm
             FAAppContext.CurrentContext.AppWillTerminate()
         End If
         PreferencesDialog.RegisterContextMenu(False)
-        Application.Exit()
+        ' A progress form cancels its closing (it only hides), which stops Application.Exit before
+        ' the message loop is told to end; ExitThread then closes the rest and ends the loop.
+        Dim exitArgs As New CancelEventArgs
+        Application.Exit(exitArgs)
+        If exitArgs.Cancel Then Application.ExitThread()
     End Sub
 
     ''' <summary>

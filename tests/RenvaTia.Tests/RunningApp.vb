@@ -15,6 +15,13 @@ Public NotInheritable Class RunningApp
         End Get
     End Property
 
+    ''' <summary>Whether the program's message loop still runs.</summary>
+    Public Shared ReadOnly Property Running As Boolean
+        Get
+            Return _thread IsNot Nothing AndAlso _thread.IsAlive
+        End Get
+    End Property
+
     Private Shared Sub Start()
         StubServer.Login()
         Registry.CurrentUser.CreateSubKey(FAAppContext.RegistryRootKey).SetValue("Has Run Setup Wizard", 1)

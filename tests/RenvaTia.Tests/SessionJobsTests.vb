@@ -2,14 +2,14 @@
 Public Class SessionJobsTests
     Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "renvatia-session-" & Guid.NewGuid().ToString("N"))
 
-    Private Shared Function LocalFile(ByVal name As String) As String
+    Friend Shared Function LocalFile(ByVal name As String) As String
         Directory.CreateDirectory(Folder)
         File.WriteAllText(Path.Combine(Folder, name), "content of " & name)
         Return Path.Combine(Folder, name)
     End Function
 
     ' Uploads from the tray, drops and command files go to the permanent folder, so no folder chooser opens.
-    Private Shared Sub UsePermanentFolder(ByVal remote As String)
+    Friend Shared Sub UsePermanentFolder(ByVal remote As String)
         Directory.CreateDirectory(StubServer.Local(remote))
         FAGlobalStore.SettingsStore.PermanentRemoteFolder = remote
         FAGlobalStore.SettingsStore.UsePermanentRemoteFolder = True
@@ -186,5 +186,20 @@ Public Class SessionJobsTests
         RunningApp.Tray("RenvaTia.com...")
         Assert.True(RunningApp.WaitFor(Function() File.Exists(opened)))
         Assert.Equal(New Resources.ResourceManager("RenvaTia.Desktop.AldaNia.FileBrowserResources", GetType(FAAppContext).Assembly).GetString("HomeWebsiteURL"), File.ReadAllText(opened).Trim())
+    End Sub
+End Class
+
+''' <summary>Exit from the tray (J7), in a process of its own since it ends the running program.</summary>
+Public Class ExitTests
+    <Fact>
+    Public Sub J7_TrayExit_AfterAnUpload_EndsTheProgram()
+        Dim app As FAAppContext = RunningApp.Context
+        SessionJobsTests.UsePermanentFolder("\alice\exit")
+        ' The upload leaves its progress form behind, and that form cancels its closing.
+        Dim item As New UploadFileItem(SessionJobsTests.LocalFile("beforeexit.txt"))
+        RunningApp.Post(Sub() app.ReallyUploadFiles({item}, TransferType.StandardUpload))
+        RunningApp.Dialog(Of ResultDialog)().DialogResult = DialogResult.OK
+        RunningApp.Tray("Exit RenvaTia Desktop")
+        Assert.True(RunningApp.WaitFor(Function() Not RunningApp.Running, 10))
     End Sub
 End Class
