@@ -199,6 +199,7 @@ Public Class ExitTests
         Dim item As New UploadFileItem(SessionJobsTests.LocalFile("beforeexit.txt"))
         RunningApp.Post(Sub() app.ReallyUploadFiles({item}, TransferType.StandardUpload))
         RunningApp.Dialog(Of ResultDialog)().DialogResult = DialogResult.OK
+        Assert.True(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() Application.OpenForms.OfType(Of ResultDialog)().Any(Function(f) f.Modal))))
         RunningApp.Tray("Exit RenvaTia Desktop")
         Assert.True(RunningApp.WaitFor(Function() Not RunningApp.Running, 10))
     End Sub
