@@ -29,11 +29,10 @@ Public Class MelratoService
     End Class
 
     ''' <summary>
-    ''' A download ticket or a share link: the file a GET on its id serves. A share link of
+    ''' A download ticket or a share link: the files a GET on its id serves. A share link of
     ''' several files serves a page that links each file.
     ''' </summary>
     Private Class Ticket
-        Public File As String
         Public Files As String()
         Public Expires As Date
         Public Password As String = ""
@@ -276,7 +275,7 @@ Public Class MelratoService
     ''' </summary>
     Public Function DownloadFile(ByVal token As String, ByVal path As String) As DownloadFileResult
         Dim local As String = ExistingFile(UserOf(token), path)
-        Return New DownloadFileResult With {.URL = _baseUrl & "/download/" & NewTicket(_downloads, New Ticket With {.File = local, .Expires = Now.AddMinutes(30)})}
+        Return New DownloadFileResult With {.URL = _baseUrl & "/download/" & NewTicket(_downloads, New Ticket With {.Files = {local}, .Expires = Now.AddMinutes(30)})}
     End Function
 
     ''' <summary>
@@ -300,17 +299,15 @@ Public Class MelratoService
             If parts(0) = "download" Then _downloads.TryGetValue(id, ticket)
             If parts(0) = "elink" Then _links.TryGetValue(id, ticket)
             If ticket Is Nothing Then Return Nothing
-            Dim file As String = ticket.File, index As Integer
-            If parts.Length = 3 Then
-                If Not Integer.TryParse(parts(2), index) OrElse index < 0 OrElse index >= ticket.Files.Length Then Return Nothing
-                file = ticket.Files(index)
-            End If
+            Dim index As Integer
+            If parts.Length = 3 AndAlso Not (Integer.TryParse(parts(2), index) AndAlso index >= 0 AndAlso index < ticket.Files.Length) Then Return Nothing
+            Dim file As String = ticket.Files(index)
             If Not IO.File.Exists(file) Then Return Nothing
             If ticket.Expires < Now OrElse ticket.DownloadsLeft = 0 Then
                 status = 410
             ElseIf ticket.Password <> "" AndAlso QueryValue(url, "pw") <> ticket.Password Then
                 status = 401
-            ElseIf parts.Length = 2 AndAlso ticket.Files IsNot Nothing AndAlso ticket.Files.Length > 1 Then
+            ElseIf parts.Length = 2 AndAlso ticket.Files.Length > 1 Then
                 status = 200
                 page = "<html><body><ul>" & String.Concat(ticket.Files.Select(Function(f, i) "<li><a href=""/elink/" & id & "/" & i & url.Query & """>" &
                     WebUtility.HtmlEncode(IO.Path.GetFileName(f)) & "</a></li>")) & "</ul></body></html>"
@@ -343,7 +340,7 @@ Public Class MelratoService
         Dim user As String = UserOf(token)
         If items Is Nothing OrElse items.Length = 0 Then Throw New ServiceError("10007", "No items to share")
         Dim files As List(Of String) = items.Select(Function(i) ExistingFile(user, i.Path)).ToList()
-        Dim link As New Ticket With {.File = files(0), .Files = files.ToArray(), .Password = If(password, ""), .Expires = If(shareDays > 0, Now.AddDays(shareDays), Date.MaxValue),
+        Dim link As New Ticket With {.Files = files.ToArray(), .Password = If(password, ""), .Expires = If(shareDays > 0, Now.AddDays(shareDays), Date.MaxValue),
                                      .DownloadsLeft = If(downloadLimit > 0, downloadLimit, -1)}
         Dim urls As New List(Of ElinkURL) From {New ElinkURL With {.URL = _baseUrl & "/elink/" & NewTicket(_links, link)}}
         If Not String.IsNullOrEmpty(emailAddresses) AndAlso emailAddresses <> "GENERALLINK" Then
