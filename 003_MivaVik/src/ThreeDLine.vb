@@ -75,10 +75,12 @@ Friend Class ThreeDLine
             ' Only the top edge is drawn, so the height of 5 gives no visible box.
             ControlPaint.DrawBorder3D(graphicsObj, drawPoint.X, drawPoint.Y, Width - drawPoint.X, 5, m_borderStyle, Border3DSide.Top)
         End If
+        brushObj.Dispose()
     End Sub
 
     Sub New()
         MyBase.New()
+        InitializeComponent()
 
         SetStyle(ControlStyles.DoubleBuffer, True)
         SetStyle(ControlStyles.SupportsTransparentBackColor, True)

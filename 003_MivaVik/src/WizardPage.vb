@@ -124,10 +124,11 @@ Public Class WizardTemplateDesigner
     End Sub
 
     Friend Sub OnChangePageType(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim t As DesignerTransaction = Nothing
         Try
             Dim host As IDesignerHost = CType(GetService(GetType(IDesignerHost)), IDesignerHost)
             Dim changeService As IComponentChangeService = CType(GetService(GetType(IComponentChangeService)), IComponentChangeService)
-            Dim t As DesignerTransaction = host.CreateTransaction("Add Item")
+            t = host.CreateTransaction("Add Item")
 
             Dim wpPage As WizardPage = m_WizardControl.CurrentPage
 
@@ -157,6 +158,9 @@ Public Class WizardTemplateDesigner
             Else
                 MsgBox("There are no Pages to change!", MsgBoxStyle.Information, System.Windows.Forms.Application.ProductName)
             End If
+        Finally
+            ' With no current page, or after a failed step, the transaction is still open: cancel it.
+            If t IsNot Nothing Then t.Cancel()
         End Try
     End Sub
 

@@ -34,7 +34,6 @@ Public Class WizardPageCollection
             AddHandler value.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
             AddHandler value.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
             OnChanged(Me, New System.EventArgs)
-            OnAdded(value)
         Catch ex As Exception
         End Try
         Return nStore

@@ -4,6 +4,8 @@ Public Class WizardTemplateTests
         Using frm As New Form
             Dim wiz As New WizardTemplate
             Dim pages() As WizardPage = {New WizardPage, New WizardPage, New WizardPage}
+            Dim added As Integer
+            AddHandler wiz.Pages.Added, Sub(page) added += 1
             For Each page As WizardPage In pages
                 page.HasPreviousButton = True : page.HasNextButton = True : page.HasFinishButton = True
                 wiz.Controls.Add(page)
@@ -16,6 +18,7 @@ Public Class WizardTemplateTests
             AddHandler wiz.CancelClick, Sub() cancelled += 1
             Dim btnNext As Button = CType(wiz.ButtonPanel.Controls("btnNext"), Button)
             Dim click = Sub(name As String) CType(wiz.ButtonPanel.Controls(name), Button).PerformClick()
+            Assert.Equal(3, added)
             frm.Show()
 
             Assert.Same(pages(0), wiz.CurrentPage)
@@ -31,5 +34,13 @@ Public Class WizardTemplateTests
             Assert.Equal(1, finished)
             Assert.Equal(1, cancelled)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Designer_ChangePageTypeWithNoPage_ClosesItsTransaction()
+        Dim host As Design.IDesignerHost = CType(New Design.DesignSurface(GetType(Form)).GetService(GetType(Design.IDesignerHost)), Design.IDesignerHost)
+        Dim wiz As WizardTemplate = CType(host.CreateComponent(GetType(WizardTemplate)), WizardTemplate)
+        CType(host.GetDesigner(wiz), Design.ComponentDesigner).Verbs.Cast(Of Design.DesignerVerb)().Single(Function(v) v.Text = "&Change Selected Page Type").Invoke()
+        Assert.False(host.InTransaction)
     End Sub
 End Class
