@@ -43,15 +43,14 @@ namespace Infralution.RichText {
         /// <summary>
 		/// RichTextRenderer constructor for use with visual studio designer
 		/// </summary>
-		public RichTextRenderer(IContainer container) 
+		public RichTextRenderer(IContainer container) : this()
 		{
 			///
 			/// Required for Windows.Forms Class Composition Designer support
 			///
 			container.Add(this);
 			// Registering with the container lets the designer dispose this component together
-			// with its form.
-			InitializeComponent();
+			// with its form. The standard constructor has set the defaults and created the text host.
 		}
 
 		/// <summary>
@@ -283,7 +282,7 @@ namespace Infralution.RichText {
             // path. base.Dispose runs in the finally block so component cleanup still happens if
             // the delete throws.
             if (disposing) {
-                try { CTextHost.Delete(textHost); }
+                try { CTextHost.Delete(textHost); textHost = null; }
                 finally { base.Dispose( true ); }
             }
             else {

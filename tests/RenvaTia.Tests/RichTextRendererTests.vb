@@ -12,4 +12,15 @@ Public Class RichTextRendererTests
             Assert.True(renderer.GetNaturalHeight(g, narrowWidth) > oneLineHeight)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub DesignerConstructedRenderer_Measures_AndTakesASecondDispose()
+        Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp), components As New Container()
+            Dim renderer As New RichTextRenderer(components)
+            renderer.Text = "{\rtf1 Hello\par}"
+            Assert.True(renderer.GetNaturalWidth(g) > 0)
+            renderer.Dispose()
+            renderer.Dispose()
+        End Using
+    End Sub
 End Class
