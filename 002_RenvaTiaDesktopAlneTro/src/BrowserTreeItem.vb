@@ -449,8 +449,8 @@ Public MustInherit Class BrowserTreeItem
                 Case Else
                     Continue For
             End Select
-            ' The match is case-sensitive under the current culture.
-            If name.Equals(child.Name, StringComparison.CurrentCulture) Then
+            ' The match ignores case under the current culture.
+            If name.Equals(child.Name, StringComparison.CurrentCultureIgnoreCase) Then
                 'since items should have case insensitive unique names, this is sufficient
                 rv = child
                 Exit For
@@ -477,7 +477,7 @@ Public MustInherit Class BrowserTreeItem
                 Case Else
                     Continue For
             End Select
-            If name.Equals(child.Name, StringComparison.CurrentCulture) Then
+            If name.Equals(child.Name, StringComparison.CurrentCultureIgnoreCase) Then
 
                 Return child
             End If

@@ -91,9 +91,9 @@ Public Class FileTreeItem
 
             'Rename the file
             Dim output = System.IO.Path.Combine(Me._fileInfo.DirectoryName, value)
-            ' File.Move throws if the target name already exists. MyBase.Name is then left
-            ' unchanged.
-            File.Move(Me._fileInfo.FullName, output)
+            ' MoveTo throws if the target name already exists. MyBase.Name is then left
+            ' unchanged. Otherwise the cached FileInfo follows the file to its new path.
+            Me._fileInfo.MoveTo(output)
             MyBase.Name = value
 
 
