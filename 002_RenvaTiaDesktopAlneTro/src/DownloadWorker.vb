@@ -61,6 +61,7 @@ Public Class DownloadWorker
 
         Dim isStillOK As Boolean = True
         Dim destPath As String = Nothing
+        Dim fs As System.IO.FileStream = Nothing
 
         Try
             Try
@@ -101,7 +102,7 @@ Public Class DownloadWorker
             End If
             ' FileMode.Create overwrites any local file of the same name, and every download
             ' starts from byte 0.
-            Dim fs As New System.IO.FileStream(destPath, System.IO.FileMode.Create)
+            fs = New System.IO.FileStream(destPath, System.IO.FileMode.Create)
 
             If fs Is Nothing Then
                 _errorBuffer.AppendFormat("Could not create {0}, download failed!{1}", destPath, Environment.NewLine)
@@ -121,7 +122,7 @@ Public Class DownloadWorker
 
             Dim bytesRead As Integer = stream.Read(b, 0, ChunkSize)
             ' Cancellation is checked once per chunk, so it takes effect after the chunk in
-            ' progress is written.
+            ' progress is written. The loop then ends with bytes still unread.
             While bytesRead <> 0 And Not sender.CancellationPending
                 fs.Write(b, 0, bytesRead)
                 byteSize += bytesRead
@@ -159,6 +160,12 @@ Public Class DownloadWorker
             wReq = Nothing
             wResp = Nothing
 
+            ' A file cut short by a cancel is removed and not counted as downloaded.
+            If bytesRead <> 0 Then
+                File.Delete(destPath)
+                Return False
+            End If
+
             If Not File.Exists(destPath) Then
                 _errorBuffer.AppendFormat("Could not create {0}, download failed!{1}", destPath, Environment.NewLine)
                 isStillOK = False
@@ -166,6 +173,11 @@ Public Class DownloadWorker
         Catch ex As Exception
             isStillOK = False
             _errorBuffer.AppendFormat("Could not download {0}:{1}{2}", destPath, ex.Message, Environment.NewLine)
+            ' A local file opened here is closed, and its partial content removed.
+            If fs IsNot Nothing Then
+                fs.Close()
+                File.Delete(destPath)
+            End If
         End Try
 
         Return isStillOK

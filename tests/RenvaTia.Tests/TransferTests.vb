@@ -118,22 +118,37 @@ Public Class TransferTests
         Assert.Equal(deep, IO.File.ReadAllBytes(Path.Combine(target, "tree", "sub", "deep.txt")))
     End Sub
 
+    ''' <summary>Shows the progress window and gives the handler that clicks its Cancel Transfer button once the first chunk is through.</summary>
+    Private Shared Function CancelAfterFirstChunk() As Action(Of ProgressForm)
+        FAGlobalStore.SettingsStore.DisplayProgressDialog = True
+        FAGlobalStore.CurrentWorker = Nothing
+        Dim clicked As Boolean = False
+        Return Sub(form)
+                   If clicked OrElse FAGlobalStore.CurrentWorker.TotalTransferredBytes = 0 Then Return
+                   clicked = True
+                   DirectCast(form.Controls.Find("btnCancelUpload", True).Single(), Button).PerformClick()
+               End Sub
+    End Function
+
     <Fact>
     Public Sub CancelStopsAnUploadInTheMiddle()
         Dim local As String = LocalDir(), remote As String = RemoteDir()
         Write(Path.Combine(local, "big.bin"), 32768 * 300)
-        ' The preference shows the window, whose Cancel Transfer button is clicked after the first chunk.
-        FAGlobalStore.SettingsStore.DisplayProgressDialog = True
-        FAGlobalStore.CurrentWorker = Nothing
-        Dim clicked As Boolean = False
-        Dim e As RunWorkerCompletedEventArgs = Run(Sub() FAGlobalStore.UploadFiles({New UploadFileItem(Path.Combine(local, "big.bin"))}, remote, New UploadProgressForm(), Nothing, False, Nothing),
-            onProgress:=Sub(form)
-                            If clicked OrElse FAGlobalStore.CurrentWorker.TotalTransferredBytes = 0 Then Return
-                            clicked = True
-                            DirectCast(form.Controls.Find("btnCancelUpload", True).Single(), Button).PerformClick()
-                        End Sub)
+        Dim e As RunWorkerCompletedEventArgs = Run(Sub() FAGlobalStore.UploadFiles({New UploadFileItem(Path.Combine(local, "big.bin"))}, remote, New UploadProgressForm(), Nothing, False, Nothing), onProgress:=CancelAfterFirstChunk())
         Assert.True(e.Cancelled)
         Assert.False(IO.File.Exists(Path.Combine(StubServer.Local(remote), "big.bin")))
+    End Sub
+
+    <Fact>
+    Public Sub CancelStopsADownloadInTheMiddleAndKeepsNoPartOfTheFile()
+        Dim remote As String = RemoteDir(), target As String = LocalDir()
+        Using big As New FileStream(Path.Combine(StubServer.Local(remote), "big.bin"), FileMode.Create)
+            big.SetLength(256L * 1024 * 1024)
+        End Using
+        Dim items As DownloadFileItem() = FAGlobalStore.GetItems(remote).Select(Function(i) New DownloadFileItem(i)).ToArray()
+        Dim e As RunWorkerCompletedEventArgs = Run(Sub() FAGlobalStore.DownloadFiles(items, New DirectoryInfo(target), New DownloadProgressForm(), Nothing, False, False, Nothing), onProgress:=CancelAfterFirstChunk())
+        Assert.True(e.Cancelled)
+        Assert.False(IO.File.Exists(Path.Combine(target, "big.bin")))
     End Sub
 
     <Fact>
