@@ -314,10 +314,11 @@ Public Class UploadWorker : Inherits TransferWorker
         End Try
 
 
-        ' dirInfo is Nothing only when the DirectoryInfo constructor threw. This folder then
-        ' counts as failed.
-        If dirInfo Is Nothing Then
-            _errorBuffer.AppendFormat("Could not open folder {0}\n", folderPath)
+        ' dirs is Nothing when the folder could not be opened or listed, e.g. access denied.
+        ' This folder then counts as failed.
+        If dirs Is Nothing Then
+            _errorBuffer.AppendFormat("Could not open folder {0}" & vbCrLf, folderPath)
+            _errorCount += 1
             Return False
         End If
 
@@ -401,6 +402,7 @@ Public Class UploadWorker : Inherits TransferWorker
         Dim result As Boolean = Nothing
         Dim salvageNeeded As Boolean = Nothing
         Dim success As Boolean
+        Dim fileStream As FileStream = Nothing
 
         If e.Cancel Then Return True
         If sender.CancellationPending Then Return True
@@ -459,7 +461,7 @@ Public Class UploadWorker : Inherits TransferWorker
                 Dim fileNameByte(0 To ChunkSize - 1) As Byte
                 Dim faQuickCommand As New RenvaTia.Desktop.AlneTro.MelraTo.MELRATO
 
-                Dim fileStream As FileStream = fileInfo.OpenRead()
+                fileStream = fileInfo.OpenRead()
 
                 '-- these two variables need to be initialized here so they
                 '-- reach below the if-else statements.
@@ -687,6 +689,9 @@ Public Class UploadWorker : Inherits TransferWorker
             ' message is appended to the error buffer.
             _errorBuffer.Append(ex.Message)
             result = False
+        Finally
+            ' Closes the file on every path, a cancel's early return and an exception included.
+            If fileStream IsNot Nothing Then fileStream.Close()
         End Try
 
         If result Then
