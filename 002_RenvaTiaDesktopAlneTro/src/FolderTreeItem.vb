@@ -43,6 +43,8 @@ Partial Public Class FolderTreeItem
             Dim uFlags As UInt32 = SHGFI_ICON Or SHGFI_SMALLICON Or SHGFI_USEFILEATTRIBUTES Or SHGFI_TYPENAME Or SHGFI_DISPLAYNAME
             Dim fi As New SHFILEINFO
             SHGetFileInfo(drivename, FILE_ATTRIBUTE_DIRECTORY, fi, CType(Marshal.SizeOf(fi), UInt32), uFlags)
+            ' The shell's icon is not used here, so its handle is freed at once.
+            If Not fi.hIcon = IntPtr.Zero Then DestroyIcon(fi.hIcon)
             If InStr(fi.szDisplayName, "webfolder.renvatia.com") > 0 Then
                 isweb = True
             End If
@@ -104,8 +106,10 @@ Partial Public Class FolderTreeItem
         End Try
 
         Try
-            ' Reassigning the WithEvents field moves the Handles bindings to the new watcher. If
-            ' the watcher cannot be created, the node still loads but gets no live updates.
+            ' Reassigning the WithEvents field moves the Handles bindings to the new watcher; the
+            ' old one is disposed first. If the watcher cannot be created, the node still loads
+            ' but gets no live updates.
+            If _fileSystemWatcher IsNot Nothing Then _fileSystemWatcher.Dispose()
             _fileSystemWatcher = New FileSystemWatcher(Path)
             ' By default the watcher reports only direct children, which is why every handler
             ' below searches only _children.
@@ -270,7 +274,7 @@ Partial Public Class FolderTreeItem
             Dim files As FileInfo() = Nothing
 
             ' Both lists are read in one Try, so a failure in GetDirectories leaves both as
-            ' Nothing.
+            ' Nothing, and one in GetFiles leaves files as Nothing.
             Try
                 dirs = _dirInfo.GetDirectories()
                 files = _dirInfo.GetFiles()
@@ -285,9 +289,9 @@ Partial Public Class FolderTreeItem
             ' Fix: Consolidated the code to respond to both the folder and file match conditions
             ' in a single loop for minimal aggregate iterations
             '****************************************************************************************
-            If dirs Is Nothing AndAlso files Is Nothing Then Exit Sub
+            If dirs Is Nothing OrElse files Is Nothing Then Exit Sub
             ' newDirs collects every item to add, both folders and files. newFiles collects
-            ' existing children to remove. If both disk reads failed, the method has already
+            ' existing children to remove. If either disk read failed, the method has already
             ' returned without raising either change notification.
             Dim newDirs As List(Of IBrowserTreeItem) = New List(Of IBrowserTreeItem)
             Dim newFiles As List(Of IBrowserTreeItem) = New List(Of IBrowserTreeItem)
@@ -599,6 +603,14 @@ Partial Public Class FolderTreeItem
             Me.Refresh(True)
         Catch ex As Exception
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A node removed by a refresh is disposed; its watcher stops with it.
+    ''' </summary>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso _fileSystemWatcher IsNot Nothing Then _fileSystemWatcher.Dispose()
+        MyBase.Dispose(disposing)
     End Sub
 
     Public ReadOnly Property Item() As Desktop.AlneTro.MelraTo.Item

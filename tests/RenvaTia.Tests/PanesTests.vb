@@ -148,6 +148,23 @@ Public Class PanesTests
     End Sub
 
     <Fact>
+    Public Sub J31_RefreshOfTheLocalPaneHoldsNoMoreHandles()
+        Dim d As String = LocalDir("j31")
+        Directory.CreateDirectory(Path.Combine(d, "sub"))
+        Using p As New Panes()
+            Panes.RowOf(p.Local, Path.Combine(d, "sub"))
+            p.Form.SetActiveBrowserControl(p.Local)
+            p.Click("mnuTools_Refresh")
+            Dim open As Integer = Directory.GetFiles("/proc/self/fd").Length
+            For i As Integer = 1 To 10
+                p.Click("mnuTools_Refresh")
+            Next
+            ' Each refreshed folder gives back its old watcher's handle.
+            Assert.InRange(Directory.GetFiles("/proc/self/fd").Length, 0, open + 5)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J32_TickedItemsAreWhatTheOperationsActOn()
         Dim d As String = LocalDir("j32")
         For Each n As String In {"t1.txt", "t2.txt", "keep.txt"}
