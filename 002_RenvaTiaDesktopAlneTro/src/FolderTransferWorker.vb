@@ -237,6 +237,7 @@ Public Class SendLinkWorker
 
         If String.IsNullOrEmpty(CurrentToken) Then
             _errorMessage = "Login Error"
+            Return True
         End If
 
         Dim myresult As Boolean = False

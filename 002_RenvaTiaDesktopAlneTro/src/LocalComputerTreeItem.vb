@@ -327,7 +327,11 @@ Public Class LocalComputerTreeItem
           If item IsNot Nothing Then
             ' do nothing
           Else
-            newList.Add(New DriveTreeItem(drive, Me, _controlObject))
+            ' Like the drives loaded first, a new drive is protected and takes the root's state.
+            item = New DriveTreeItem(drive, Me, _controlObject)
+            If Me.CheckState <> CheckState.Indeterminate Then item.CheckState = Me.CheckState
+            item.IsProtectedItem = True
+            newList.Add(item)
           End If
         End If
       Next

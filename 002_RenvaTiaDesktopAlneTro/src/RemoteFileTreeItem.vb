@@ -57,6 +57,8 @@ Public Class RemoteFileTreeItem
     _loadingPolicy = Nothing
     _melratoItem = fileItem
     If _name Is Nothing Then
+      ' An empty, non-null name asks AttributesForPath to fill it from the shell.
+      _name = String.Empty
       AttributesForPath(Me.Path, _icon, _itemType, _name)
     Else
       AttributesForPath(Me.Path, _icon, _itemType, Nothing)
