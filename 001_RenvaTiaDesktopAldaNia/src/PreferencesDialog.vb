@@ -241,6 +241,7 @@ Public Class PreferencesDialog
 
                     If Not isFound Then
                         MessageBox.Show("The specified path not exists.")
+                        result = False
                         Exit For
                     End If
                 Else
@@ -260,7 +261,7 @@ Public Class PreferencesDialog
                         Dim isFound As Boolean = False
 
                         If items Is Nothing Then
-                            Return True
+                            Return False
                         End If
 
                         For Each item As MelraTo.Item In items
@@ -278,7 +279,7 @@ Public Class PreferencesDialog
                         Next
 
                         ' The user is asked to create the folder only when no item matched and no
-                        ' earlier step failed. Answering No leaves result unchanged.
+                        ' earlier step failed. Answering No fails validation.
                         If Not isFound And result Then
                             Dim dlgResult As DialogResult = MessageBox.Show("The specified path doesn't exist. Would you like to create it?",
                                 "Question", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -286,6 +287,8 @@ Public Class PreferencesDialog
                             If dlgResult = Windows.Forms.DialogResult.Yes Then
                                 forceCreateFolder = True
                                 result = AlneTro.FAGlobalStore.CreateNewFolder(folder, path(i))
+                            Else
+                                result = False
                             End If
                         End If
                     End If

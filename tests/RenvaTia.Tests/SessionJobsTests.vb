@@ -107,6 +107,22 @@ Public Class SessionJobsTests
     End Sub
 
     <Fact>
+    Public Sub J9_Preferences_KeepAnUnknownAccountOrADeclinedFolderOpen_AndStoreNeither()
+        Dim unused As FAAppContext = RunningApp.Context
+        RunningApp.Tray("Preferences...")
+        Dim prefs As PreferencesDialog = RunningApp.Dialog(Of PreferencesDialog)()
+        RunningApp.Answer(prefs, "chUseRemoteFolder", True, "txtRemoteFolder", "\nobody\x")
+        Assert.Equal("The specified path not exists.", RunningApp.MessageBoxText())
+        Assert.False(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() prefs.Visible), 2))
+        RunningApp.Answer(prefs, "txtRemoteFolder", "\alice\declined")
+        Assert.Equal("The specified path doesn't exist. Would you like to create it?", RunningApp.MessageBoxText(DialogResult.No))
+        Assert.False(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() prefs.Visible), 2))
+        Assert.DoesNotContain(CStr(Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("Permanent remote folder")), {"\nobody\x", "\alice\declined"})
+        RunningApp.Post(Sub() CType(prefs.Controls.Find("btnCancel", True).Single(), Button).PerformClick())
+        Assert.True(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() prefs.Visible)))
+    End Sub
+
+    <Fact>
     Public Sub J20_TrayToggle_HidesAndShowsTheUploader_AndADragPlacesIt()
         Dim menu As ContextMenuStrip = RunningApp.Context.operationHandlerForm.NotifyContextMenu
         Dim uploader As DropTargetForm = RunningApp.Send(Function() Application.OpenForms.OfType(Of DropTargetForm)().Single())
