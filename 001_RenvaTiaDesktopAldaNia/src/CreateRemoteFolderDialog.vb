@@ -2,14 +2,14 @@ Public Class CreateRemoteFolderDialog
 
     ''' <summary>
     ''' Matches any backslash, plus, dollar, question mark, asterisk or slash; a single hit anywhere
-    ''' in the name disables OK.
+    ''' in the name disables OK, as does an empty or blank name.
     ''' </summary>
     Private validateRegex As New System.Text.RegularExpressions.Regex("[\\+$?*/]+", System.Text.RegularExpressions.RegexOptions.IgnoreCase Or _
                                                                         System.Text.RegularExpressions.RegexOptions.Multiline)
 
     Private Sub txtNewFolderName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNewFolderName.TextChanged
         Dim matchFound As System.Text.RegularExpressions.Match = validateRegex.Match(txtNewFolderName.Text)
-        btnOk.Enabled = Not (matchFound.Success)
+        btnOk.Enabled = Not (matchFound.Success) AndAlso txtNewFolderName.Text.Trim().Length > 0
         ' Enter confirms the dialog only while OK is enabled.
         If btnOk.Enabled Then
             Me.AcceptButton = btnOk

@@ -70,6 +70,20 @@ Public Class PanesTests
         End Using
     End Sub
     <Fact>
+    Public Sub J25_ABlankFolderNameCannotBeConfirmed()
+        Using dialog As New CreateRemoteFolderDialog()
+            dialog.Show()
+            Dim ok As Button = DirectCast(dialog.Controls.Find("btnOk", True).Single(), Button)
+            For Each name As String In {"   ", ""}
+                dialog.NewFolderName = "made"
+                dialog.NewFolderName = name
+                Assert.False(ok.Enabled)
+                Assert.Null(dialog.AcceptButton)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J26_RenameInBothPanesButNotTheVolume()
         Dim d As String = LocalDir("j26")
         File.WriteAllText(Path.Combine(d, "old.txt"), "x")
