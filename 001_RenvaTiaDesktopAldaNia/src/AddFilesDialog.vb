@@ -165,15 +165,15 @@ Public Class AddFilesDialog
     Private Function FileNameCanBeAdded(ByVal item As UploadFileItem) As Boolean
         FileNameCanBeAdded = True
 
-        ' Rejects empty names and paths that are not existing files. The duplicate check
-        ' compares item references, not file names.
+        ' Rejects empty names and paths that are not existing files, and files already listed
+        ' (compared by full name, ignoring case).
         If (String.IsNullOrEmpty(item.FileName)) OrElse Not IO.File.Exists(item.FileName) Then
             FileNameCanBeAdded = False
         Else
             Dim idx As Integer = 0
             While idx < lstSelectedFiles.Items.Count And FileNameCanBeAdded
                 Dim existingItem As UploadFileItem = CType(lstSelectedFiles.Items(idx), UploadFileItem)
-                FileNameCanBeAdded = (existingItem IsNot item)
+                FileNameCanBeAdded = (existingItem <> item)
                 idx += 1
             End While
         End If
@@ -268,11 +268,12 @@ Public Class AddFilesDialog
             Dim droppedFiles As System.Array = CType(e.Data.GetData(DataFormats.FileDrop), System.Array)
             Select Case UploadMode
                 ' Any folder in the drop ends the handling with a message. Files added before
-                ' it stay in the list.
+                ' it stay in the list and are counted.
                 Case TransferType.SendLinkOnly, TransferType.CreateLinkOnly
                     For Each element As String In droppedFiles
                         If Directory.Exists(element) Then
                             MessageBox.Show("Create/Send Web Link cannot operate on folders. Please try again and select files only!")
+                            UpdateFileInfoControls()
                             Return
                         Else
                             AddFileOrDirectory(element)
@@ -310,15 +311,20 @@ Public Class AddFilesDialog
             End If
         ElseIf TypeOf item Is DirectoryInfo Then
             Dim dirInfo As DirectoryInfo = CType(item, DirectoryInfo)
-            Dim files() As FileInfo = dirInfo.GetFiles
-            Dim dirs() As DirectoryInfo = dirInfo.GetDirectories
-            For Each f As FileInfo In files
-                AddFileOrDirectory(f)
-            Next
+            ' A folder that cannot be read is left out with a message; the rest is still added.
+            Try
+                Dim files() As FileInfo = dirInfo.GetFiles
+                Dim dirs() As DirectoryInfo = dirInfo.GetDirectories
+                For Each f As FileInfo In files
+                    AddFileOrDirectory(f)
+                Next
 
-            For Each d As DirectoryInfo In dirs
-                AddFileOrDirectory(d)
-            Next
+                For Each d As DirectoryInfo In dirs
+                    AddFileOrDirectory(d)
+                Next
+            Catch ex As UnauthorizedAccessException
+                MessageBox.Show(ex.Message)
+            End Try
         ElseIf TypeOf item Is FileInfo Then
             Dim fileInfo As FileInfo = CType(item, FileInfo)
             Dim itm As New UploadFileItem(fileInfo)

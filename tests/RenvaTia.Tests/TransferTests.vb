@@ -202,6 +202,21 @@ Public Class TransferTests
         End Using
     End Sub
     <Fact>
+    Public Sub AddFilesDialogListsAFileDroppedTwiceOnce()
+        Dim file As String = Path.Combine(LocalDir(), "twice.txt")
+        Write(file, 10)
+        Using dialog As New AddFilesDialog(TransferType.CreateLinkOnly)
+            dialog.Show()
+            Dim list As Control = dialog.Controls.Find("lstSelectedFiles", True).Single()
+            For i As Integer = 1 To 2
+                GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {file}), 0, 0, 0, DragDropEffects.All, DragDropEffects.Copy)})
+            Next
+            Assert.Single(dialog.SelectedFiles)
+            Assert.True(Panes.WaitFor(Function() dialog.Controls.Find("txtTotalSize", True).Single().Text = "10 B"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DownloadDialogAddsAFolderRecursivelyForTheDownload()
         Dim local As String = LocalDir(), remote As String = RemoteDir()
         Dim deep As Byte() = Write(Path.Combine(local, "tree", "sub", "deep.bin"), 40000)
