@@ -420,7 +420,7 @@ Public Class LocalFileBrowserControl
             Return True
         End If
         copiedRemoteSouces = DirectCast(Me.ParentForm, FileBrowserForm).CopiedRemoteSelection
-        If copiedRemoteSouces Is Nothing Or copiedRemoteSouces.Length < 1 Then
+        If copiedRemoteSouces Is Nothing OrElse copiedRemoteSouces.Length < 1 Then
             Return False
         End If
 
@@ -452,6 +452,7 @@ Public Class LocalFileBrowserControl
         DirectCast(Me.ParentForm, FileBrowserForm).ClearCopySelections()
         DirectCast(Me.ParentForm, FileBrowserForm).remoteFileBrowserControl.ClearSelections(False, Nothing)
         DirectCast(Me.ParentForm, FileBrowserForm).UpdateToolbar()
+        Return True
     End Function
     ''' <summary>
     ''' Copies srcFiles into targetDir on disk; with isCopy False it is a move. It returns without
