@@ -122,7 +122,7 @@ Public Class RemoteFileBrowserControl
 
             messageString = FAGlobalStore.RenameItem(item.Path, item.MelratoItem.Type, newName)
         Catch ex As Exception
-
+            messageString = ex.Message
         Finally
             Me.Cursor = Cursors.Default
         End Try
