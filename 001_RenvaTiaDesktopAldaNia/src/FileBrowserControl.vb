@@ -513,10 +513,15 @@ Public Class FileBrowserControl
 
     Private Sub filesTreeControl_SetCellValue(ByVal sender As Object, ByVal e As Infralution.Controls.VirtualTree.SetCellValueEventArgs) Handles filesTreeControl.SetCellValue
 
-        ' NewValue is cast to CheckState, so this assumes the edited cell is the check column. The
-        ' children are updated afterwards so their rows are fetched again.
+        ' The check column hands a CheckState. The name edit opened after a new folder is created
+        ' hands the typed name, which renames the item. The children are updated afterwards so
+        ' their rows are fetched again.
         Dim treeItem As IBrowserTreeItem = CType(e.Row.Item, IBrowserTreeItem)
-        treeItem.CheckState = CType(e.NewValue, CheckState)
+        If e.Column Is nameColumn Then
+            If String.Compare(CStr(e.NewValue), treeItem.Name, True) <> 0 AndAlso RenameItem(treeItem, CStr(e.NewValue)) Then treeItem.ParentItem.Refresh(True)
+        Else
+            treeItem.CheckState = CType(e.NewValue, CheckState)
+        End If
 
 
         e.Row.UpdateChildren(False, False)
@@ -826,34 +831,36 @@ Public Class FileBrowserControl
             sDefaultName &= index.ToString()
         End If
 
-        Dim aDlg As New InputFileNameDialog
-        aDlg.StartPosition = FormStartPosition.CenterScreen
-        aDlg.NewFolderName = sDefaultName
-        If (Not String.IsNullOrEmpty(parentName)) Then
-            aDlg.Text = "Create folder in " & parentName
-        Else
-            aDlg.Text = "Create folder"
-        End If
-        aDlg.Caption = "Type the name of new folder:"
-        If (aDlg.ShowDialog(Me) = DialogResult.OK) Then
-            Return (aDlg.NewFolderName())
-        End If
+        Using aDlg As New InputFileNameDialog
+            aDlg.StartPosition = FormStartPosition.CenterScreen
+            aDlg.NewFolderName = sDefaultName
+            If (Not String.IsNullOrEmpty(parentName)) Then
+                aDlg.Text = "Create folder in " & parentName
+            Else
+                aDlg.Text = "Create folder"
+            End If
+            aDlg.Caption = "Type the name of new folder:"
+            If (aDlg.ShowDialog(Me) = DialogResult.OK) Then
+                Return (aDlg.NewFolderName())
+            End If
+        End Using
         Application.DoEvents()
         Return (String.Empty)
     End Function
 
     Protected Function GetRenameNewFileName(ByVal fileToRename As String) As String
 
-        Dim aDlg As New InputFileNameDialog
-        aDlg.StartPosition = FormStartPosition.CenterScreen
-        aDlg.NewFolderName = fileToRename
-        aDlg.Text = "Renaming " & fileToRename
-        aDlg.Caption = "Please type in the new name:"
-        If (aDlg.ShowDialog(Me) = DialogResult.OK) Then
-            Return (aDlg.NewFolderName())
-        Else
-            Return (String.Empty)
-        End If
+        Using aDlg As New InputFileNameDialog
+            aDlg.StartPosition = FormStartPosition.CenterScreen
+            aDlg.NewFolderName = fileToRename
+            aDlg.Text = "Renaming " & fileToRename
+            aDlg.Caption = "Please type in the new name:"
+            If (aDlg.ShowDialog(Me) = DialogResult.OK) Then
+                Return (aDlg.NewFolderName())
+            Else
+                Return (String.Empty)
+            End If
+        End Using
     End Function
 
     Public Sub CreateNewFolderInSelectedNode()
@@ -1536,8 +1543,9 @@ Public Class FileBrowserControl
                 ' Exceptions go out through ReportProgress so that the message box in
                 ' ProgressChanged opens on the UI thread. e.Result carries the exception only once
                 ' the worker has already been released.
-                If Me.backgroundWorker Is Nothing = False Then
-                    Me.backgroundWorker.ReportProgress(0, ex)
+                Dim worker As System.ComponentModel.BackgroundWorker = Me.backgroundWorker
+                If worker Is Nothing = False Then
+                    worker.ReportProgress(0, ex)
                 Else
                     e.Result = ex
                 End If
@@ -1656,17 +1664,23 @@ Public Class FileBrowserControl
         ''' the state on the UI thread. Once the operation is released this does nothing.
         ''' </summary>
         Protected Sub ReportProgress(ByVal fileNameText As String, ByVal pathText As String, ByVal percentComplete As Integer, ByVal timeRemaining As TimeSpan?)
-            If Not Me.backgroundWorker Is Nothing Then
-                Me.backgroundWorker.ReportProgress(percentComplete, New ProgressState(fileNameText, pathText, timeRemaining))
+            Dim worker As System.ComponentModel.BackgroundWorker = Me.backgroundWorker
+            If Not worker Is Nothing Then
+                worker.ReportProgress(percentComplete, New ProgressState(fileNameText, pathText, timeRemaining))
             End If
         End Sub
 
+        ''' <summary>
+        ''' The worker is released while the delete still runs only by the abort timer, which a
+        ''' cancel starts, so a released operation counts as cancelled.
+        ''' </summary>
         Protected ReadOnly Property CancellationPending() As Boolean
             Get
-                If Not Me.backgroundWorker Is Nothing Then
-                    Return Me.backgroundWorker.CancellationPending
+                Dim worker As System.ComponentModel.BackgroundWorker = Me.backgroundWorker
+                If Not worker Is Nothing Then
+                    Return worker.CancellationPending
                 Else
-                    Return False
+                    Return True
                 End If
             End Get
         End Property
