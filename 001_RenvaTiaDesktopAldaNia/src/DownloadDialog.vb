@@ -149,12 +149,14 @@ Public Class DownloadDialog
     End Sub
 
     Private Sub AsyncSelectRemoteFolder(ByVal path As String)
-        ' Signal the existing thread (if any) to stop.
-        If (Not folderSelectionThread Is Nothing) Then
-            If (folderSelectionThread.IsAlive()) Then
+        ' Signal the existing thread (if any) to stop. The field is read once, since a finishing
+        ' load clears it from its own thread.
+        Dim oldThread As Threading.Thread = folderSelectionThread
+        If (Not oldThread Is Nothing) Then
+            If (oldThread.IsAlive()) Then
                 ' A newer path supersedes any pending load, so only the latest typed path fills
                 ' the list.
-                folderSelectionThread.Abort()
+                oldThread.Abort()
             End If
         End If
 
@@ -281,9 +283,10 @@ Public Class DownloadDialog
             ElseIf TypeOf item.Tag Is MelraTo.Item Then
                 Dim target As MelraTo.Item = DirectCast(item.Tag, MelraTo.Item)
 
-                ' Only folders open on double-click; files are ignored.
+                ' Only folders open on double-click; files are ignored. The separator is added
+                ' only when the path lacks it, as in AddFilesToDownload.
                 If target.Type.Equals("folder", StringComparison.CurrentCultureIgnoreCase) Then
-                    SelectRemoteFolder(target.Path + target.Name)
+                    SelectRemoteFolder(If(target.Path.EndsWith("\"), target.Path, target.Path + "\") + target.Name)
                 End If
             ElseIf TypeOf item.Tag Is MelraTo.UserVolume Then
                 Dim target As MelraTo.UserVolume = DirectCast(item.Tag, MelraTo.UserVolume)
