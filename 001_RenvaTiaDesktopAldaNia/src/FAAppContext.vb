@@ -443,16 +443,17 @@ Partial Public Class FAAppContext
         Dim currentDownloadVersion As String = clientAppInfo.Version
         Dim splitStr() As String = Split(currentDownloadVersion, ".")
 
-        Dim versionNumber As Integer = 0
+        Dim versionNumber As Long = 0
 
-        'version number: multiply each element in the ver order
+        'version number: multiply each element in the ver order, five digits apart, so that no
+        'element (a version element is at most 65535) reaches the one before it
         If splitStr.Length >= 3 Then
 
-            versionNumber = (CDbl(splitStr(0)) * 1000) + (CDbl(splitStr(1)) * 100) + (CDbl(splitStr(2)) * 10)
+            versionNumber = (CLng(splitStr(0)) * 1000000000000000L) + (CLng(splitStr(1)) * 10000000000L) + (CLng(splitStr(2)) * 100000L)
 
             'if the build number is there, add it
             If splitStr.Length = 4 Then
-                versionNumber += CDbl(splitStr(3))
+                versionNumber += CLng(splitStr(3))
             End If
 
         Else
@@ -465,16 +466,16 @@ Partial Public Class FAAppContext
         Dim assemblyVersion As String = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString()
         splitStr = Split(assemblyVersion, ".")
 
-        Dim versionStrInt As Integer = 0
+        Dim versionStrInt As Long = 0
 
-        'version number: multiply each element in the ver order
+        'version number: multiply each element in the ver order, as above
         If splitStr.Length >= 3 Then
 
-            versionStrInt = (CDbl(splitStr(0)) * 1000) + (CDbl(splitStr(1)) * 100) + (CDbl(splitStr(2)) * 10)
+            versionStrInt = (CLng(splitStr(0)) * 1000000000000000L) + (CLng(splitStr(1)) * 10000000000L) + (CLng(splitStr(2)) * 100000L)
 
             'if the build number is there, add it
             If splitStr.Length = 4 Then
-                versionStrInt += CDbl(splitStr(3))
+                versionStrInt += CLng(splitStr(3))
             End If
 
         Else
@@ -732,7 +733,8 @@ Partial Public Class FAAppContext
     End Sub
 
     Private Sub OnApplicationExit(ByVal sender As Object, ByVal e As EventArgs)
-        dropTargetForm.Close()
+        ' Not made yet when the wizard is cancelled or an update ends the start before InitializeUI.
+        If dropTargetForm IsNot Nothing Then dropTargetForm.Close()
         'do a logout if connected...
         If FAGlobalStore.Connected Then
             FAGlobalStore.Logout(Nothing)

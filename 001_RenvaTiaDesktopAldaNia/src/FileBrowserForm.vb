@@ -22,8 +22,8 @@ Partial Public Class FileBrowserForm
     Private _activeBrowserControl As FileBrowserControl
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        ' WM_ENDSESSION
-        If m.Msg = 22 Then
+        ' WM_ENDSESSION; a zero wParam means the session goes on (a shutdown was cancelled)
+        If m.Msg = 22 AndAlso m.WParam <> IntPtr.Zero Then
             ' The application context is told about termination before the form closes.
             ' MyBase.WndProc still receives the message afterwards.
             FAAppContext.CurrentContext.AppWillTerminate()
@@ -351,7 +351,7 @@ Partial Public Class FileBrowserForm
         Next
 
         If targetFolder Is Nothing Then
-            MessageBox.Show("Could not open destination folder " & windowsNodes(0).Path & "!")
+            MessageBox.Show("Could not open destination folder " & If((selectedNode IsNot Nothing) AndAlso selectedNode.IsFolder, selectedNode, windowsNodes(0)).Path & "!")
             Exit Sub
         End If
 

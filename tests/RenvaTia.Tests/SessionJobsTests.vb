@@ -181,6 +181,17 @@ Public Class SessionJobsTests
     End Sub
 
     <Fact>
+    Public Sub J7_ACancelledLogOff_LeavesTheExplorerOpen()
+        Dim browser As FileBrowserForm = RunningApp.Send(Function()
+                                                             RunningApp.Context.ShowFileBrowserForm()
+                                                             Return RunningApp.Context.FileBrowser
+                                                         End Function)
+        ' WM_ENDSESSION with a zero wParam: the shutdown was cancelled and the session goes on.
+        RunningApp.Send(Function() GetType(FileBrowserForm).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(browser, {Message.Create(browser.Handle, 22, IntPtr.Zero, IntPtr.Zero)}))
+        Assert.True(RunningApp.Send(Function() browser.Visible))
+    End Sub
+
+    <Fact>
     Public Sub J33_TrayWebPage_IsHandedToTheDesktopsOpener()
         Dim opened As String = StubServer.RecordingOpener()
         RunningApp.Tray("RenvaTia.com...")
@@ -202,5 +213,22 @@ Public Class ExitTests
         Assert.True(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() Application.OpenForms.OfType(Of ResultDialog)().Any(Function(f) f.Modal))))
         RunningApp.Tray("Exit RenvaTia Desktop")
         Assert.True(RunningApp.WaitFor(Function() Not RunningApp.Running, 10))
+    End Sub
+End Class
+
+''' <summary>
+''' The update check (J4) against an older server, in a process of its own: the program reads the
+''' service address once per process, so that server must be the first it meets.
+''' </summary>
+Public Class OlderServerTests
+    <Fact>
+    Public Sub J4_AnOlderServerVersion_IsNotOffered()
+        ' The program is 1.0.0.0; a server of 0.10.0.1 is older, though its second part has two digits.
+        Dim unused As String = StubServer.Url
+        StubServer.Use(StubServer.Start(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N")), "0.10.0.1"))
+        Dim offered As Boolean? = Nothing
+        RunningApp.Post(Sub() offered = CBool(GetType(FAAppContext).GetMethod("CheckCurrentVersion", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(RunningApp.Context, Nothing)))
+        If Not RunningApp.WaitFor(Function() offered.HasValue, 10) Then Assert.Fail(RunningApp.MessageBoxText(DialogResult.No))
+        Assert.False(offered.Value)
     End Sub
 End Class

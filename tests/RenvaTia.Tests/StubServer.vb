@@ -3,19 +3,23 @@
 ''' folder, points the program's MelratoUrl setting at it and signs in as alice.
 ''' </summary>
 Public NotInheritable Class StubServer
-    Private Shared _process As Process
     Public Shared ReadOnly Property Store As String = Path.Combine(Path.GetTempPath(), "renvatia-store-" & Guid.NewGuid().ToString("N"))
-    Public Shared ReadOnly Property Url As String = Start()
+    Public Shared ReadOnly Property Url As String = Use(Start(Store, "9.9.9.9"))
 
-    Private Shared Function Start() As String
+    ''' <summary>Starts a stub server on a storage folder, offering that client version, and returns its URL.</summary>
+    Public Shared Function Start(ByVal storage As String, ByVal version As String) As String
         Dim exe As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(StubServer).Assembly.Location), "../../../../../stubs/MelratoServer/bin/Debug/net48/MelratoServer.exe"))
-        Dim info As New ProcessStartInfo("mono", """" & exe & """ 0 """ & Store & """ 9.9.9.9") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ 0 """ & storage & """ " & version) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         info.EnvironmentVariables.Remove("MONO_IOMAP")
-        _process = Process.Start(info)
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() _process.Kill()
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() _process.Kill()
-        Dim line As String = _process.StandardOutput.ReadLine()
-        Dim address As String = line.Substring(line.IndexOf("http://"))
+        Dim server As Process = Process.Start(info)
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() server.Kill()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() server.Kill()
+        Dim line As String = server.StandardOutput.ReadLine()
+        Return line.Substring(line.IndexOf("http://"))
+    End Function
+
+    ''' <summary>Points the program's MelratoUrl setting at a server and returns its URL.</summary>
+    Public Shared Function Use(ByVal address As String) As String
         ' The setting is written into this process's configuration file, then re-read.
         Dim file As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
         Dim doc As XDocument = If(IO.File.Exists(file), XDocument.Load(file), New XDocument(New XElement("configuration")))
