@@ -94,7 +94,8 @@ Public Class FAStartupWizard
             btnMapDrive.Checked = False
 
             ' The drive option is offered only when the password is remembered, the Windows major
-            ' version is 6 or higher and WebDAV is enabled.
+            ' version is 6 or higher and WebDAV is enabled. The box was just cleared and the
+            ' account is not known yet, so it is hidden here and decided again at the login.
             If chRememberUserNameAndPassword.Checked And os.Version.Major >= 6 And RenvaTia.Desktop.AlneTro.FAGlobalStore.gsWebdavEnabled Then
                 btnMapDrive.Visible = True
             Else
@@ -167,6 +168,7 @@ Public Class FAStartupWizard
             RenvaTia.Desktop.AlneTro.FAGlobalStore.gsUserName = txtUserName.Text
             RenvaTia.Desktop.AlneTro.FAGlobalStore.gsPassword = txtPassword.Text
             tbLoginPage.HasNextButton = True
+            btnMapDrive.Visible = chRememberUserNameAndPassword.Checked And Environment.OSVersion.Version.Major >= 6 And RenvaTia.Desktop.AlneTro.FAGlobalStore.gsWebdavEnabled
             lblLoginStatus.Text = "Logon successful!"
         Else
             lblLoginStatus.Text = "Logon failed!"

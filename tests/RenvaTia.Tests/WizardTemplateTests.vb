@@ -32,4 +32,24 @@ Public Class WizardTemplateTests
             Assert.Equal(1, cancelled)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub J1_FirstRunWizard_OffersTheDrive_ToAWebDavAccountThatRemembersItsPassword()
+        StubServer.Login()
+        Using wizard As New FAStartupWizard(True)
+            Dim find = Function(name As String) wizard.Controls.Find(name, True).Single()
+            Dim click = Sub(name As String) CType(find(name), Button).PerformClick()
+            wizard.Show()
+            click("btnNext")
+            CType(find("rbtnAcceptLicense"), RadioButton).Checked = True
+            click("btnNext")
+            find("txtUserName").Text = "bob" : find("txtPassword").Text = "password2"
+            CType(find("chRememberUserNameAndPassword"), CheckBox).Checked = True
+            click("btnLogin")
+            Assert.True(find("btnMapDrive").Visible)
+            CType(find("btnMapDrive"), CheckBox).Checked = True
+            click("btnFinish")
+            Assert.True(FAGlobalStore.SettingsStore.MapNetworkDrive)
+        End Using
+    End Sub
 End Class
