@@ -78,6 +78,7 @@ Partial Class BrowseRemoteFolder
         'btnCreateNew
         '
         Me.btnCreateNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnCreateNew.Enabled = False
         Me.btnCreateNew.Location = New System.Drawing.Point(12, 289)
         Me.btnCreateNew.Name = "btnCreateNew"
         Me.btnCreateNew.Size = New System.Drawing.Size(82, 23)

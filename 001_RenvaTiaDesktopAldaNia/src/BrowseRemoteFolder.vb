@@ -131,6 +131,10 @@ Public Class BrowseRemoteFolder
                             End If
 
                             For Each child In childs
+                                If child Is Nothing Then
+                                    Continue For
+                                End If
+
                                 ' Only here can files appear, and only when the form was built
                                 ' with showFiles True. BeforeExpand always adds folders only.
                                 If Me._showFiles = True Or String.Compare(child.Type, "folder", True) = 0 Then
@@ -361,6 +365,7 @@ Public Class BrowseRemoteFolder
                 MessageBox.Show("An error occured: " + ex.ToString())
             End Try
         End If
+        createForm.Dispose()
 
     End Sub
 

@@ -65,9 +65,21 @@ Public Class DeleteProgressDialog
         OnOperationCanceled(EventArgs.Empty)
     End Sub
 
+    Private _closeCalled As Boolean = False
+
+    ''' <summary>
+    ''' The owner's Close once the work is done. Windows Forms reports it as UserClosing as well,
+    ''' so the flag tells it from a user's close.
+    ''' </summary>
+    Public Shadows Sub Close()
+        _closeCalled = True
+        MyBase.Close()
+    End Sub
+
     Private Sub DeleteProgressDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' A user close, such as the title bar X, becomes a cancel request and the form stays open.
-        If e.CloseReason = CloseReason.UserClosing Then
+        ' A user close, such as the title bar X, becomes a cancel request and the form stays open;
+        ' the owner's Close closes it.
+        If e.CloseReason = CloseReason.UserClosing And Not _closeCalled Then
             OnOperationCanceled(EventArgs.Empty)
             e.Cancel = True
         End If

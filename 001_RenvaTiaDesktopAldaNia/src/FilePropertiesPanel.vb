@@ -2,7 +2,7 @@ Imports RenvaTia.Desktop.AlneTro
 Public Class FilePropertiesPanel
     Public Sub New(ByVal item As IBrowserTreeItem)
         MyBase.New()
-        Dim size As Long = 0
+        Dim size As Double = 0
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -24,16 +24,15 @@ Public Class FilePropertiesPanel
             size = item.Size
             If size > 0 Then
                 ' A unit is used only when the size exceeds it, so exactly 1024 bytes shows as
-                ' "1024 bytes". CLng rounds to a whole unit: 1,536,000 bytes is 1.46 MB and shows
-                ' "1.00 MB (1536000 bytes)".
+                ' "1024 bytes". 1,536,000 bytes shows "1.46 MB (1536000 bytes)".
                 If size / 1024 ^ 3 > 1 Then
-                    size = CLng(size / 1024 ^ 3)
+                    size = size / 1024 ^ 3
                     txtSize.Text = String.Format("{0} GB ({1} bytes)", size.ToString("N", System.Globalization.CultureInfo.CurrentCulture), item.Size.ToString)
                 ElseIf size / 1024 ^ 2 > 1 Then
-                    size = CLng(size / 1024 ^ 2)
+                    size = size / 1024 ^ 2
                     txtSize.Text = String.Format("{0} MB ({1} bytes)", size.ToString("N", System.Globalization.CultureInfo.CurrentCulture), item.Size.ToString)
                 ElseIf size / 1024 ^ 1 > 1 Then
-                    size = CLng(size / 1024 ^ 1)
+                    size = size / 1024 ^ 1
                     txtSize.Text = String.Format("{0} KB ({1} bytes)", size.ToString("N", System.Globalization.CultureInfo.CurrentCulture), item.Size.ToString)
                 Else
                     txtSize.Text = String.Format("{0} bytes", item.Size)

@@ -114,6 +114,18 @@ Public Class PanesTests
     End Sub
 
     <Fact>
+    Public Sub J27_TheProgressDialogClosesWhenItsOwnerClosesIt_WithoutACancel()
+        Using dialog As New DeleteProgressDialog()
+            Dim cancels As Integer = 0
+            AddHandler dialog.OperationCanceled, Sub() cancels += 1
+            dialog.Show()
+            dialog.Close()
+            Assert.False(dialog.Visible)
+            Assert.Equal(0, cancels)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J30_PropertiesShowNameSizeAndDates()
         Dim d As String = LocalDir("j30")
         File.WriteAllBytes(Path.Combine(d, "p.bin"), New Byte(1535) {})
@@ -123,7 +135,7 @@ Public Class PanesTests
             p.Pick(p.Local, Path.Combine(d, "p.bin"))
             p.Click("mnuFile_Properties")
             Assert.Equal("p.bin", p.Dialogs.Last()("txtFileName"))
-            Assert.Contains("1536", p.Dialogs.Last()("txtSize"))
+            Assert.Equal(1.5.ToString("N") & " KB (1536 bytes)", p.Dialogs.Last()("txtSize"))
             Assert.NotEqual("", p.Dialogs.Last()("txtUpdated"))
             p.Pick(p.Remote, r & "\rp.bin")
             p.Click("rctxMenu_Properties")
@@ -258,6 +270,23 @@ Public Class PanesTests
             CType(chooser.Controls.Find("btnCreateNew", True)(0), Button).PerformClick()
             Assert.True(Directory.Exists(Path.Combine(StubServer.Local(r), "chosen")))
             Assert.Equal(r.TrimStart("\"c) & "\chosen", chooser.SelectedPath)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J25_WithoutASession_TheUploadFolderChooserOffersNoNewFolder()
+        Using p As New Panes(), chooser As New RenvaTia.Desktop.AldaNia.BrowseRemoteFolder()
+            p.Kept.Add(chooser)
+            ' With no session no volume is listed, so there is no folder to make a new one in.
+            FAGlobalStore.gsToken = Nothing : FAGlobalStore.gsUserName = Nothing
+            Try
+                chooser.Show()
+                p.Names.Enqueue("orphan")
+                CType(chooser.Controls.Find("btnCreateNew", True)(0), Button).PerformClick()
+                Assert.Equal(1, p.Names.Count)
+            Finally
+                StubServer.Login()
+            End Try
         End Using
     End Sub
 End Class
