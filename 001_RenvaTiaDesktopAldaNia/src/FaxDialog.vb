@@ -34,8 +34,8 @@ Public Class FaxDialog
 
         Dim arr() As String = Split(GetValidFaxFileTypes(), ",")
 
-        ' Matching is exact and case-sensitive, so "PDF" does not match "pdf".
-        Dim ret As Integer = Array.IndexOf(arr, ext)
+        ' The list is lower case, so the extension is matched in lower case: "PDF" matches "pdf".
+        Dim ret As Integer = Array.IndexOf(arr, ext.ToLowerInvariant())
 
         If (ret >= 0) Then
             Return True

@@ -29,6 +29,7 @@ Public Class ShareFilesDialog
     End Sub
 
     Private Sub SendFileShareLink(ByVal isLinkOnly As Boolean)
+        _linkOnly = isLinkOnly
         Dim emailAddr As String = txtEmailAddress.Text
         Dim emails() As String = emailAddr.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
         Me._emailAddresses = New List(Of String)

@@ -62,6 +62,9 @@ Public Class ShareTests
         SetValue(share, "txtEmailAddress", a & ",bad-address")
         Click(share, "btnOK")
         Assert.Equal("""bad-address"" does not appear to be a valid email address!", RunningApp.MessageBoxText())
+        ' A refused Create Link Only leaves the next Send a mail.
+        Click(share, "btnCreateLinkOnly")
+        Assert.Equal("""bad-address"" does not appear to be a valid email address!", RunningApp.MessageBoxText())
         SetValue(share, "txtEmailAddress", a & ", " & b)
         Click(share, "btnOK")
         Dim result As GetLinkResultDialog = RunningApp.Dialog(Of GetLinkResultDialog)()
@@ -98,8 +101,10 @@ Public Class ShareTests
             Single(Function(t) t.Contains("Files: " & remote & vbLf))
         Assert.Contains("RecipientFaxNumbers: " & number, job)
         Assert.Contains("FaxSensitivityCode: Urgent" & vbLf, job)
-        ' The next fax starts from the stored recipient and cover.
-        Dim nextFax As FaxDialog = Start(Of FaxDialog)(TransferType.SendFax, LocalFile("next fax"))
+        ' The next fax, of a file whose extension is in capitals, starts from the stored recipient and cover.
+        Dim upper As UploadFileItem = LocalFile("next fax")
+        File.Move(upper.FileName, Path.ChangeExtension(upper.FileName, "TXT"))
+        Dim nextFax As FaxDialog = Start(Of FaxDialog)(TransferType.SendFax, New UploadFileItem(Path.ChangeExtension(upper.FileName, "TXT")))
         Assert.Equal(number & " Urgent", Read(nextFax, "txtFaxNumber", Function(c) c.Text) & " " & Read(nextFax, "cmbCoverSensitivity", Function(c) c.Text))
         Click(nextFax, "btnCancelFax")
     End Sub
