@@ -109,7 +109,9 @@ Public Class FAWindowIPC
     Public Sub Dispose() Implements System.IDisposable.Dispose
         ' Skipped when the constructor was called with registerWindow False.
         If Not Me.Handle.Equals(IntPtr.Zero) Then
-            ReleaseHandle()
+            ' The window itself goes, so a later start no longer finds it (off Windows: its file).
+            If _messageWatcher IsNot Nothing Then _messageWatcher.Dispose() : IO.File.Delete(IO.Path.Combine(WindowsFolder, FA_REGISTER_EXPL_WINDOW))
+            DestroyHandle()
         End If
     End Sub
 #End Region    'Interface Implementations

@@ -104,12 +104,16 @@ Public Class OperationHandlerForm
 
     Private Sub PasteFilesFromClipboardToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteFilesFromClipboardToolStripMenuItem.Click
 
-        Dim iData As IDataObject = Clipboard.GetDataObject()
+        Dim iData As IDataObject = Nothing
         Dim lAppContext As FAAppContext = FAAppContext.CurrentContext
 
         ' The clipboard is read again on click because its contents can change after the menu
-        ' opened.
-        If (iData.GetDataPresent(DataFormats.FileDrop) And (Not lAppContext Is Nothing)) Then
+        ' opened. As in the Opening handler, a clipboard that cannot be read pastes nothing.
+        Try
+            iData = Clipboard.GetDataObject()
+        Catch
+        End Try
+        If (iData IsNot Nothing AndAlso iData.GetDataPresent(DataFormats.FileDrop) And (Not lAppContext Is Nothing)) Then
             lAppContext.UploadFiles(iData)
         End If
     End Sub
@@ -210,6 +214,7 @@ Public Class OperationHandlerForm
         Dim anAboutForm As New AboutForm
         ' Modal, so the menu handler waits until the dialog closes.
         anAboutForm.ShowDialog()
+        anAboutForm.Dispose()
     End Sub
 
     Private Sub OperationHandlerForm_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDoubleClick
