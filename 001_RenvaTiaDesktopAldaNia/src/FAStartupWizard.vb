@@ -43,9 +43,6 @@ Public Class FAStartupWizard
 
     Private Sub FAFirstRunWizard_FinishClick() Handles FAFirstRunWizard.FinishClick
 
-        Me.Close()
-        Me.DialogResult = Windows.Forms.DialogResult.OK
-
         'save our initial application preferences
         Dim settings As RenvaTia.Desktop.AlneTro.SettingsStore = RenvaTia.Desktop.AlneTro.FAGlobalStore.SettingsStore
         ' These have no visible control and are always turned on.
@@ -57,6 +54,11 @@ Public Class FAStartupWizard
 
         ' deal with creating the startup link here...
         PreferencesDialog.HandleStartupLink(True)
+
+        ' Closed only now: closing a modal wizard hides its pages at once, and the hidden drive
+        ' box would then read as off.
+        Me.Close()
+        Me.DialogResult = Windows.Forms.DialogResult.OK
 
     End Sub
 

@@ -39,16 +39,26 @@ Public Class WizardTemplateTests
         Using wizard As New FAStartupWizard(True)
             Dim find = Function(name As String) wizard.Controls.Find(name, True).Single()
             Dim click = Sub(name As String) CType(find(name), Button).PerformClick()
-            wizard.Show()
-            click("btnNext")
-            CType(find("rbtnAcceptLicense"), RadioButton).Checked = True
-            click("btnNext")
-            find("txtUserName").Text = "bob" : find("txtPassword").Text = "password2"
-            CType(find("chRememberUserNameAndPassword"), CheckBox).Checked = True
-            click("btnLogin")
-            Assert.True(find("btnMapDrive").Visible)
-            CType(find("btnMapDrive"), CheckBox).Checked = True
-            click("btnFinish")
+            Dim offered As Boolean
+            AddHandler wizard.Shown, Sub()
+                                         Try
+                                             click("btnNext")
+                                             CType(find("rbtnAcceptLicense"), RadioButton).Checked = True
+                                             click("btnNext")
+                                             find("txtUserName").Text = "bob" : find("txtPassword").Text = "password2"
+                                             CType(find("chRememberUserNameAndPassword"), CheckBox).Checked = True
+                                             click("btnLogin")
+                                             offered = find("btnMapDrive").Visible
+                                             CType(find("btnMapDrive"), CheckBox).Checked = True
+                                             click("btnFinish")
+                                         Finally
+                                             ' A failed step still ends the dialog.
+                                             If wizard.DialogResult = DialogResult.None Then wizard.DialogResult = DialogResult.Abort
+                                         End Try
+                                     End Sub
+            ' Modal, as at a first start.
+            Assert.Equal(DialogResult.OK, wizard.ShowDialog())
+            Assert.True(offered)
             Assert.True(FAGlobalStore.SettingsStore.MapNetworkDrive)
         End Using
     End Sub
