@@ -43,9 +43,6 @@ Public Class FAStartupWizard
 
     Private Sub FAFirstRunWizard_FinishClick() Handles FAFirstRunWizard.FinishClick
 
-        Me.Close()
-        Me.DialogResult = Windows.Forms.DialogResult.OK
-
         'save our initial application preferences
         Dim settings As RenvaTia.Desktop.AlneTro.SettingsStore = RenvaTia.Desktop.AlneTro.FAGlobalStore.SettingsStore
         ' These have no visible control and are always turned on.
@@ -57,6 +54,11 @@ Public Class FAStartupWizard
 
         ' deal with creating the startup link here...
         PreferencesDialog.HandleStartupLink(True)
+
+        ' Closed only now: closing a modal wizard hides its pages at once, and the hidden drive
+        ' box would then read as off.
+        Me.Close()
+        Me.DialogResult = Windows.Forms.DialogResult.OK
 
     End Sub
 
@@ -94,7 +96,8 @@ Public Class FAStartupWizard
             btnMapDrive.Checked = False
 
             ' The drive option is offered only when the password is remembered, the Windows major
-            ' version is 6 or higher and WebDAV is enabled.
+            ' version is 6 or higher and WebDAV is enabled. The box was just cleared and the
+            ' account is not known yet, so it is hidden here and decided again at the login.
             If chRememberUserNameAndPassword.Checked And os.Version.Major >= 6 And RenvaTia.Desktop.AlneTro.FAGlobalStore.gsWebdavEnabled Then
                 btnMapDrive.Visible = True
             Else
@@ -167,6 +170,7 @@ Public Class FAStartupWizard
             RenvaTia.Desktop.AlneTro.FAGlobalStore.gsUserName = txtUserName.Text
             RenvaTia.Desktop.AlneTro.FAGlobalStore.gsPassword = txtPassword.Text
             tbLoginPage.HasNextButton = True
+            btnMapDrive.Visible = chRememberUserNameAndPassword.Checked And Environment.OSVersion.Version.Major >= 6 And RenvaTia.Desktop.AlneTro.FAGlobalStore.gsWebdavEnabled
             lblLoginStatus.Text = "Logon successful!"
         Else
             lblLoginStatus.Text = "Logon failed!"

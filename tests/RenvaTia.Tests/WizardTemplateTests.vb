@@ -43,4 +43,34 @@ Public Class WizardTemplateTests
         CType(host.GetDesigner(wiz), Design.ComponentDesigner).Verbs.Cast(Of Design.DesignerVerb)().Single(Function(v) v.Text = "&Change Selected Page Type").Invoke()
         Assert.False(host.InTransaction)
     End Sub
+
+    <Fact>
+    Public Sub J1_FirstRunWizard_OffersTheDrive_ToAWebDavAccountThatRemembersItsPassword()
+        StubServer.Login()
+        Using wizard As New FAStartupWizard(True)
+            Dim find = Function(name As String) wizard.Controls.Find(name, True).Single()
+            Dim click = Sub(name As String) CType(find(name), Button).PerformClick()
+            Dim offered As Boolean
+            AddHandler wizard.Shown, Sub()
+                                         Try
+                                             click("btnNext")
+                                             CType(find("rbtnAcceptLicense"), RadioButton).Checked = True
+                                             click("btnNext")
+                                             find("txtUserName").Text = "bob" : find("txtPassword").Text = "password2"
+                                             CType(find("chRememberUserNameAndPassword"), CheckBox).Checked = True
+                                             click("btnLogin")
+                                             offered = find("btnMapDrive").Visible
+                                             CType(find("btnMapDrive"), CheckBox).Checked = True
+                                             click("btnFinish")
+                                         Finally
+                                             ' A failed step still ends the dialog.
+                                             If wizard.DialogResult = DialogResult.None Then wizard.DialogResult = DialogResult.Abort
+                                         End Try
+                                     End Sub
+            ' Modal, as at a first start.
+            Assert.Equal(DialogResult.OK, wizard.ShowDialog())
+            Assert.True(offered)
+            Assert.True(FAGlobalStore.SettingsStore.MapNetworkDrive)
+        End Using
+    End Sub
 End Class
