@@ -436,6 +436,7 @@ Public Class FAGlobalStore
 
         Try
             liResult = objProxy.ListItems(sToken, path, 999, 0)
+            If Not String.IsNullOrEmpty(liResult.ErrorMessage) Then exceptionID = liResult.ErrorMessage
         Catch ex As Exception
             exceptionID = ex.Message
         End Try
@@ -450,12 +451,12 @@ Public Class FAGlobalStore
             For Each item As Item In liResult.Items
                 If item IsNot Nothing Then
                     If folders IsNot Nothing Then
-                        If item.Type = "Folder" Then
+                        If item.Type.Equals("Folder", System.StringComparison.OrdinalIgnoreCase) Then
                             folders.Add(item)
                         End If
                     End If
                     If files IsNot Nothing Then
-                        If item.Type = "File" Then
+                        If item.Type.Equals("File", System.StringComparison.OrdinalIgnoreCase) Then
                             files.Add(item)
                         End If
                     End If
@@ -473,12 +474,12 @@ Public Class FAGlobalStore
                 For Each item As Item In liResult.Items
                     If item IsNot Nothing Then
                         If folders IsNot Nothing Then
-                            If item.Type = "Folder" Then
+                            If item.Type.Equals("Folder", System.StringComparison.OrdinalIgnoreCase) Then
                                 folders.Add(item)
                             End If
                         End If
                         If files IsNot Nothing Then
-                            If item.Type = "File" Then
+                            If item.Type.Equals("File", System.StringComparison.OrdinalIgnoreCase) Then
                                 files.Add(item)
                             End If
                         End If
@@ -576,7 +577,7 @@ Public Class FAGlobalStore
         Dim folderItems = New List(Of Item)(folderArray)
         Dim theFolders As New List(Of Item)
         For Each item As Item In folderItems
-            If item.Type.Equals("folder") Then
+            If item.Type.Equals("folder", System.StringComparison.OrdinalIgnoreCase) Then
                 theFolders.Add(item)
             End If
         Next
@@ -589,7 +590,7 @@ Public Class FAGlobalStore
         Dim fileItems = New List(Of Item)(fileArray)
         Dim theFiles As New List(Of Item)
         For Each item As Item In fileItems
-            If Not item.Type.Equals("folder") Then
+            If Not item.Type.Equals("folder", System.StringComparison.OrdinalIgnoreCase) Then
                 theFiles.Add(item)
             End If
         Next

@@ -16,6 +16,13 @@ Public Class SessionTests
         Assert.Equal({"sub", "a.txt"}, items.Select(Function(i) i.Name))
         Assert.Equal("1234", items(1).Size)
         Assert.Equal("\alice\listing\", items(1).Path)
+        ' The lists given are filled with the folders and the files (the server spells the types in lower case).
+        Dim folders As New List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item), files As New List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item)
+        FAGlobalStore.GetItems("\alice\listing\", Nothing, folders, files)
+        Assert.Equal({"sub"}, folders.Select(Function(i) i.Name))
+        Assert.Equal({"a.txt"}, files.Select(Function(i) i.Name))
+        Assert.Equal({"sub"}, FAGlobalStore.GetFolders("\alice\listing\").Select(Function(i) i.Name))
+        Assert.Equal({"a.txt"}, FAGlobalStore.GetFiles("\alice\listing\").Select(Function(i) i.Name))
     End Sub
 
     <Fact>

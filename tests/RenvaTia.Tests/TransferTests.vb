@@ -138,14 +138,24 @@ Public Class TransferTests
 
     <Fact>
     Public Sub RefusedFileIsCountedAsAnErrorWithTheServersText()
-        Dim local As String = LocalDir()
-        StubServer.Login()
-        Write(Path.Combine(local, "x.txt"), 3)
-        ' bob's volume is outside alice's: the server refuses the file.
-        Dim worker As UploadWorker = Upload("\bob\", Path.Combine(local, "x.txt"))
+        Dim local As String = LocalDir(), remote As String = RemoteDir()
+        Write(Path.Combine(local, "x|y.txt"), 3)
+        ' A name with "|" is a good one here but not on the server, which refuses the file.
+        Dim worker As UploadWorker = Upload(remote, Path.Combine(local, "x|y.txt"))
         Assert.False(worker.IsTotalSuccess)
         Assert.Equal(0, worker.NumberOfTransferredFiles)
-        Assert.Contains("12020", worker.ErrorMessage)
+        Assert.Contains("10007", worker.ErrorMessage)
+    End Sub
+
+    <Fact>
+    Public Sub UploadIntoAFolderGoneFromTheServerStopsAtItsListing()
+        Dim local As String = LocalDir()
+        StubServer.Login()
+        Write(Path.Combine(local, "late.txt"), 3)
+        FAGlobalStore.CurrentWorker = Nothing
+        ' The listing's error is shown (its message box answered) and no transfer starts.
+        Assert.Null(Run(Sub() FAGlobalStore.UploadFiles({New UploadFileItem(Path.Combine(local, "late.txt"))}, "\alice\gone\", New UploadProgressForm(), Nothing, False, Nothing), DialogResult.OK))
+        Assert.Null(FAGlobalStore.CurrentWorker)
     End Sub
 
     <Fact>
