@@ -18,7 +18,7 @@ Public MustInherit Class FAExceptionBase
     Sub New(ByVal originalMessage As String)
         'Perform a Regular Expression search for the error code.
         'REGEXP: ^([\d]+)\s*:\s*
-        Dim rx As New System.Text.RegularExpressions.Regex("^([\d]+)\s*:\s*", Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Multiline)
+        Dim rx As New System.Text.RegularExpressions.Regex("^([\d]+)\s*:\s*", Text.RegularExpressions.RegexOptions.IgnoreCase)
         ' The code must be digits followed by a colon. For example, "00960: Token expired" gives
         ' code 960 and message "Token expired". A code too large for Integer throws
         ' OverflowException.

@@ -203,7 +203,7 @@ Public Class FAGlobalStore
             _isServerReachable = False
         End Try
 
-        If sErr IsNot Nothing Then
+        If sErr IsNot Nothing OrElse objLoginObj.ErrorMessage <> "" Then
             'check if authentication code is successful
             If objLoginObj.ErrorMessage <> "" Then
                 sErr = objLoginObj.ErrorMessage
