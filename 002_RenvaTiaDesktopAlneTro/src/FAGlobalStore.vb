@@ -998,7 +998,7 @@ Public Class FAGlobalStore
             MsgBox("ERROR: " & ErrNum & " - Net Disconnection Failed!", MsgBoxStyle.Exclamation, "Share not Disconnected")
         End If
 
-        UnMapDrive = ErrNum
+        result = (ErrNum = 0)
 
         Net = Nothing
 

@@ -148,6 +148,8 @@ Public Class SessionJobsTests
         ' A second call finds the mapping and maps no other letter.
         Assert.True(RunningApp.Send(Function() FAGlobalStore.MapFADrive()))
         Assert.Equal(mapped, New IWshRuntimeLibrary.IWshNetwork_Class().EnumNetworkDrives())
+        Assert.True(FAGlobalStore.UnMapDrive("Z:"))
+        Assert.Empty(New IWshRuntimeLibrary.IWshNetwork_Class().EnumNetworkDrives())
         SignIn("alice", "secret")
     End Sub
 
