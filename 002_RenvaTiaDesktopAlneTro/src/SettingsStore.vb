@@ -622,12 +622,12 @@ Public Class SettingsStore
 
 				Dim desktopUploaderLocation_Regedit As Byte() = _
 					DirectCast( _
-						appKey.GetValue("DesktopUploader location", New Byte() {0, 0, 0, 0}), _
+						appKey.GetValue("DesktopUploader location", New Byte() {}), _
 						Byte() _
 					)
 				If desktopUploaderLocation_Regedit.Length = 4 Then
-					Dim x As Int16 = (CUInt(desktopUploaderLocation_Regedit(0)) << 8) + desktopUploaderLocation_Regedit(1)
-					Dim y As Int16 = (CUInt(desktopUploaderLocation_Regedit(2)) << 8) + desktopUploaderLocation_Regedit(3)
+					Dim x As Int16 = (CInt(desktopUploaderLocation_Regedit(0)) << 24 >> 16) + desktopUploaderLocation_Regedit(1)
+					Dim y As Int16 = (CInt(desktopUploaderLocation_Regedit(2)) << 24 >> 16) + desktopUploaderLocation_Regedit(3)
 					_desktopUploaderLocation = New Point(x, y)
 				End If
 				appKey.Close()

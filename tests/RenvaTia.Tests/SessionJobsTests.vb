@@ -128,6 +128,9 @@ Public Class SessionJobsTests
                             Return True
                         End Function)
         Assert.Equal(New Byte() {0, 210, 1, 64}, Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("DesktopUploader location"))
+        ' The next start reads the place back, also one left of the primary screen (a negative X).
+        FAGlobalStore.SettingsStore.DesktopUploaderLocation = New Point(-190, 320)
+        Assert.Equal(New Point(-190, 320), New SettingsStore().DesktopUploaderLocation)
     End Sub
 
     ''' <summary>Signs in from the tray's login form, as a user switches accounts.</summary>
