@@ -14,7 +14,7 @@ Public Class SettingsStore
 			If Not _userNameCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_userName = CStr(appKey.GetValue("User name", Nothing))
@@ -50,7 +50,7 @@ Public Class SettingsStore
 			If Not _passwordCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_password = CStr(appKey.GetValue("Password", Nothing))
@@ -86,7 +86,7 @@ Public Class SettingsStore
 			If Not _permanentRemoteFolderCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_permanentRemoteFolder = CStr(appKey.GetValue("Permanent remote folder", Nothing))
@@ -121,7 +121,7 @@ Public Class SettingsStore
                If Not _mapFADriveLetterCached Then
                    Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
                    If appKey Is Nothing Then
-                       Return CStr(False)
+                       Return Nothing
                    End If
 
                    _mapFADriveLetter = CStr(appKey.GetValue("MapFADriveLetter", Nothing))
@@ -380,7 +380,7 @@ Public Class SettingsStore
 			If Not _defaultFileSharePasswordCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_defaultFileSharePassword = CStr(appKey.GetValue("Default fileshare password", Nothing))
@@ -416,7 +416,7 @@ Public Class SettingsStore
 			If Not _defaultFileShareEmailAddressCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_defaultFileShareEmailAddress = CStr(appKey.GetValue("Default fileshare email address", Nothing))
@@ -452,7 +452,7 @@ Public Class SettingsStore
                If Not _defaultFileShareEmailMessageCached Then
                    Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
                    If appKey Is Nothing Then
-                       Return CStr(False)
+                       Return Nothing
                    End If
 
                    _defaultFileShareEmailMessage = CStr(appKey.GetValue("Default fileshare email message", Nothing))
