@@ -54,6 +54,7 @@ Public Class SettingsStore
 				End If
 
 				_password = CStr(appKey.GetValue("Password", Nothing))
+				If Not String.IsNullOrEmpty(_password) Then _password = FAGlobalStore.Decrypt(_password, FAGlobalStore.GetUserName())
 				appKey.Close()
 				_passwordCached = True
 			End If
@@ -67,7 +68,7 @@ Public Class SettingsStore
                        Return
                    End If
 
-                   appKey.SetValue("Password", value, RegistryValueKind.String)
+                   appKey.SetValue("Password", FAGlobalStore.Encrypt(value, FAGlobalStore.GetUserName()), RegistryValueKind.String)
                    appKey.Close()
                    _password = value
                    _passwordCached = True
