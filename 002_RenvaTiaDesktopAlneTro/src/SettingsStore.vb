@@ -14,7 +14,7 @@ Public Class SettingsStore
 			If Not _userNameCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_userName = CStr(appKey.GetValue("User name", Nothing))
@@ -50,10 +50,11 @@ Public Class SettingsStore
 			If Not _passwordCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_password = CStr(appKey.GetValue("Password", Nothing))
+				If Not String.IsNullOrEmpty(_password) Then _password = FAGlobalStore.Decrypt(_password, FAGlobalStore.GetUserName())
 				appKey.Close()
 				_passwordCached = True
 			End If
@@ -67,7 +68,7 @@ Public Class SettingsStore
                        Return
                    End If
 
-                   appKey.SetValue("Password", value, RegistryValueKind.String)
+                   appKey.SetValue("Password", FAGlobalStore.Encrypt(value, FAGlobalStore.GetUserName()), RegistryValueKind.String)
                    appKey.Close()
                    _password = value
                    _passwordCached = True
@@ -86,7 +87,7 @@ Public Class SettingsStore
 			If Not _permanentRemoteFolderCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_permanentRemoteFolder = CStr(appKey.GetValue("Permanent remote folder", Nothing))
@@ -121,7 +122,7 @@ Public Class SettingsStore
                If Not _mapFADriveLetterCached Then
                    Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
                    If appKey Is Nothing Then
-                       Return CStr(False)
+                       Return Nothing
                    End If
 
                    _mapFADriveLetter = CStr(appKey.GetValue("MapFADriveLetter", Nothing))
@@ -380,7 +381,7 @@ Public Class SettingsStore
 			If Not _defaultFileSharePasswordCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_defaultFileSharePassword = CStr(appKey.GetValue("Default fileshare password", Nothing))
@@ -416,7 +417,7 @@ Public Class SettingsStore
 			If Not _defaultFileShareEmailAddressCached Then
 				Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
 				If appKey Is Nothing Then
-					Return CStr(False)
+					Return Nothing
 				End If
 
 				_defaultFileShareEmailAddress = CStr(appKey.GetValue("Default fileshare email address", Nothing))
@@ -452,7 +453,7 @@ Public Class SettingsStore
                If Not _defaultFileShareEmailMessageCached Then
                    Dim appKey As RegistryKey = DirectCast(OpenAppKey(False), RegistryKey)
                    If appKey Is Nothing Then
-                       Return CStr(False)
+                       Return Nothing
                    End If
 
                    _defaultFileShareEmailMessage = CStr(appKey.GetValue("Default fileshare email message", Nothing))
@@ -622,12 +623,12 @@ Public Class SettingsStore
 
 				Dim desktopUploaderLocation_Regedit As Byte() = _
 					DirectCast( _
-						appKey.GetValue("DesktopUploader location", New Byte() {0, 0, 0, 0}), _
+						appKey.GetValue("DesktopUploader location", New Byte() {}), _
 						Byte() _
 					)
 				If desktopUploaderLocation_Regedit.Length = 4 Then
-					Dim x As Int16 = (CUInt(desktopUploaderLocation_Regedit(0)) << 8) + desktopUploaderLocation_Regedit(1)
-					Dim y As Int16 = (CUInt(desktopUploaderLocation_Regedit(2)) << 8) + desktopUploaderLocation_Regedit(3)
+					Dim x As Int16 = (CInt(desktopUploaderLocation_Regedit(0)) << 24 >> 16) + desktopUploaderLocation_Regedit(1)
+					Dim y As Int16 = (CInt(desktopUploaderLocation_Regedit(2)) << 24 >> 16) + desktopUploaderLocation_Regedit(3)
 					_desktopUploaderLocation = New Point(x, y)
 				End If
 				appKey.Close()
