@@ -24,12 +24,12 @@ Public Class ShareFilesDialog
             Windows.Forms.MessageBox.Show("In order to send a fileshare link, an email address must be entered!")
             Exit Sub
         Else
+            _linkOnly = False
             SendFileShareLink(False)
         End If
     End Sub
 
     Private Sub SendFileShareLink(ByVal isLinkOnly As Boolean)
-        _linkOnly = isLinkOnly
         Dim emailAddr As String = txtEmailAddress.Text
         Dim emails() As String = emailAddr.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
         Me._emailAddresses = New List(Of String)
