@@ -107,7 +107,7 @@ Public Class SessionJobsTests
     End Sub
 
     <Fact>
-    Public Sub J9_Preferences_KeepAnUnknownAccountOrADeclinedFolderOpen_AndStoreNeither()
+    Public Sub J9_Preferences_KeepAnUnknownAccountADeclinedOrAnUnlistedFolderOpen_AndStoreNone()
         Dim unused As FAAppContext = RunningApp.Context
         RunningApp.Tray("Preferences...")
         Dim prefs As PreferencesDialog = RunningApp.Dialog(Of PreferencesDialog)()
@@ -117,7 +117,16 @@ Public Class SessionJobsTests
         RunningApp.Answer(prefs, "txtRemoteFolder", "\alice\declined")
         Assert.Equal("The specified path doesn't exist. Would you like to create it?", RunningApp.MessageBoxText(DialogResult.No))
         Assert.False(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() prefs.Visible), 2))
-        Assert.DoesNotContain(CStr(Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("Permanent remote folder")), {"\nobody\x", "\alice\declined"})
+        ' A folder that the server lists but won't open: the stub refuses a name with ":" in it.
+        Directory.CreateDirectory(StubServer.Local("\alice\old:2025"))
+        Try
+            RunningApp.Answer(prefs, "txtRemoteFolder", "\alice\old:2025\x")
+            Assert.StartsWith("Could not list the contents of \alice\old:2025 reason:", RunningApp.MessageBoxText())
+            Assert.False(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() prefs.Visible), 2))
+        Finally
+            Directory.Delete(StubServer.Local("\alice\old:2025"))
+        End Try
+        Assert.DoesNotContain(CStr(Registry.CurrentUser.OpenSubKey(FAAppContext.RegistryRootKey).GetValue("Permanent remote folder")), {"\nobody\x", "\alice\declined", "\alice\old:2025\x"})
         RunningApp.Post(Sub() CType(prefs.Controls.Find("btnCancel", True).Single(), Button).PerformClick())
         Assert.True(RunningApp.WaitFor(Function() Not RunningApp.Send(Function() prefs.Visible)))
     End Sub
