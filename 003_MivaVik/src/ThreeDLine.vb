@@ -53,7 +53,7 @@ Friend Class ThreeDLine
         Dim brushObj As Brush
         Dim sz As SizeF
 
-        graphicsObj = CType(e.Graphics, System.Drawing.Graphics)
+        graphicsObj = e.Graphics
         fontObj = Font
         brushObj = New SolidBrush(ForeColor)
 
