@@ -45,7 +45,6 @@ Friend Class ThreeDLine
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
 
-        Dim drawArea As RectangleF
         Dim drawPoint As Point
         Dim graphicsObj As System.Drawing.Graphics
         Dim sf As StringFormat
@@ -58,7 +57,6 @@ Friend Class ThreeDLine
         brushObj = New SolidBrush(ForeColor)
 
         sf = StringFormat.GenericTypographic
-        drawArea = New RectangleF(0, 0, Width, Height)
 
         sz = graphicsObj.MeasureString(Text, fontObj, Width)
         graphicsObj.DrawString(Text, fontObj, brushObj, 0, 0, sf)

@@ -439,8 +439,6 @@ Friend Class WizardTypeConverter
 
     Public Overloads Overrides Function ConvertTo(ByVal context As ITypeDescriptorContext, ByVal culture As System.Globalization.CultureInfo, ByVal value As Object, ByVal destType As System.Type) As Object
         If (destType Is GetType(InstanceDescriptor) AndAlso TypeOf (value) Is WizardPage) Then
-            Dim wp As WizardPage = CType(value, WizardPage)
-
             Dim ci As System.Reflection.ConstructorInfo = GetType(WizardPage).GetConstructor(New System.Type() {})
 
             ' The descriptor is marked incomplete, so the serializer still writes the page's
