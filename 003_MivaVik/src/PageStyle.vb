@@ -4,7 +4,7 @@
 Public Enum PageStyle As Integer
     eWPS_Interior = 0
     eWPS_Exterior = 1
-    ' The names 001's wizard designer uses: the welcome page is exterior, the others interior.
+    ' Names the startup wizard's designer code uses: the welcome page is exterior, the others interior.
     Welcome = eWPS_Exterior
     Normal = eWPS_Interior
 End Enum

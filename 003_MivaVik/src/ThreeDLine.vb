@@ -64,8 +64,7 @@ Friend Class ThreeDLine
         ' The line is drawn only when caption plus spacing leaves room. Otherwise only the caption
         ' shows.
         If sz.Width + Spacing < Width Then
-            ' A 40.3-wide caption with Spacing 6 starts the line at 46, so a 150-wide control gets
-            ' a 104-wide line.
+            ' The line starts Spacing pixels after the caption and runs to the right edge.
             drawPoint.X = CInt(sz.Width + Spacing)
             ' \ converts the Single height to a whole number before dividing, so a 15.6-pixel
             ' caption puts the line at 16 \ 2 = 8.

@@ -241,7 +241,6 @@ Public Class WizardTemplateDesigner
         Dim sBox As About = New About()
         sBox.IsCallingAssembly = True
         sBox.ShowDialog()
-        ' ShowDialog is modal, so the form is disposed only after it closes.
         sBox.Dispose()
     End Sub
 
