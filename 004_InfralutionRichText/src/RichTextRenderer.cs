@@ -100,8 +100,7 @@ namespace Infralution.RichText {
                 graphics.ReleaseHdc(hdc);
             }
             points[0] = new Point(width, 0);
-            // Converts the device-pixel width from the native host back to world units. For
-            // example, if one world unit covers two device pixels, 200 pixels becomes 100.
+            // Converts the device-pixel width from the native host back to world units.
             graphics.TransformPoints(
                 CoordinateSpace.World, CoordinateSpace.Device, points);
             return points[0].X;
@@ -120,8 +119,7 @@ namespace Infralution.RichText {
             Point[] points = new Point[1];
             points[0] = new Point(width, 0);
             // The caller's width is in world units, but the native host measures in device pixels,
-            // so convert it first. For example, 100 world units at two pixels per unit becomes
-            // 200.
+            // so convert it first.
             graphics.TransformPoints(
                 CoordinateSpace.Device, CoordinateSpace.World, points);
             int calcWidth = points[0].X;
