@@ -120,11 +120,11 @@ Public Class BrowseRemoteFolder
                         parentNode.Nodes.Clear()
 
                         Try
-                            Dim items1 As List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item)
-                            Dim folderItemType As List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item)
-                            items1 = Nothing
-                            folderItemType = Nothing
-                            Dim childs = RenvaTia.Desktop.AlneTro.FAGlobalStore.GetItems(fullPath, Nothing, items1, folderItemType)
+                            Dim folders As List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item)
+                            Dim files As List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item)
+                            folders = Nothing
+                            files = Nothing
+                            Dim childs = RenvaTia.Desktop.AlneTro.FAGlobalStore.GetItems(fullPath, Nothing, folders, files)
                             If childs Is Nothing Then
                                 ' Leaves the whole method, so nothing gets selected.
                                 Return
@@ -249,11 +249,11 @@ Public Class BrowseRemoteFolder
 
             e.Node.Nodes.Clear()
             Try
-                Dim items As List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item)
-                Dim itemType As List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item)
-                items = Nothing
-                itemType = Nothing
-                Dim childs = RenvaTia.Desktop.AlneTro.FAGlobalStore.GetItems(fullPath, Nothing, items, itemType)
+                Dim folders As List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item)
+                Dim files As List(Of RenvaTia.Desktop.AlneTro.MelraTo.Item)
+                folders = Nothing
+                files = Nothing
+                Dim childs = RenvaTia.Desktop.AlneTro.FAGlobalStore.GetItems(fullPath, Nothing, folders, files)
                 If childs Is Nothing Then
                     Return
                 End If
@@ -263,8 +263,8 @@ Public Class BrowseRemoteFolder
                         Continue For
                     End If
 
-                    Dim isFullFolder = String.Compare(child.Type, "folder", True) = 0
-                    If isFullFolder Then
+                    Dim isFolder = String.Compare(child.Type, "folder", True) = 0
+                    If isFolder Then
                         Dim item As New TreeNode(child.Name)
                         item.Name = child.Name
                         item.ImageIndex = 1
