@@ -231,24 +231,24 @@ Public Class DownloadDialog
                 itemList.Add(volItem)
             Next
         ElseIf TypeOf (items) Is MelraTo.Item() Then
-            Dim folders As MelraTo.Item() = DirectCast(items, MelraTo.Item())
-            Dim volItem As New System.Windows.Forms.ListViewItem()
-            volItem.Name = ".."
-            volItem.Text = ".."
+            Dim remoteItems As MelraTo.Item() = DirectCast(items, MelraTo.Item())
+            Dim rowItem As New System.Windows.Forms.ListViewItem()
+            rowItem.Name = ".."
+            rowItem.Text = ".."
             ' The ".." row carries the current path as a String, not an item; double-click uses it
             ' to go up.
-            volItem.Tag = path
-            volItem.SubItems.AddRange(New System.Windows.Forms.ListViewItem.ListViewSubItem() {New System.Windows.Forms.ListViewItem.ListViewSubItem(volItem, String.Empty), New System.Windows.Forms.ListViewItem.ListViewSubItem(volItem, String.Empty)})
+            rowItem.Tag = path
+            rowItem.SubItems.AddRange(New System.Windows.Forms.ListViewItem.ListViewSubItem() {New System.Windows.Forms.ListViewItem.ListViewSubItem(rowItem, String.Empty), New System.Windows.Forms.ListViewItem.ListViewSubItem(rowItem, String.Empty)})
 
-            itemList.Add(volItem)
+            itemList.Add(rowItem)
 
-            For Each folder As MelraTo.Item In folders
-                volItem = New System.Windows.Forms.ListViewItem()
-                volItem.Name = folder.Name
-                volItem.Tag = folder
-                volItem.Text = folder.Name
-                volItem.SubItems.AddRange(New System.Windows.Forms.ListViewItem.ListViewSubItem() {New System.Windows.Forms.ListViewItem.ListViewSubItem(volItem, folder.Size), New System.Windows.Forms.ListViewItem.ListViewSubItem(volItem, folder.DateLastModified)})
-                itemList.Add(volItem)
+            For Each remoteItem As MelraTo.Item In remoteItems
+                rowItem = New System.Windows.Forms.ListViewItem()
+                rowItem.Name = remoteItem.Name
+                rowItem.Tag = remoteItem
+                rowItem.Text = remoteItem.Name
+                rowItem.SubItems.AddRange(New System.Windows.Forms.ListViewItem.ListViewSubItem() {New System.Windows.Forms.ListViewItem.ListViewSubItem(rowItem, remoteItem.Size), New System.Windows.Forms.ListViewItem.ListViewSubItem(rowItem, remoteItem.DateLastModified)})
+                itemList.Add(rowItem)
             Next
         End If
 
