@@ -119,18 +119,18 @@ Public Class AddFilesDialog
                 selectedFilesCount = totalCount.ToString("G")
             End If
 
-            Dim text As String = "B"
+            Dim unit As String = "B"
             Dim coeff As Double = 1.0
             ' Picks the largest binary unit the total reaches. For example, 1572864 bytes is
             ' at least 1048576, so it shows as 1.5 MB.
             If totalSize >= 1073741824.0 Then
-                text = "GB"
+                unit = "GB"
                 coeff = 1073741824
             ElseIf totalSize >= 1048576.0 Then
-                text = "MB"
+                unit = "MB"
                 coeff = 1048576
             ElseIf totalSize >= 1024 Then
-                text = "KB"
+                unit = "KB"
                 coeff = 1024
             End If
 
@@ -139,10 +139,10 @@ Public Class AddFilesDialog
             Dim sz As Double = Math.Round((totalSize / coeff) * 1000) / 1000
 
             If Me.txtTotalSize.IsHandleCreated Then
-                Me.txtTotalSize.Invoke(New AsyncSetTextDelegate(AddressOf Me.SetTotalSize), String.Format("{0} {1}", sz.ToString("G"), text))
+                Me.txtTotalSize.Invoke(New AsyncSetTextDelegate(AddressOf Me.SetTotalSize), String.Format("{0} {1}", sz.ToString("G"), unit))
                 totalSizeOfUpload = Nothing
             Else
-                totalSizeOfUpload = String.Format("{0} {1}", sz.ToString("G"), text)
+                totalSizeOfUpload = String.Format("{0} {1}", sz.ToString("G"), unit)
             End If
         Next
 
