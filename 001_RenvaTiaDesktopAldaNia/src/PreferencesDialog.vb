@@ -50,8 +50,8 @@ Public Class PreferencesDialog
         regsvr32Path = Path.Combine(systemDir, "regsvr32.exe")
         dllPath = Path.Combine(curDir, "FAContextMenu.dll")
 
-        Dim isFrom32System As Boolean = File.Exists(regsvr32Path)
-        Dim isFrom64System As Boolean = File.Exists(dllPath)
+        Dim regsvr32Exists As Boolean = File.Exists(regsvr32Path)
+        Dim dllExists As Boolean = File.Exists(dllPath)
         Dim registerContextMenuCommand As String = Nothing
 
         Try
