@@ -173,7 +173,7 @@ Public Class BrowseRemoteFolder
             Next
 
         Catch ex As Exception
-            Trace.WriteLine(ex.Message.ToString())
+            Trace.WriteLine(ex.Message)
         Finally
 
         End Try
@@ -315,7 +315,7 @@ Public Class BrowseRemoteFolder
                 Next
 
             Catch ex As Exception
-                Trace.WriteLine(ex.Message.ToString())
+                Trace.WriteLine(ex.Message)
             Finally
 
             End Try

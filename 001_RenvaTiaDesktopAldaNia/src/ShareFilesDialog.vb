@@ -35,7 +35,7 @@ Public Class ShareFilesDialog
         Me._emailAddresses = New List(Of String)
         Dim email As String
         For i As Integer = 0 To (emails.Length - 1)
-            email = emails(i).ToString.Trim()
+            email = emails(i).Trim()
             ' Entries shorter than 3 characters after trimming are skipped without a message.
             If (email.Length < 3) Then
                 Continue For
