@@ -116,9 +116,9 @@ Public Class ResultDialog
 	End Sub
 
 	''' <summary>
-	''' The parameterless constructor leaves this at 0 and the main title blank.
+	''' The parameterless constructor leaves this at StandardUpload and the main title blank.
 	''' </summary>
-	Protected _mode As AlneTro.TransferType = CType(0, AlneTro.TransferType)
+	Protected _mode As AlneTro.TransferType = AlneTro.TransferType.StandardUpload
 
 
 End Class
