@@ -28,8 +28,7 @@ Public Class FaxDialog
         If String.IsNullOrEmpty(ext) Then Return False
         ' Only one leading dot is removed, so both "pdf" and ".pdf" are accepted.
         If ext.Chars(0) = "." Then
-            Dim length As Integer = ext.Length
-            ext = Strings.Right(ext, length - 1)
+            ext = Strings.Right(ext, ext.Length - 1)
         End If
 
         Dim arr() As String = Split(GetValidFaxFileTypes(), ",")

@@ -84,8 +84,7 @@ Public Class ShareFilesDialog
         Get
             ' _emailAddresses is Nothing until a send or link-only click has run the split, so
             ' read this only after the dialog returns OK.
-            Dim aryEmailList() As String = Me._emailAddresses.ToArray()
-            Return String.Join(",", aryEmailList)
+            Return String.Join(",", Me._emailAddresses.ToArray())
         End Get
     End Property
 
