@@ -25,7 +25,7 @@ Partial Public Class FAAppContext
     Private Shared contextMenuFSDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RenvaTia", "FAContextMenu", "Commands")
     Private Shared ctxMenuFiles() As String
     Private Shared ctxMenuUploadAction As TransferType
-    Private Shared _isFirstAction As Boolean = False
+    Private Shared _firstActionDone As Boolean = False
 
     Private Shared _currentContext As FAAppContext = Nothing
 
@@ -150,8 +150,8 @@ Partial Public Class FAAppContext
 
         InitializeUI()
 
-        Dim tryFadDB As New AldaNiaDBWrapper
-        tryFadDB.InitUpoadDB()
+        Dim aldaNiaDB As New AldaNiaDBWrapper
+        aldaNiaDB.InitUpoadDB()
 
         'watch the commands folder for command files written by the Explorer Context Menu
         contextMenuFSWatcher = New FileSystemWatcher()
@@ -301,12 +301,12 @@ Partial Public Class FAAppContext
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub AsyncHandleContextMenuUpload(ByVal obj As Object)
-        Dim checkProgressUpdate As Boolean
+        Dim transferInProgress As Boolean
 
         ' Checks if there is any transfer currently going on.
-        checkProgressUpdate = FAGlobalStore.InProgress()
+        transferInProgress = FAGlobalStore.InProgress()
 
-        If checkProgressUpdate Then
+        If transferInProgress Then
             Return
         Else
             'Check to see if there are any open dialogs! If so, exit the function and don't touch the progress control.
@@ -466,16 +466,16 @@ Partial Public Class FAAppContext
         Dim assemblyVersion As String = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString()
         splitStr = Split(assemblyVersion, ".")
 
-        Dim versionStrInt As Long = 0
+        Dim assemblyVersionNumber As Long = 0
 
         'version number: multiply each element in the ver order, as above
         If splitStr.Length >= 3 Then
 
-            versionStrInt = (CLng(splitStr(0)) * 1000000000000000L) + (CLng(splitStr(1)) * 10000000000L) + (CLng(splitStr(2)) * 100000L)
+            assemblyVersionNumber = (CLng(splitStr(0)) * 1000000000000000L) + (CLng(splitStr(1)) * 10000000000L) + (CLng(splitStr(2)) * 100000L)
 
             'if the build number is there, add it
             If splitStr.Length = 4 Then
-                versionStrInt += CLng(splitStr(3))
+                assemblyVersionNumber += CLng(splitStr(3))
             End If
 
         Else
@@ -485,16 +485,16 @@ Partial Public Class FAAppContext
 
         'if the current download version is newer than the assembly version, pop up a dialog box asking for them 
         'to update, and download the setup!
-        If versionNumber > versionStrInt Then
+        If versionNumber > assemblyVersionNumber Then
 
             ' Changes in Version 3.0.0.18
             ' Will only prompt for an upgrade when it is available. Once availabe, will ask user to proceed.
 
             Dim promptMessage As String = String.Format("There is a newer version available: " & currentDownloadVersion & ", Would you like to download? Depending on your internet connection, this might take several minutes.")
 
-            Dim result2 As System.Windows.Forms.DialogResult = MessageBox.Show(promptMessage, "New Version Alert", MessageBoxButtons.YesNo)
+            Dim answer As System.Windows.Forms.DialogResult = MessageBox.Show(promptMessage, "New Version Alert", MessageBoxButtons.YesNo)
 
-            If result2 = System.Windows.Forms.DialogResult.Yes Then
+            If answer = System.Windows.Forms.DialogResult.Yes Then
 
                 ' Start download on user's desktop and run it there.
                 Dim downloadFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
@@ -670,10 +670,10 @@ Partial Public Class FAAppContext
                     End If
                 Next
 
-                Dim faxDialogResult As FaxDialog = New FaxDialog(fileSet)
+                Dim faxDlg As FaxDialog = New FaxDialog(fileSet)
 
-                Dim dialogResult2 As DialogResult = faxDialogResult.ShowDialog()
-                faxDialogResult.Dispose()
+                Dim dialogResult2 As DialogResult = faxDlg.ShowDialog()
+                faxDlg.Dispose()
                 Exit Sub
 
             Case Else
@@ -870,9 +870,9 @@ Partial Public Class FAAppContext
             Dim useDefaults As Boolean = False
 
             'if the first action ever, always ask them what they want to do. Before, never ask again after 'being asked
-            If Not _isFirstAction Then
+            If Not _firstActionDone Then
                 displayUploadDialog = True
-                _isFirstAction = True
+                _firstActionDone = True
             Else
                 'if the user wants the program to remember their actions, and the user has instigated an action previously,
                 'then simulate the canceling of the uploade action dialog by settings display upload dialogu  = false (skipDialog boolean),
@@ -1139,9 +1139,9 @@ Partial Public Class FAAppContext
         'the result of a failure is going to be unique depending on the use case
         Dim expression As String = "^[a-zA-Z][\w\.-]*[a-zA-Z0-9]@[a-zA-Z0-9][\w\.-]*[a-zA-Z0-9]\.[a-zA-Z][a-zA-Z\.]*[a-zA-Z]$"
 
-        Dim notEmailMatch As Match = Regex.Match(emailAddress, expression)
+        Dim emailMatch As Match = Regex.Match(emailAddress, expression)
 
-        If Not notEmailMatch.Success Then
+        If Not emailMatch.Success Then
             Return False
         End If
 
