@@ -687,7 +687,7 @@ Partial Public Class FAAppContext
                     Exit Sub
                 End If
 
-                resultDlg = New ResultDialog(CType(transferControl.TransferType, TransferType))
+                resultDlg = New ResultDialog(transferControl.TransferType)
                 resultDlg.TransferResult = transferControl
 
 
@@ -857,7 +857,7 @@ Partial Public Class FAAppContext
                 hasFolder = True
             End If
 
-            dropFileArray.Add(New UploadFileItem(fname.ToString))
+            dropFileArray.Add(New UploadFileItem(fname))
         Next
 
         Dim uploadMode As TransferType = Nothing
