@@ -672,7 +672,7 @@ Partial Public Class FAAppContext
 
                 Dim faxDlg As FaxDialog = New FaxDialog(fileSet)
 
-                Dim dialogResult2 As DialogResult = faxDlg.ShowDialog()
+                faxDlg.ShowDialog()
                 faxDlg.Dispose()
                 Exit Sub
 
@@ -780,17 +780,13 @@ Partial Public Class FAAppContext
         ' Check if the user configured the app to use a permanent remote folder, then 
         ' automatically send files to that remote folder in the server.
         If Not String.IsNullOrEmpty(FAGlobalStore.SettingsStore.PermanentRemoteFolder) And FAGlobalStore.SettingsStore.UsePermanentRemoteFolder Then
-            Dim remoteFolder As String = FAGlobalStore.SettingsStore.PermanentRemoteFolder
-
-            Return remoteFolder
+            Return FAGlobalStore.SettingsStore.PermanentRemoteFolder
         Else
 
             Dim browseRemote As BrowseRemoteFolder = New BrowseRemoteFolder()
-            Dim def As DialogResult = browseRemote.ShowDialog()
 
-            If def = DialogResult.OK Then
-                Dim remoteFolder As String = browseRemote.SelectedPath
-                Return remoteFolder
+            If browseRemote.ShowDialog() = DialogResult.OK Then
+                Return browseRemote.SelectedPath
             Else
                 Return Nothing
             End If
