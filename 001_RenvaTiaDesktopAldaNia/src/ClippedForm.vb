@@ -139,11 +139,11 @@ Public Class ClippedForm
             oldBitmap = Win32Api.SelectObject(memDC, hBitmap)
 
             Dim bitMapSize As New Win32Api.Size(bitmap.Width, bitmap.Height)
-            Dim locationOfForm As New Win32Api.Point(0, 0)
+            Dim sourceOrigin As New Win32Api.Point(0, 0)
             ' The destination is the form's current screen position, and the source is read from
             ' bitmap origin (0, 0). The window takes the bitmap's size, so a 200x100 bitmap gives
             ' a 200x100 window.
-            Dim pointSource As New Win32Api.Point(Left, Top)
+            Dim formLocation As New Win32Api.Point(Left, Top)
             Dim blend As New Win32Api.BLENDFUNCTION
             blend.BlendOp = Win32Api.AC_SRC_OVER
             blend.BlendFlags = 0
@@ -152,7 +152,7 @@ Public Class ClippedForm
             blend.SourceConstantAlpha = opacity
             blend.AlphaFormat = Win32Api.AC_SRC_ALPHA
 
-            Win32Api.UpdateLayeredWindow(Handle, screenDC, pointSource, bitMapSize, memDC, locationOfForm, 0, blend, Win32Api.ULW_ALPHA)
+            Win32Api.UpdateLayeredWindow(Handle, screenDC, formLocation, bitMapSize, memDC, sourceOrigin, 0, blend, Win32Api.ULW_ALPHA)
             ' Stored only after the update call returns without throwing.
             _clipBitmap = bitmap
 
