@@ -128,7 +128,7 @@ Public Class FAStartupWizard
 
     Private Sub btnLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLogin.Click
 
-        Dim errorTxt As String = String.Empty
+        Dim token As String = String.Empty
         lblLoginStatus.Text = "Logging on, please wait..."
         Me.Cursor = Cursors.WaitCursor
         ' Lets the status text and wait cursor paint before the blocking login call.
@@ -136,13 +136,13 @@ Public Class FAStartupWizard
         Application.DoEvents()
 
         Try
-            errorTxt = RenvaTia.Desktop.AlneTro.FAGlobalStore.LoginToRenvaTia(txtUserName.Text, txtPassword.Text, False)
+            token = RenvaTia.Desktop.AlneTro.FAGlobalStore.LoginToRenvaTia(txtUserName.Text, txtPassword.Text, False)
         Catch ex As Exception
             MessageBox.Show(ex.Message, RenvaTia.Desktop.AlneTro.FAGlobalStore.ApplicationTitle, MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
         End Try
         ' A non-empty return is the session token and means success; empty, or an exception, means
         ' failure.
-        If Not String.IsNullOrEmpty(errorTxt) Then
+        If Not String.IsNullOrEmpty(token) Then
             Dim key As Microsoft.Win32.RegistryKey
             key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\\RenvaTia")
             If chRememberUserName.Checked Then
@@ -166,7 +166,7 @@ Public Class FAStartupWizard
             End If
 
             ' The global store gets the credentials whatever the remember boxes say.
-            RenvaTia.Desktop.AlneTro.FAGlobalStore.gsToken = errorTxt
+            RenvaTia.Desktop.AlneTro.FAGlobalStore.gsToken = token
             RenvaTia.Desktop.AlneTro.FAGlobalStore.gsUserName = txtUserName.Text
             RenvaTia.Desktop.AlneTro.FAGlobalStore.gsPassword = txtPassword.Text
             tbLoginPage.HasNextButton = True
@@ -181,7 +181,7 @@ Public Class FAStartupWizard
         Application.DoEvents()
 
 
-        If Not String.IsNullOrEmpty(errorTxt) Then
+        If Not String.IsNullOrEmpty(token) Then
             ' On Success goto next page
             FAFirstRunWizard.GotoPage(3)
             tbStartupOptions.HasNextButton = False
