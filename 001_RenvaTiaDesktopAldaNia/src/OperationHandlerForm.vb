@@ -223,9 +223,9 @@ Public Class OperationHandlerForm
 
     Private Sub ShowProgressWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowProgressWindowToolStripMenuItem.Click
         ' Does nothing when no progress display exists.
-        Dim anApp As ProgressForm = FAAppContext.CurrentProgressDisplay
-        If anApp IsNot Nothing Then
-            anApp.Show()
+        Dim progressDisplay As ProgressForm = FAAppContext.CurrentProgressDisplay
+        If progressDisplay IsNot Nothing Then
+            progressDisplay.Show()
         End If
     End Sub
 End Class
