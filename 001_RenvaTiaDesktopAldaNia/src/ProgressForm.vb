@@ -64,10 +64,10 @@ Public Class ProgressForm
         ' ProgressBar.Value throws outside its 0 to 100 range, so both percents must stay within
         ' it.
         Me.pbarCurrent.Value = CType(uploadProgressInfo.CurrentProgressPercent, Integer)
-        Me.pbarTotal.Value = CType(uploadProgressInfo.TotalProgressPercent, Integer)
-        Me.lblCurrentProgressValue.Text = CType(CType(uploadProgressInfo.CurrentProgressPercent, Integer), String).ToString + " %"
-        Me.lblTotalProgressValue.Text = CType(CType(uploadProgressInfo.TotalProgressPercent, Integer), String).ToString + " %"
-        Me.lblUploadedValue.Text = String.Format("{0} {1}", CType(uploadProgressInfo.TotalSentBytes, Long).ToString("G", CultureInfo.CurrentCulture), IIf((uploadProgressInfo.TotalSentBytes > 1), "bytes", "byte"))
+        Me.pbarTotal.Value = uploadProgressInfo.TotalProgressPercent
+        Me.lblCurrentProgressValue.Text = CType(CType(uploadProgressInfo.CurrentProgressPercent, Integer), String) + " %"
+        Me.lblTotalProgressValue.Text = CType(uploadProgressInfo.TotalProgressPercent, String) + " %"
+        Me.lblUploadedValue.Text = String.Format("{0} {1}", uploadProgressInfo.TotalSentBytes.ToString("G", CultureInfo.CurrentCulture), IIf((uploadProgressInfo.TotalSentBytes > 1), "bytes", "byte"))
         If uploadProgressInfo.CurrentSpeed <= 0 Then
             Me.lblUploadSpeedValue.Text = String.Empty
         Else
