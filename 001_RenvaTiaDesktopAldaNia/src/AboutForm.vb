@@ -12,9 +12,8 @@ Public Class AboutForm
         Dim major As Int32 = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.Major
         Dim minor As Int32 = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.Minor
         Dim build As Int32 = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.Build
-        Dim version As Int32 = (major * 1000) + (minor * 100) + (build * 10)
 
-        AppVersion = version
+        AppVersion = (major * 1000) + (minor * 100) + (build * 10)
     End Function
 
     ''' <summary>

@@ -86,8 +86,7 @@ Public Class FAWindowIPC
         MyBase.WndProc(m)
     End Sub
     Private Sub ShowFileBrowser()
-        Dim faApp As FAAppContext = FAAppContext.CurrentContext
-        faApp.ShowFileBrowserForm()
+        FAAppContext.CurrentContext.ShowFileBrowserForm()
     End Sub
 
 #End Region    'Public Functions
