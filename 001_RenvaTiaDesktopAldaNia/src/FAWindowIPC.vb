@@ -31,7 +31,7 @@ Public Class FAWindowIPC
     Private Declare Function FindWindowA Lib "user32" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
     Private Declare Function PostMessageA Lib "user32" (ByVal hwnd As IntPtr, ByVal wMsg As IntPtr, ByVal wParam As Int32, ByVal lParam As Int32) As IntPtr
 
-    ' Off Windows no window list or message queue is shared between processes. Stand-in: a window
+    ' Off Windows no window list or message queue is shared between processes. Instead, a window
     ' registered under a caption is a file of that name in the user's profile holding its handle, and
     ' a message posted to it is a file "<handle>.<message>" there, which the owner's watcher hands to
     ' WndProc on the thread that created the window.
