@@ -247,10 +247,10 @@ Public Class FileBrowserControl
         End If
 
         Dim arrayLen As Integer
-        Dim dirArr() As AlneTro.IBrowserTreeItem = Nothing
-        Dim dirList As New List(Of AlneTro.IBrowserTreeItem)
-        Dim childArray() As AlneTro.IBrowserTreeItem = Nothing
-        Dim childList As New List(Of AlneTro.IBrowserTreeItem)
+        Dim fileArray() As AlneTro.IBrowserTreeItem = Nothing
+        Dim fileList As New List(Of AlneTro.IBrowserTreeItem)
+        Dim folderArray() As AlneTro.IBrowserTreeItem = Nothing
+        Dim folderList As New List(Of AlneTro.IBrowserTreeItem)
 
         If (sourceList IsNot Nothing) Then
             arrayLen = sourceList.Count
@@ -261,11 +261,11 @@ Public Class FileBrowserControl
                 Return sourceList.ToArray()
             Else
                 For Each aChild As AlneTro.IBrowserTreeItem In sourceList
-                    ' Folders go into childList and files into dirList.
+                    ' Folders go into folderList and files into fileList.
                     If (aChild.IsFolder) Then
-                        childList.Add(aChild)
+                        folderList.Add(aChild)
                     Else
-                        dirList.Add(aChild)
+                        fileList.Add(aChild)
                     End If
                 Next aChild
             End If
@@ -278,9 +278,9 @@ Public Class FileBrowserControl
             Else
                 For Each aChild As AlneTro.IBrowserTreeItem In sourceArray
                     If (aChild.IsFolder) Then
-                        childList.Add(aChild)
+                        folderList.Add(aChild)
                     Else
-                        dirList.Add(aChild)
+                        fileList.Add(aChild)
                     End If
                 Next
             End If
@@ -288,61 +288,61 @@ Public Class FileBrowserControl
 
         Dim iRet As Integer = 0
 
-        If (dirList.Count > 0) Then
-            dirArr = dirList.ToArray()
+        If (fileList.Count > 0) Then
+            fileArray = fileList.ToArray()
         End If
-        If ((dirArr IsNot Nothing) AndAlso (dirArr.Length > 1)) Then
-            QuickSort(dirArr, 0, dirArr.Length - 1)
-        End If
-
-        If (childList.Count > 0) Then
-
-            childArray = childList.ToArray()
-        End If
-        If ((childArray IsNot Nothing) AndAlso (childArray.Length > 1)) Then
-            QuickSort(childArray, 0, childArray.Length - 1)
+        If ((fileArray IsNot Nothing) AndAlso (fileArray.Length > 1)) Then
+            QuickSort(fileArray, 0, fileArray.Length - 1)
         End If
 
-        If (dirArr IsNot Nothing) Then
-            iRet += dirArr.Length
+        If (folderList.Count > 0) Then
+
+            folderArray = folderList.ToArray()
         End If
-        If (childArray IsNot Nothing) Then
-            iRet += childArray.Length
+        If ((folderArray IsNot Nothing) AndAlso (folderArray.Length > 1)) Then
+            QuickSort(folderArray, 0, folderArray.Length - 1)
+        End If
+
+        If (fileArray IsNot Nothing) Then
+            iRet += fileArray.Length
+        End If
+        If (folderArray IsNot Nothing) Then
+            iRet += folderArray.Length
         End If
 
         If (_sortDirection = ComponentModel.ListSortDirection.Ascending) Then
-            If (dirArr IsNot Nothing) Then
-                If (childArray Is Nothing) Then
-                    Return (dirArr)
+            If (fileArray IsNot Nothing) Then
+                If (folderArray Is Nothing) Then
+                    Return (fileArray)
                 Else
                     Dim copy As Integer = 0
-                    Dim iD1Length As Integer = childArray.Length
+                    Dim iD1Length As Integer = folderArray.Length
                     ' Grows the folder array to the combined length and appends the files. With 3
                     ' folders and 2 files, iRet = 5, the array is resized to indices 0..4, and the
                     ' files land at 3 and 4.
-                    ReDim Preserve childArray(iRet - 1)
-                    For Each it As IBrowserTreeItem In dirArr
-                        childArray(iD1Length + copy) = it
+                    ReDim Preserve folderArray(iRet - 1)
+                    For Each it As IBrowserTreeItem In fileArray
+                        folderArray(iD1Length + copy) = it
                         copy += 1
                     Next
                 End If
             End If
-            Return (childArray)
+            Return (folderArray)
         Else 'Descending
-            If (childArray IsNot Nothing) Then
-                If (dirArr Is Nothing) Then
-                    Return (childArray)
+            If (folderArray IsNot Nothing) Then
+                If (fileArray Is Nothing) Then
+                    Return (folderArray)
                 Else
                     Dim copy As Integer = 0
-                    Dim iD1Length As Integer = dirArr.Length
-                    ReDim Preserve dirArr(iRet - 1)
-                    For Each it As IBrowserTreeItem In childArray
-                        dirArr(iD1Length + copy) = it
+                    Dim iD1Length As Integer = fileArray.Length
+                    ReDim Preserve fileArray(iRet - 1)
+                    For Each it As IBrowserTreeItem In folderArray
+                        fileArray(iD1Length + copy) = it
                         copy += 1
                     Next
                 End If
             End If
-            Return (dirArr)
+            Return (fileArray)
         End If
 
     End Function
