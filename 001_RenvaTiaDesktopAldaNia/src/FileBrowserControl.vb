@@ -559,9 +559,9 @@ Public Class FileBrowserControl
 #Region "Renamed methods"
 
     ''' <summary>
-    ''' The local names differ from the parameters they fill. SelectedItems receives the highlighted
-    ''' but unchecked items, and HighlightedItems every highlighted item. fileCount and folderCount
-    ''' start as checked counts; selectedFileCount and selectedDirCount return highlighted counts.
+    ''' HighlightedItems receives every highlighted item, and notCheckedSelectedItems those of them
+    ''' left unchecked. fileCount and folderCount start as checked counts; selectedFileCount and
+    ''' selectedDirCount return highlighted counts.
     ''' </summary>
     Public Function GetSelectionList(ByVal opName As String, _
                                     ByRef fileCount As Integer, _
@@ -574,13 +574,13 @@ Public Class FileBrowserControl
         Dim iFolderId As Integer = 0
         Dim aDR As DialogResult
         Dim ActionItems As List(Of IBrowserTreeItem)
-        Dim allCheckedItems As New List(Of IBrowserTreeItem)
-        Dim SelectedItems As New List(Of IBrowserTreeItem)
+        Dim notSelectedCheckedItems As New List(Of IBrowserTreeItem)
+        Dim notCheckedSelectedItems As New List(Of IBrowserTreeItem)
         Dim HighlightedItems As New List(Of IBrowserTreeItem)
         Dim CheckedItems As New List(Of IBrowserTreeItem)
 
         Dim aString As String
-        CollectCheckedSelectedItems(filesTreeControl.RootItem, False, allCheckedItems, SelectedItems, HighlightedItems, CheckedItems, iTotalFiles, iTotalFolders, selectedFileCount, selectedDirCount, iFolderId, skipProtectedItems)
+        CollectCheckedSelectedItems(filesTreeControl.RootItem, False, notSelectedCheckedItems, notCheckedSelectedItems, HighlightedItems, CheckedItems, iTotalFiles, iTotalFolders, selectedFileCount, selectedDirCount, iFolderId, skipProtectedItems)
         fileCount = iTotalFiles
         folderCount = iTotalFolders
 
@@ -589,18 +589,18 @@ Public Class FileBrowserControl
         ' asking.
         If (HasCheckBoxes) Then
             If ((iTotalFiles + iTotalFolders > 0) AndAlso (Not silent)) Then ' there is something to be processed  
-                If (SelectedItems.Count > 0) Then
+                If (notCheckedSelectedItems.Count > 0) Then
                     aDR = DialogResult.OK
                     aString = String.Format("You have items that are selected with the checkmark AND you have an item that is highlighted,{0}but not checked.{1}{2}Continue with all of the items selected?{3}   (Note: choosing {4}No{5} will do this action only on the Checked items)", vbNewLine, vbNewLine, vbNewLine, vbNewLine, ControlChars.Quote, ControlChars.Quote)
                     aDR = MessageBox.Show(aString, opName, MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
                     If (aDR = DialogResult.Yes) Then
-                        CheckedItems.AddRange(SelectedItems)
+                        CheckedItems.AddRange(notCheckedSelectedItems)
                         fileCount += selectedFileCount
                         folderCount += selectedDirCount
                     End If
                 End If
             Else
-                CheckedItems.AddRange(SelectedItems)
+                CheckedItems.AddRange(notCheckedSelectedItems)
                 fileCount += selectedFileCount
                 folderCount += selectedDirCount
             End If
@@ -609,7 +609,7 @@ Public Class FileBrowserControl
             ' isSameFolder is not assigned.
             fileCount = selectedFileCount
             folderCount = selectedDirCount
-            Return (SelectedItems)
+            Return (notCheckedSelectedItems)
         End If
 
         ' Also True when nothing was chosen, since folderId is still 0.
@@ -754,14 +754,14 @@ Public Class FileBrowserControl
         Dim iTotalFiles As Integer = 0
         Dim iTotalFolders As Integer = 0
         Dim iDirFolderId As Integer = 0
-        Dim notCheckedItems As New List(Of IBrowserTreeItem)
+        Dim notCheckedSelectedItems As New List(Of IBrowserTreeItem)
         Dim SelectedItems As New List(Of IBrowserTreeItem)
         Dim CheckedItems As New List(Of IBrowserTreeItem)
         Dim iSelectedFileCount As Integer = 0
         Dim iSelectedDirCount As Integer = 0
-        Dim allCheckedItems As New List(Of IBrowserTreeItem)
+        Dim notSelectedCheckedItems As New List(Of IBrowserTreeItem)
 
-        CollectCheckedSelectedItems(filesTreeControl.RootItem, False, allCheckedItems, notCheckedItems, SelectedItems, CheckedItems, iTotalFiles, iTotalFolders, iSelectedFileCount, iSelectedDirCount, iDirFolderId, False)
+        CollectCheckedSelectedItems(filesTreeControl.RootItem, False, notSelectedCheckedItems, notCheckedSelectedItems, SelectedItems, CheckedItems, iTotalFiles, iTotalFolders, iSelectedFileCount, iSelectedDirCount, iDirFolderId, False)
         Dim countCheckedItem As Integer = (CheckedItems.Count + SelectedItems.Count)
         If ((iSelectedFileCount + iSelectedDirCount) <> 1) Then
             If (Not String.IsNullOrEmpty(errorMessage)) Then
