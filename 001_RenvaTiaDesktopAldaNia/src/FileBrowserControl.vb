@@ -573,7 +573,6 @@ Public Class FileBrowserControl
         Dim iTotalFolders As Integer = 0
         Dim iFolderId As Integer = 0
         Dim aDR As DialogResult
-        Dim ActionItems As List(Of IBrowserTreeItem)
         Dim notSelectedCheckedItems As New List(Of IBrowserTreeItem)
         Dim notCheckedSelectedItems As New List(Of IBrowserTreeItem)
         Dim HighlightedItems As New List(Of IBrowserTreeItem)
@@ -615,9 +614,7 @@ Public Class FileBrowserControl
         ' Also True when nothing was chosen, since folderId is still 0.
         isSameFolder = (iFolderId >= 0)
 
-        ActionItems = CheckedItems
-
-        Return (ActionItems)
+        Return (CheckedItems)
 
     End Function
 
@@ -762,7 +759,6 @@ Public Class FileBrowserControl
         Dim notSelectedCheckedItems As New List(Of IBrowserTreeItem)
 
         CollectCheckedSelectedItems(filesTreeControl.RootItem, False, notSelectedCheckedItems, notCheckedSelectedItems, SelectedItems, CheckedItems, iTotalFiles, iTotalFolders, iSelectedFileCount, iSelectedDirCount, iDirFolderId, False)
-        Dim countCheckedItem As Integer = (CheckedItems.Count + SelectedItems.Count)
         If ((iSelectedFileCount + iSelectedDirCount) <> 1) Then
             If (Not String.IsNullOrEmpty(errorMessage)) Then
                 MessageBox.Show(errorMessage)
@@ -1057,8 +1053,6 @@ Public Class FileBrowserControl
 
         If (aNode Is Nothing) Then Return True
         If (aNode.VirtualTreeRow Is Nothing) Then Return True
-
-        Dim nodeitem As IBrowserTreeItem = aNode
 
         ' Only expanded folders descend. Children are read before this node refreshes, so the
         ' recursion uses the pre-refresh list, and each child refreshes before its parent.
