@@ -103,19 +103,19 @@ Public Class FileBrowserControl
     End Function 'dateCompareFunc
 
     ''' <summary>
-    ''' Sorts strArray from intBottom to intTop in place, using the middle element as pivot. Column
+    ''' Sorts itemArray from intBottom to intTop in place, using the middle element as pivot. Column
     ''' and direction come from _sortColumnID and _sortDirection, so set those first. Text keys are
     ''' compared lower-cased. Descending flips each comparison rather than reversing afterwards.
     ''' Items with equal keys may change order.
     ''' </summary>
-    Private Sub QuickSort(ByVal strArray() As IBrowserTreeItem, ByVal intBottom As Integer, ByVal intTop As Integer)
+    Private Sub QuickSort(ByVal itemArray() As IBrowserTreeItem, ByVal intBottom As Integer, ByVal intTop As Integer)
 
         'Assign section bottom and top section values
         Dim BottomSectionCounter As Integer = intBottom
         Dim TopSectionCounter As Integer = intTop
 
         'Set the section pivot point value
-        Dim Pivot As IBrowserTreeItem = strArray((intBottom + intTop) \ 2)
+        Dim Pivot As IBrowserTreeItem = itemArray((intBottom + intTop) \ 2)
 
         ' The inner scans stop at intTop and intBottom, so they never read outside the section
         ' even when every key lies on one side of the pivot. For example, with five items, bottom
@@ -127,40 +127,40 @@ Public Class FileBrowserControl
                 Case ComponentModel.ListSortDirection.Ascending
                     Select Case _sortColumnID
                         Case AlneTro.SortColumnID.Name
-                            Do While ((strArray(BottomSectionCounter).Name.ToLower() < Pivot.Name.ToLower()) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).Name.ToLower() < Pivot.Name.ToLower()) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.Sizes
-                            Do While ((strArray(BottomSectionCounter).Size < Pivot.Size) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).Size < Pivot.Size) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.FileType
-                            Do While ((strArray(BottomSectionCounter).ItemType.ToLower() < Pivot.ItemType.ToLower()) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).ItemType.ToLower() < Pivot.ItemType.ToLower()) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.LastModified
                             ' dateCompareFunc returns only -1, 0 or 1, so testing for = -1 or = 1
                             ' is enough.
-                            Do While ((dateCompareFunc(strArray(BottomSectionCounter).LastModified, Pivot.LastModified) = -1) And (BottomSectionCounter < intTop))
+                            Do While ((dateCompareFunc(itemArray(BottomSectionCounter).LastModified, Pivot.LastModified) = -1) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                     End Select
                 Case Else '.Descending
                     Select Case _sortColumnID
                         Case AlneTro.SortColumnID.Name
-                            Do While ((strArray(BottomSectionCounter).NameValue.ToLower() > Pivot.NameValue.ToLower()) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).NameValue.ToLower() > Pivot.NameValue.ToLower()) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.Sizes
-                            Do While ((strArray(BottomSectionCounter).Size > Pivot.Size) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).Size > Pivot.Size) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.FileType
-                            Do While ((strArray(BottomSectionCounter).ItemType.ToLower() > Pivot.ItemType.ToLower()) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).ItemType.ToLower() > Pivot.ItemType.ToLower()) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.LastModified
-                            Do While ((dateCompareFunc(strArray(BottomSectionCounter).LastModified, Pivot.LastModified) = 1) And (BottomSectionCounter < intTop))
+                            Do While ((dateCompareFunc(itemArray(BottomSectionCounter).LastModified, Pivot.LastModified) = 1) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                     End Select
@@ -171,38 +171,38 @@ Public Class FileBrowserControl
                 Case ComponentModel.ListSortDirection.Ascending
                     Select Case _sortColumnID
                         Case AlneTro.SortColumnID.Name
-                            Do While ((Pivot.NameValue.ToLower() < strArray(TopSectionCounter).NameValue.ToLower()) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.NameValue.ToLower() < itemArray(TopSectionCounter).NameValue.ToLower()) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.Sizes
-                            Do While ((Pivot.Size < strArray(TopSectionCounter).Size) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.Size < itemArray(TopSectionCounter).Size) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.FileType
-                            Do While ((Pivot.ItemType.ToLower() < strArray(TopSectionCounter).ItemType.ToLower()) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.ItemType.ToLower() < itemArray(TopSectionCounter).ItemType.ToLower()) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.LastModified
-                            Do While ((dateCompareFunc(Pivot.LastModified, strArray(TopSectionCounter).LastModified) = -1) And (TopSectionCounter > intBottom))
+                            Do While ((dateCompareFunc(Pivot.LastModified, itemArray(TopSectionCounter).LastModified) = -1) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                     End Select
                 Case Else
                     Select Case _sortColumnID
                         Case AlneTro.SortColumnID.Name
-                            Do While ((Pivot.NameValue.ToLower() > strArray(TopSectionCounter).NameValue.ToLower()) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.NameValue.ToLower() > itemArray(TopSectionCounter).NameValue.ToLower()) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.Sizes
-                            Do While ((Pivot.Size > strArray(TopSectionCounter).Size) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.Size > itemArray(TopSectionCounter).Size) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.FileType
-                            Do While ((Pivot.ItemType.ToLower() > strArray(TopSectionCounter).ItemType.ToLower()) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.ItemType.ToLower() > itemArray(TopSectionCounter).ItemType.ToLower()) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.LastModified
-                            Do While ((dateCompareFunc(Pivot.LastModified, strArray(TopSectionCounter).LastModified) = 1) And (TopSectionCounter > intBottom))
+                            Do While ((dateCompareFunc(Pivot.LastModified, itemArray(TopSectionCounter).LastModified) = 1) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                     End Select
@@ -211,9 +211,9 @@ Public Class FileBrowserControl
             'Swap Values here or adjust indexes as appropriate.
             If BottomSectionCounter < TopSectionCounter Then
                 Dim TempObj As IBrowserTreeItem
-                TempObj = strArray(BottomSectionCounter)
-                strArray(BottomSectionCounter) = strArray(TopSectionCounter)
-                strArray(TopSectionCounter) = TempObj
+                TempObj = itemArray(BottomSectionCounter)
+                itemArray(BottomSectionCounter) = itemArray(TopSectionCounter)
+                itemArray(TopSectionCounter) = TempObj
             End If
             ' Both counters step past the swapped pair. Once they cross,
             ' intBottom..TopSectionCounter and BottomSectionCounter..intTop are left to sort.
@@ -225,12 +225,12 @@ Public Class FileBrowserControl
 
         'Sort the section from intBottom to TopSectionCounter recursively
         If (intBottom < TopSectionCounter) Then
-            QuickSort(strArray, intBottom, TopSectionCounter)
+            QuickSort(itemArray, intBottom, TopSectionCounter)
         End If
 
         'Sort the section from BottomSectionCounter to intTop recursively
         If (BottomSectionCounter < intTop) Then
-            QuickSort(strArray, BottomSectionCounter, intTop)
+            QuickSort(itemArray, BottomSectionCounter, intTop)
         End If
     End Sub 'QuickSort
 
@@ -1174,8 +1174,8 @@ Public Class FileBrowserControl
     ''' case-sensitive.
     ''' </summary>
     Public Function GetTreeRowByPath(ByVal aPath As String) As Infralution.Controls.VirtualTree.Row
-        Dim rowAsSelection As Infralution.Controls.VirtualTree.Row = filesTreeControl.RootRow
-        Dim prevRow As Infralution.Controls.VirtualTree.Row = Nothing
+        Dim currentRow As Infralution.Controls.VirtualTree.Row = filesTreeControl.RootRow
+        Dim foundRow As Infralution.Controls.VirtualTree.Row = Nothing
         If (aPath Is Nothing) Then
             Return (Nothing)
         End If
@@ -1194,31 +1194,31 @@ Public Class FileBrowserControl
             aPath = aPath.Substring(0, aPath.Length - 1)
         End If
         Do While True
-            Dim treeItem As IBrowserTreeItem = rowAsSelection.Item
+            Dim treeItem As IBrowserTreeItem = currentRow.Item
             If (treeItem Is Nothing = False) Then
                 If (Object.Equals(treeItem.Path, aPath)) Then
-                    prevRow = rowAsSelection
+                    foundRow = currentRow
                     Exit Do
                 End If
                 If (treeItem.ChildrenLoaded) Then
                     Dim child As IBrowserTreeItem = Nothing
                     Dim iIndex As Integer
-                    For iIndex = 0 To rowAsSelection.ChildItems.Count - 1
+                    For iIndex = 0 To currentRow.ChildItems.Count - 1
                         ' The longest matching path wins, so a root such as "/" does not hide the home folder beside it.
-                        If (aPath.StartsWith(CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem).Path, StringComparison.OrdinalIgnoreCase)) AndAlso (child Is Nothing OrElse CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem).Path.Length > child.Path.Length) Then
-                            child = CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem)
+                        If (aPath.StartsWith(CType(currentRow.ChildItems.Item(iIndex), IBrowserTreeItem).Path, StringComparison.OrdinalIgnoreCase)) AndAlso (child Is Nothing OrElse CType(currentRow.ChildItems.Item(iIndex), IBrowserTreeItem).Path.Length > child.Path.Length) Then
+                            child = CType(currentRow.ChildItems.Item(iIndex), IBrowserTreeItem)
                         End If
                     Next
                     If (child Is Nothing = False) Then
-                        rowAsSelection = rowAsSelection.ChildRow(child)
+                        currentRow = currentRow.ChildRow(child)
                     Else
-                        rowAsSelection = Nothing
+                        currentRow = Nothing
                     End If
                 Else
-                    rowAsSelection = Nothing
+                    currentRow = Nothing
                 End If
             End If
-            If (rowAsSelection IsNot Nothing) And (prevRow Is Nothing) Then
+            If (currentRow IsNot Nothing) And (foundRow Is Nothing) Then
                 Continue Do
             Else
                 Exit Do
@@ -1226,7 +1226,7 @@ Public Class FileBrowserControl
         Loop
 
 
-        Return (prevRow)
+        Return (foundRow)
     End Function
 #End Region
 
