@@ -1553,13 +1553,13 @@ Public Class FileBrowserControl
         Private Sub deleteProgressDialog_OperationCanceled(ByVal sender As Object, ByVal e As System.EventArgs) Handles deleteProgressDialog.OperationCanceled
             If (Not backgroundWorker Is Nothing) Then
                 ' CancelAsync only raises CancellationPending, and PerformDelete has to poll it.
-                ' The timer set below is one-shot (a period of -1 means no repeat) and runs on a
+                ' The timer set below is one-shot (an infinite period means no repeat) and runs on a
                 ' pool thread, so its callback posts to the UI thread. After 5000 ms the owner
                 ' form is re-enabled whether or not the work has stopped.
                 backgroundWorker.CancelAsync()
 
                 'If the background operation does not return by five seconds, abort anyway
-                abortTimer = New Threading.Timer(AddressOf AsyncAbortDialog, Nothing, 5000, -1)
+                abortTimer = New Threading.Timer(AddressOf AsyncAbortDialog, Nothing, 5000, Threading.Timeout.Infinite)
 
             Else
                 Me.ReleaseOperation()
