@@ -428,32 +428,32 @@ Public Class FileBrowserControl
                     e.CellData.Value = dirItem.ItemType
                 Case "sizeColumn"
                     If (dirItem.Size.HasValue) Then
-                        Dim iCalledSize As Double = CType(dirItem.Size, Double)
+                        Dim displaySize As Double = CType(dirItem.Size, Double)
                         Dim strSizeForm As String = "{0} bytes"
-                        Dim strOneDigit As String = "N00"
+                        Dim strNumberFormat As String = "N00"
                         ' Units are binary. 1,572,864 bytes is at least 1048576, so it shows as
                         ' "1.50 MB". Under 1024 there are no decimals and the unit is "bytes"; 0
                         ' or 1 uses "byte". The N formats use current-culture separators.
                         If (CType(dirItem.Size, Double) >= 1099511627776) Then
-                            strOneDigit = "N02"
+                            strNumberFormat = "N02"
                             strSizeForm = "{0} TB"
-                            iCalledSize /= (1099511627776)
+                            displaySize /= (1099511627776)
                         ElseIf (CType(dirItem.Size, Double) >= 1073741824) Then
-                            strOneDigit = "N02"
+                            strNumberFormat = "N02"
                             strSizeForm = "{0} GB"
-                            iCalledSize /= (1073741824)
+                            displaySize /= (1073741824)
                         ElseIf (CType(dirItem.Size, Double) >= 1048576) Then
-                            strOneDigit = "N02"
+                            strNumberFormat = "N02"
                             strSizeForm = "{0} MB"
-                            iCalledSize /= (1048576)
+                            displaySize /= (1048576)
                         ElseIf (CType(dirItem.Size, Double) >= 1024) Then
-                            strOneDigit = "N02"
+                            strNumberFormat = "N02"
                             strSizeForm = "{0} KB"
-                            iCalledSize /= (1024)
+                            displaySize /= (1024)
                         ElseIf (dirItem.Size.Value <= 1) Then
                             strSizeForm = "{0} byte"
                         End If
-                        e.CellData.Value = String.Format(strSizeForm, iCalledSize.ToString(strOneDigit))
+                        e.CellData.Value = String.Format(strSizeForm, displaySize.ToString(strNumberFormat))
                     End If
                 Case "lastModifiedColumn"
                     If (dirItem.LastModified.HasValue) Then
