@@ -60,16 +60,16 @@ Public Class FAFileBrowserTree
         If length > 0 Then
             Dim listOfItems As New List(Of AlneTro.IBrowserTreeItem)
 
-            Dim tempRow = row
+            Dim targetRow = row
 
-            Dim dropItem As Object = tempRow.Item
+            Dim dropItem As Object = targetRow.Item
 
-            If tempRow.Item Is Nothing Then
+            If targetRow.Item Is Nothing Then
                 Return
-            ElseIf CType(tempRow.Item, AlneTro.IBrowserTreeItem).IsFolder = False Then
+            ElseIf CType(targetRow.Item, AlneTro.IBrowserTreeItem).IsFolder = False Then
                 ' Dropping onto a file targets the folder that contains it.
-                tempRow = row.ParentRow
-                dropItem = tempRow.Item
+                targetRow = row.ParentRow
+                dropItem = targetRow.Item
             End If
 
             If dropItem Is Nothing Then
@@ -79,7 +79,7 @@ Public Class FAFileBrowserTree
             For Each singleRow As Row In rows
                 ' Items already directly inside the target folder are skipped; if none remain,
                 ' nothing is copied or moved.
-                If singleRow.ParentRow.Equals(tempRow) Then
+                If singleRow.ParentRow.Equals(targetRow) Then
                     'do nothing
                 ElseIf singleRow.Item Is Nothing = False Then
                     listOfItems.Add(CType(singleRow.Item, AlneTro.IBrowserTreeItem))
