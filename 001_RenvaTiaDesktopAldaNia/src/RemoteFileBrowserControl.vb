@@ -706,9 +706,6 @@ Public Class RemoteFileBrowserControl
                          selectedFileCount, _
                          folderCount, fileCount, _
                          hasSelectedFiles, True, False)
-        If Not selectedItems Is Nothing Then
-            fileCount = selectedItems.Count
-        End If
 
         Dim downloadItems As New List(Of IBrowserTreeItem)
         ' Get a list of remote download files
@@ -936,9 +933,6 @@ Public Class RemoteFileBrowserControl
                     selectedFileCount, _
                     folderCount, fileCount, _
                     hasSelectedFiles, True, False)
-        If Not targetSelection Is Nothing Then
-            fileCount = targetSelection.Count
-        End If
 
         Dim shareItems As New List(Of IBrowserTreeItem)
 
@@ -1072,15 +1066,11 @@ Public Class RemoteFileBrowserControl
         Dim selectedFileCount As Integer = 0
         Dim selectedVirtualItemCount As Integer = 0
         Dim hasSelectedFiles As Boolean = False
-        Dim dirCount As Integer = 0
         Dim targetSelection As List(Of IBrowserTreeItem) = GetSelectionList("", _
                     selectedFolderCount, _
                     selectedFileCount, _
                     folderCount, fileCount, _
                     hasSelectedFiles, True, False)
-        If Not targetSelection Is Nothing Then
-            dirCount = targetSelection.Count
-        End If
 
         Dim fileName As String = Nothing
         For Each browserItem As IBrowserTreeItem In targetSelection
