@@ -303,12 +303,12 @@ Public Class RemoteFileBrowserControl
         End If
 
         ' Collect selected count for upload
-        Dim folderCount As Integer = 0
-        Dim fileCount As Integer = 0
-        Dim selectedFolderCount As Integer = 0
         Dim selectedFileCount As Integer = 0
+        Dim selectedFolderCount As Integer = 0
+        Dim fileCount As Integer = 0
+        Dim folderCount As Integer = 0
         Dim selectedVirtualItemCount As Integer = 0
-        Dim hasSelectedFiles As Boolean = False
+        Dim isSameFolder As Boolean = False
         Dim destinationPath As String = Nothing
 
         If CType(Me.ParentForm, FileBrowserForm).CopiedBrowserControl Is Nothing Then
@@ -319,16 +319,16 @@ Public Class RemoteFileBrowserControl
         ' current open folder. Determine our destination and obtain confirmation
         Dim targetItem As IBrowserTreeItem = SelectedItem
         Dim targetSelection As List(Of IBrowserTreeItem) = GetSelectionList("", _
-                  selectedFolderCount, _
-                  selectedFileCount, _
-                  folderCount, fileCount, _
-                  hasSelectedFiles, True, False)
+                  fileCount, _
+                  folderCount, _
+                  selectedFileCount, selectedFolderCount, _
+                  isSameFolder, True, False)
 
         Dim uploadNames As New List(Of String)
 
         If targetItem IsNot Nothing Then
             ' Make sure selection if just 1
-            If selectedFileCount > 1 Then
+            If folderCount > 1 Then
                 Dim msgPrompt As String = String.Concat("Do you want to paste the contents of the clipboard into ", _
                                   targetItem.Path, "?")
                 Dim dlgResult As DialogResult = MessageBox.Show(msgPrompt, _
@@ -359,7 +359,7 @@ Public Class RemoteFileBrowserControl
         Else
             ' Without a current item, the destination must be exactly one selected entry,
             ' otherwise the paste is refused with a message.
-            If selectedFileCount <> 1 Or targetSelection.Count <> 1 Then
+            If folderCount <> 1 Or targetSelection.Count <> 1 Then
                 MessageBox.Show("Paste operation requires a single target folder selection")
                 Return False
             End If
@@ -397,12 +397,12 @@ Public Class RemoteFileBrowserControl
     Public Function DoRemotePaste() As Boolean
         Dim targetItem As IBrowserTreeItem = SelectedItem
         ' Collect selected count for upload
-        Dim folderCount As Integer = 0
-        Dim fileCount As Integer = 0
-        Dim selectedFolderCount As Integer = 0
         Dim selectedFileCount As Integer = 0
+        Dim selectedFolderCount As Integer = 0
+        Dim fileCount As Integer = 0
+        Dim folderCount As Integer = 0
         Dim selectedVirtualItemCount As Integer = 0
-        Dim hasSelectedFiles As Boolean = False
+        Dim isSameFolder As Boolean = False
         Dim token As String
         Dim myMELRATO As New MELRATO
         Dim messageString As String = Nothing
@@ -411,15 +411,15 @@ Public Class RemoteFileBrowserControl
         Dim isCut As Boolean = CType(Me.ParentForm, FileBrowserForm).CopiedSelectionIsCut
 
         Dim targetSelection As List(Of IBrowserTreeItem) = GetSelectionList("", _
-          selectedFolderCount, _
-          selectedFileCount, _
-          folderCount, fileCount, _
-          hasSelectedFiles, True, False)
+          fileCount, _
+          folderCount, _
+          selectedFileCount, selectedFolderCount, _
+          isSameFolder, True, False)
 
         Dim destinationPath As String = Nothing
         If targetItem IsNot Nothing AndAlso targetItem.IsFolder = True Then
             ' Make sure selection if just 1
-            If selectedFileCount > 1 Then
+            If folderCount > 1 Then
                 Dim msgPrompt As String = String.Concat("Do you want to paste the contents of the clipboard into ", _
                                   targetItem.Path, "?")
                 Dim dlgResult As DialogResult = MessageBox.Show(msgPrompt, _
@@ -447,7 +447,7 @@ Public Class RemoteFileBrowserControl
                 End If
             End If
         Else
-            If selectedFileCount <> 1 Or targetSelection.Count <> 1 Then
+            If folderCount <> 1 Or targetSelection.Count <> 1 Then
                 MessageBox.Show("Paste operation requires a single target folder selection")
                 Return False
             End If
@@ -529,20 +529,20 @@ Public Class RemoteFileBrowserControl
     ''' before anything is recorded.
     ''' </summary>
     Public Overrides Function CopySelectedNode(ByVal isCut As Boolean, Optional ByVal doRemoteCopy As Boolean = False) As Boolean
-        Dim folderCount As Integer = 0
-        Dim fileCount As Integer = 0
-        Dim selectedFolderCount As Integer = 0
         Dim selectedFileCount As Integer = 0
+        Dim selectedFolderCount As Integer = 0
+        Dim fileCount As Integer = 0
+        Dim folderCount As Integer = 0
         Dim selectedVirtualItemCount As Integer = 0
-        Dim hasSelectedFiles As Boolean = False
+        Dim isSameFolder As Boolean = False
         Dim token As String
         Dim myMELRATO As New MELRATO
 
         Dim targetSelection As List(Of IBrowserTreeItem) = GetSelectionList("", _
-                selectedFolderCount, _
-                selectedFileCount, _
-                folderCount, fileCount, _
-                hasSelectedFiles, True, False)
+                fileCount, _
+                folderCount, _
+                selectedFileCount, selectedFolderCount, _
+                isSameFolder, True, False)
 
         Dim itemList As New List(Of AlneTro.MelraTo.Item)
 
@@ -694,18 +694,18 @@ Public Class RemoteFileBrowserControl
     ''' </summary>
     Public Overrides Function OpenSelectedNodes() As Boolean
         ' Collect selected count for download
-        Dim folderCount As Integer = 0
-        Dim fileCount As Integer = 0
-        Dim selectedFolderCount As Integer = 0
         Dim selectedFileCount As Integer = 0
+        Dim selectedFolderCount As Integer = 0
+        Dim fileCount As Integer = 0
+        Dim folderCount As Integer = 0
         Dim selectedVirtualItemCount As Integer = 0
-        Dim hasSelectedFiles As Boolean = False
+        Dim isSameFolder As Boolean = False
 
         Dim selectedItems As List(Of IBrowserTreeItem) = GetSelectionList("", _
-                         selectedFolderCount, _
-                         selectedFileCount, _
-                         folderCount, fileCount, _
-                         hasSelectedFiles, True, False)
+                         fileCount, _
+                         folderCount, _
+                         selectedFileCount, selectedFolderCount, _
+                         isSameFolder, True, False)
 
         Dim downloadItems As New List(Of IBrowserTreeItem)
         ' Get a list of remote download files
@@ -921,18 +921,18 @@ Public Class RemoteFileBrowserControl
     ''' Any folder in the selection ends the call with an error message.
     ''' </summary>
     Public Sub HandleLinks(ByVal createOnly As Boolean)
-        Dim folderCount As Integer = 0
-        Dim fileCount As Integer = 0
-        Dim selectedFolderCount As Integer = 0
         Dim selectedFileCount As Integer = 0
+        Dim selectedFolderCount As Integer = 0
+        Dim fileCount As Integer = 0
+        Dim folderCount As Integer = 0
         Dim selectedVirtualItemCount As Integer = 0
-        Dim hasSelectedFiles As Boolean = False
+        Dim isSameFolder As Boolean = False
 
         Dim targetSelection As List(Of IBrowserTreeItem) = GetSelectionList("", _
-                    selectedFolderCount, _
-                    selectedFileCount, _
-                    folderCount, fileCount, _
-                    hasSelectedFiles, True, False)
+                    fileCount, _
+                    folderCount, _
+                    selectedFileCount, selectedFolderCount, _
+                    isSameFolder, True, False)
 
         Dim shareItems As New List(Of IBrowserTreeItem)
 
@@ -993,19 +993,19 @@ Public Class RemoteFileBrowserControl
     ''' </summary>
     Public Overrides Sub UpdateToolbar()
         ' Collect selected count for download
-        Dim folderCount As Integer = 0
-        Dim fileCount As Integer = 0
-        Dim selectedFolderCount As Integer = 0
         Dim selectedFileCount As Integer = 0
+        Dim selectedFolderCount As Integer = 0
+        Dim fileCount As Integer = 0
+        Dim folderCount As Integer = 0
         Dim selectedVirtualItemCount As Integer = 0
-        Dim hasSelectedFiles As Boolean = False
+        Dim isSameFolder As Boolean = False
         Dim totalItemCount As Integer = 0
 
         Dim targetSelection As List(Of IBrowserTreeItem) = GetSelectionList("", _
-                    selectedFolderCount, _
-                    selectedFileCount, _
-                    folderCount, fileCount, _
-                    hasSelectedFiles, True, False)
+                    fileCount, _
+                    folderCount, _
+                    selectedFileCount, selectedFolderCount, _
+                    isSameFolder, True, False)
         If Not targetSelection Is Nothing Then
             totalItemCount = targetSelection.Count
         End If
@@ -1019,20 +1019,20 @@ Public Class RemoteFileBrowserControl
             rctxMenu_Cut.Enabled = False
         End If
 
-        ' New folder needs exactly one selected entry.
-        If fileCount = 1 AndAlso totalItemCount = 1 Then
+        ' New folder needs exactly one selected entry, and it must be a folder.
+        If selectedFolderCount = 1 AndAlso totalItemCount = 1 Then
             rctxMenu_NewFolder.Enabled = True
         Else
             rctxMenu_NewFolder.Enabled = False
         End If
-        ' Enable <Open> if it's a single directory
-        If selectedFileCount = 0 AndAlso selectedFolderCount > 0 Then
+        ' Enable <Open> only when files and no folders are chosen
+        If folderCount = 0 AndAlso fileCount > 0 Then
             rctxMenu_Open.Enabled = True
         Else
             rctxMenu_Open.Enabled = False
         End If
         ' Enable rename IFF 1 item is selected (folder or item)
-        If folderCount + fileCount = 1 Then
+        If selectedFileCount + selectedFolderCount = 1 Then
             rctxMenu_Rename.Enabled = True
             rctxMenu_Properties.Enabled = True
         Else
@@ -1041,7 +1041,7 @@ Public Class RemoteFileBrowserControl
 
         End If
 
-        rctxMenu_Fax.Enabled = selectedFolderCount >= 1 AndAlso selectedFileCount = 0
+        rctxMenu_Fax.Enabled = fileCount >= 1 AndAlso folderCount = 0
         ' Create Link and Send Link follow the Fax state exactly.
         rctxMenu_CreateLink.Enabled = rctxMenu_Fax.Enabled
         rctxMenu_SendLink.Enabled = rctxMenu_Fax.Enabled
@@ -1050,7 +1050,7 @@ Public Class RemoteFileBrowserControl
         rctxMenu_Download.Enabled = CType(Me.ParentForm, FileBrowserForm).IsDownloadEnabled()
 
         ' Paste requires something copied in the form and at least one target in the selection.
-        rctxMenu_Paste.Enabled = CType(Me.ParentForm, FileBrowserForm).HasCopiedItems AndAlso fileCount >= 1
+        rctxMenu_Paste.Enabled = CType(Me.ParentForm, FileBrowserForm).HasCopiedItems AndAlso selectedFolderCount >= 1
 
     End Sub
 
@@ -1060,17 +1060,17 @@ Public Class RemoteFileBrowserControl
     ''' throws is skipped.
     ''' </summary>
     Public Sub rctxMenu_Fax_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rctxMenu_Fax.Click
-        Dim folderCount As Integer = 0
-        Dim fileCount As Integer = 0
-        Dim selectedFolderCount As Integer = 0
         Dim selectedFileCount As Integer = 0
+        Dim selectedFolderCount As Integer = 0
+        Dim fileCount As Integer = 0
+        Dim folderCount As Integer = 0
         Dim selectedVirtualItemCount As Integer = 0
-        Dim hasSelectedFiles As Boolean = False
+        Dim isSameFolder As Boolean = False
         Dim targetSelection As List(Of IBrowserTreeItem) = GetSelectionList("", _
-                    selectedFolderCount, _
-                    selectedFileCount, _
-                    folderCount, fileCount, _
-                    hasSelectedFiles, True, False)
+                    fileCount, _
+                    folderCount, _
+                    selectedFileCount, selectedFolderCount, _
+                    isSameFolder, True, False)
 
         Dim fileName As String = Nothing
         For Each browserItem As IBrowserTreeItem In targetSelection
