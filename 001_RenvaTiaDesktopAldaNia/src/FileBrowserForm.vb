@@ -171,32 +171,29 @@ Partial Public Class FileBrowserForm
     Public Sub UploadSelectedFiles()
         Dim selectedNode As IBrowserTreeItem = Me.remoteFileBrowserControl.SelectedItem
 
-        Dim localFolderCount As Integer = 0
-        Dim localFileCount As Integer = 0
-        Dim remoteFolderCount As Integer = 0
-        Dim remoteFileCount As Integer = 0
+        Dim localSelectedFileCount As Integer = 0
+        Dim localSelectedFolderCount As Integer = 0
+        Dim remoteSelectedFileCount As Integer = 0
+        Dim remoteSelectedFolderCount As Integer = 0
         Dim targetFolderPath As String = Nothing
         Dim localSelectionCount As Integer = 0
         Dim localTotalFolders As Integer = 0
         Dim remoteSelectionCount As Integer = 0
-        Dim hasSubNodeSelected As Boolean = False
+        Dim isSameFolder As Boolean = False
 
 
         'SelectedItems
-        Dim WindowsControl As FileBrowserControl = ActiveBrowserControl()
-        Dim windowsSelectionRowCount As Integer = 0
-        Dim windowsSelectionCount As Integer = 0
-        Dim windowsTotalFolders As Integer = 0
-        Dim windowsRootFolderCount As Integer = 0
-        Dim localNodes As List(Of IBrowserTreeItem) = Me.localFileBrowserControl.GetSelectionList("", windowsSelectionRowCount, windowsSelectionCount, localFolderCount, localFileCount, hasSubNodeSelected, True, False)
+        Dim activeControl As FileBrowserControl = ActiveBrowserControl()
+        Dim localFileCount As Integer = 0
+        Dim localFolderCount As Integer = 0
+        Dim remoteFileCount As Integer = 0
+        Dim remoteFolderCount As Integer = 0
+        Dim localNodes As List(Of IBrowserTreeItem) = Me.localFileBrowserControl.GetSelectionList("", localFileCount, localFolderCount, localSelectedFileCount, localSelectedFolderCount, isSameFolder, True, False)
 
         If localNodes IsNot Nothing Then
             localSelectionCount = localNodes.Count
         End If
-        ' This call takes windowsTotalFolders and windowsRootFolderCount in its second and third
-        ' places. Every later test of windowsRootFolderCount in this method therefore reads what
-        ' the remote pane's selection left there, not the local pane's.
-        Dim remoteNodes As List(Of IBrowserTreeItem) = Me.remoteFileBrowserControl.GetSelectionList("", windowsTotalFolders, windowsRootFolderCount, remoteFolderCount, remoteFileCount, hasSubNodeSelected, True, False)
+        Dim remoteNodes As List(Of IBrowserTreeItem) = Me.remoteFileBrowserControl.GetSelectionList("", remoteFileCount, remoteFolderCount, remoteSelectedFileCount, remoteSelectedFolderCount, isSameFolder, True, False)
         If remoteNodes IsNot Nothing Then
             remoteSelectionCount = remoteNodes.Count
         End If
@@ -220,7 +217,7 @@ Partial Public Class FileBrowserForm
         ' node must be selected, and its path is used.
         If ((selectedNode IsNot Nothing) AndAlso selectedNode.IsFolder) Then
             ' case a) destination is a remote folder
-            If (windowsRootFolderCount > 1) Then
+            If (remoteFolderCount > 1) Then
                 Dim verifyUpload As String = "Do you want to upload the selected files into " & selectedNode.Path & "?"
                 Dim res As DialogResult = MessageBox.Show(verifyUpload, FAGlobalStore.ApplicationTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
                 If res <> DialogResult.OK Then
@@ -229,7 +226,7 @@ Partial Public Class FileBrowserForm
             End If
             targetFolderPath = selectedNode.Path
         Else
-            If (remoteSelectionCount <> 1) Or (windowsRootFolderCount <> 1) Then
+            If (remoteSelectionCount <> 1) Or (remoteFolderCount <> 1) Then
                 MessageBox.Show("You must select a single folder as the upload destination!")
                 Exit Sub
             End If
@@ -265,30 +262,28 @@ Partial Public Class FileBrowserForm
     Public Sub DownloadSelectedFiles()
         Dim selectedNode As IBrowserTreeItem = Me.localFileBrowserControl.SelectedItem
 
-        Dim localFolderCount As Integer = 0
-        Dim localFileCount As Integer = 0
-        Dim remoteFolderCount As Integer = 0
-        Dim remoteFileCount As Integer = 0
+        Dim localSelectedFileCount As Integer = 0
+        Dim localSelectedFolderCount As Integer = 0
+        Dim remoteSelectedFileCount As Integer = 0
+        Dim remoteSelectedFolderCount As Integer = 0
         Dim targetFolder As DirectoryInfo = Nothing
         Dim localSelectionCount As Integer = 0
         Dim localTotalFolders As Integer = 0
         Dim remoteSelectionCount As Integer = 0
-        Dim hasSubNodeSelected As Boolean = False
+        Dim isSameFolder As Boolean = False
 
         ' SelectedItems
-        Dim WindowsControl As FileBrowserControl = ActiveBrowserControl()
-        Dim windowsSelectionRowCount As Integer = 0
-        Dim windowsSelectionCount As Integer = 0
-        Dim windowsTotalFolders As Integer = 0
-        Dim windowsRootFolderCount As Integer = 0
-        Dim windowsNodes As List(Of IBrowserTreeItem) = Me.localFileBrowserControl.GetSelectionList("", windowsSelectionRowCount, windowsSelectionCount, localFolderCount, localFileCount, hasSubNodeSelected, True, False)
+        Dim activeControl As FileBrowserControl = ActiveBrowserControl()
+        Dim localFileCount As Integer = 0
+        Dim localFolderCount As Integer = 0
+        Dim remoteFileCount As Integer = 0
+        Dim remoteFolderCount As Integer = 0
+        Dim localNodes As List(Of IBrowserTreeItem) = Me.localFileBrowserControl.GetSelectionList("", localFileCount, localFolderCount, localSelectedFileCount, localSelectedFolderCount, isSameFolder, True, False)
 
-        If windowsNodes IsNot Nothing Then
-            localSelectionCount = windowsNodes.Count
+        If localNodes IsNot Nothing Then
+            localSelectionCount = localNodes.Count
         End If
-        ' As in UploadSelectedFiles, windowsRootFolderCount is fed by the remote pane's call.
-        ' windowsSelectionCount comes from the local pane.
-        Dim remoteNodes As List(Of IBrowserTreeItem) = Me.remoteFileBrowserControl.GetSelectionList("", windowsTotalFolders, windowsRootFolderCount, remoteFolderCount, remoteFileCount, hasSubNodeSelected, True, False)
+        Dim remoteNodes As List(Of IBrowserTreeItem) = Me.remoteFileBrowserControl.GetSelectionList("", remoteFileCount, remoteFolderCount, remoteSelectedFileCount, remoteSelectedFolderCount, isSameFolder, True, False)
         If remoteNodes IsNot Nothing Then
             remoteSelectionCount = remoteNodes.Count
         End If
@@ -303,10 +298,10 @@ Partial Public Class FileBrowserForm
         targetFolder = Nothing
 
         ' A folder chosen in the local pane is the destination, and it needs confirmation when
-        ' windowsRootFolderCount is above 1.
+        ' more than one remote folder is chosen.
         If ((selectedNode IsNot Nothing) AndAlso selectedNode.IsFolder) Then
             ' case a) destination is a local folder
-            If (windowsRootFolderCount > 1) Then
+            If (remoteFolderCount > 1) Then
                 Dim verifyDownload As String = "Do you want to download the selected files into " & selectedNode.Path & "?"
                 Dim res As DialogResult = MessageBox.Show(verifyDownload, FAGlobalStore.ApplicationTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
                 If res <> DialogResult.OK Then
@@ -323,12 +318,12 @@ Partial Public Class FileBrowserForm
         Else
             ' Without a chosen local folder, exactly one local node must be selected, and its path
             ' is taken as the destination.
-            If (localSelectionCount <> 1) Or (windowsSelectionCount <> 1) Then
+            If (localSelectionCount <> 1) Or (localFolderCount <> 1) Then
                 MessageBox.Show("You must select a single local folder as the download destination!")
                 Exit Sub
             End If
             Try
-                targetFolder = New System.IO.DirectoryInfo(windowsNodes(0).Path)
+                targetFolder = New System.IO.DirectoryInfo(localNodes(0).Path)
             Catch ex As Exception
             End Try
         End If
@@ -351,7 +346,7 @@ Partial Public Class FileBrowserForm
         Next
 
         If targetFolder Is Nothing Then
-            MessageBox.Show("Could not open destination folder " & If((selectedNode IsNot Nothing) AndAlso selectedNode.IsFolder, selectedNode, windowsNodes(0)).Path & "!")
+            MessageBox.Show("Could not open destination folder " & If((selectedNode IsNot Nothing) AndAlso selectedNode.IsFolder, selectedNode, localNodes(0)).Path & "!")
             Exit Sub
         End If
 
@@ -364,25 +359,25 @@ Partial Public Class FileBrowserForm
 
     End Sub
     Public Sub UpdateToolbar()
-        Dim selectCount As Integer = 0
-        Dim remoteSelectionCount As Integer = 0
-        Dim remoteFolderCount As Integer = 0
+        Dim localNodeCount As Integer = 0
         Dim remoteFileCount As Integer = 0
-        Dim localFolderCount As Integer = 0
-        Dim localFileCount As Integer = 0
+        Dim remoteSelectedFileCount As Integer = 0
+        Dim remoteFolderCount As Integer = 0
+        Dim activeFolderCount As Integer = 0
+        Dim activeFileCount As Integer = 0
         Dim activeSelectCount As Integer = 0
-        Dim activeRootFolderCount As Integer = 0
-        Dim activeTotalFolders As Integer = 0
-        Dim hasSubNodeSelected As Boolean = False
-        Dim rootFolderSelectCount As Integer = 0
-        Dim ActiveNodeCount As Integer = 0
+        Dim activeSelectedFolderCount As Integer = 0
+        Dim activeSelectedFileCount As Integer = 0
+        Dim isSameFolder As Boolean = False
+        Dim remoteSelectedFolderCount As Integer = 0
+        Dim remoteNodeCount As Integer = 0
 
         ' SelectedItems
-        Dim WindowsControl As FileBrowserControl = ActiveBrowserControl()
-        Dim windowsSelectionRowCount As Integer = 0
-        Dim windowsSelectionCount As Integer = 0
-        Dim windowsTotalFolders As Integer = 0
-        Dim windowsRootFolderCount As Integer = 0
+        Dim activeControl As FileBrowserControl = ActiveBrowserControl()
+        Dim localFileCount As Integer = 0
+        Dim localFolderCount As Integer = 0
+        Dim localSelectedFileCount As Integer = 0
+        Dim localSelectedFolderCount As Integer = 0
         Dim remoteNodes As List(Of IBrowserTreeItem)
 
         ' While a transfer is flagged, every action is disabled and the method exits before any
@@ -427,68 +422,65 @@ Partial Public Class FileBrowserForm
             Exit Sub
         End If
 
-        ' The count variables here sit in different argument positions than in UploadSelectedFiles
-        ' and DownloadSelectedFiles. A variable with the same name does not hold the same quantity
-        ' across these methods.
-        Dim localNodes As List(Of IBrowserTreeItem) = Me.localFileBrowserControl.GetSelectionList("", windowsSelectionRowCount, windowsSelectionCount, windowsTotalFolders, windowsRootFolderCount, hasSubNodeSelected, True, False)
+        Dim localNodes As List(Of IBrowserTreeItem) = Me.localFileBrowserControl.GetSelectionList("", localFileCount, localFolderCount, localSelectedFileCount, localSelectedFolderCount, isSameFolder, True, False)
         If localNodes IsNot Nothing Then
-            selectCount = localNodes.Count
+            localNodeCount = localNodes.Count
         End If
 
-        remoteNodes = Me.remoteFileBrowserControl.GetSelectionList("", remoteSelectionCount, remoteFileCount, remoteFolderCount, rootFolderSelectCount, hasSubNodeSelected, True, False)
+        remoteNodes = Me.remoteFileBrowserControl.GetSelectionList("", remoteFileCount, remoteFolderCount, remoteSelectedFileCount, remoteSelectedFolderCount, isSameFolder, True, False)
         If (remoteNodes IsNot Nothing) Then
-            ActiveNodeCount = remoteNodes.Count
+            remoteNodeCount = remoteNodes.Count
         End If
 
-        Dim totalSelectCount As Integer = ActiveNodeCount + selectCount
+        Dim totalSelectCount As Integer = remoteNodeCount + localNodeCount
         Try
             ' upload needs a remote destination and a local selection
-            Me.uploadButton.Enabled = Not (remoteFileCount < 1 OrElse selectCount <= 0)
+            Me.uploadButton.Enabled = Not (remoteFolderCount < 1 OrElse localNodeCount <= 0)
 
             ' download needs a local destination and a remote selection
-            Me.downloadButton.Enabled = Not (windowsSelectionCount < 1 OrElse ActiveNodeCount <= 0)
+            Me.downloadButton.Enabled = Not (localFolderCount < 1 OrElse remoteNodeCount <= 0)
 
             ' double click support
             Me.mnuFile_UploadDownload.Visible = False
 
             ' With no active pane, the active* values keep their zero defaults.
-            If WindowsControl IsNot Nothing Then
-                If WindowsControl Is remoteFileBrowserControl Then
+            If activeControl IsNot Nothing Then
+                If activeControl Is remoteFileBrowserControl Then
                     ' upload
-                    activeSelectCount = ActiveNodeCount
-                    localFolderCount = remoteFileCount
-                    localFileCount = remoteSelectionCount
-                    activeRootFolderCount = rootFolderSelectCount
-                    activeTotalFolders = remoteFolderCount
+                    activeSelectCount = remoteNodeCount
+                    activeFolderCount = remoteFolderCount
+                    activeFileCount = remoteFileCount
+                    activeSelectedFolderCount = remoteSelectedFolderCount
+                    activeSelectedFileCount = remoteSelectedFileCount
                     ' Check all is enabled only while the remote pane is active.
                     mnuEdit_CheckAll.Enabled = True
                 Else
                     ' download, local selection is selected
-                    activeSelectCount = selectCount
-                    localFolderCount = windowsSelectionCount
-                    localFileCount = windowsSelectionRowCount
-                    activeRootFolderCount = windowsRootFolderCount
-                    activeTotalFolders = windowsTotalFolders
+                    activeSelectCount = localNodeCount
+                    activeFolderCount = localFolderCount
+                    activeFileCount = localFileCount
+                    activeSelectedFolderCount = localSelectedFolderCount
+                    activeSelectedFileCount = localSelectedFileCount
                     mnuEdit_CheckAll.Enabled = False
                 End If
             End If
 
-            If WindowsControl IsNot Nothing Then
+            If activeControl IsNot Nothing Then
                 ' The active pane updates first, and the menu state below is read from it
                 ' afterwards, so keep this call ahead of the Is*Enabled reads.
-                WindowsControl.UpdateToolbar()
+                activeControl.UpdateToolbar()
 
                 ' The menu items follow whichever pane is active. The two toolbars below always
                 ' follow their own pane.
-                Me.mnuFile_Delete.Enabled = WindowsControl.IsDeleteEnabled()
-                Me.mnuEdit_Copy.Enabled = WindowsControl.IsCopyEnabled()
-                Me.mnuEdit_Cut.Enabled = WindowsControl.IsCutEnabled()
-                Me.mnuEdit_Paste.Enabled = WindowsControl.IsPasteEnabled()
-                Me.mnuFile_Open.Enabled = WindowsControl.IsOpenEnabled()
-                Me.mnuFile_NewFolder.Enabled = WindowsControl.IsNewFolderEnabled()
-                Me.mnuFile_Fax.Enabled = WindowsControl.IsFaxEnabled()
-                Me.mnuFile_Properties.Enabled = WindowsControl.IsPropertiesEnabled()
-                Me.mnuFile_Rename.Enabled = WindowsControl.IsRenameEnabled()
+                Me.mnuFile_Delete.Enabled = activeControl.IsDeleteEnabled()
+                Me.mnuEdit_Copy.Enabled = activeControl.IsCopyEnabled()
+                Me.mnuEdit_Cut.Enabled = activeControl.IsCutEnabled()
+                Me.mnuEdit_Paste.Enabled = activeControl.IsPasteEnabled()
+                Me.mnuFile_Open.Enabled = activeControl.IsOpenEnabled()
+                Me.mnuFile_NewFolder.Enabled = activeControl.IsNewFolderEnabled()
+                Me.mnuFile_Fax.Enabled = activeControl.IsFaxEnabled()
+                Me.mnuFile_Properties.Enabled = activeControl.IsPropertiesEnabled()
+                Me.mnuFile_Rename.Enabled = activeControl.IsRenameEnabled()
             Else
                 Me.mnuFile_Delete.Enabled = False
                 Me.mnuEdit_Copy.Enabled = False
