@@ -144,25 +144,25 @@ Partial Public Class FileBrowserForm
         Dim x As Integer = y + w + 4
         Dim z As Integer = y + 2
 
-        Me.localFileBrowserControl.Width = CInt(y)
+        Me.localFileBrowserControl.Width = y
         Me.localFileBrowserControl.Left = 0
 
-        Me.remoteFileBrowserControl.Width = CInt(y)
-        Me.remoteFileBrowserControl.Left = CInt(x)
+        Me.remoteFileBrowserControl.Width = y
+        Me.remoteFileBrowserControl.Left = x
 
-        Me.uploadButton.Left = CInt(z)
+        Me.uploadButton.Left = z
 
-        Me.downloadButton.Left = CInt(z)
+        Me.downloadButton.Left = z
 
-        Me.btn_refresh.Left = CInt(z)
+        Me.btn_refresh.Left = z
 
         Me.imgLocalStorage.Left = 0
-        Me.imgLocalStorage.Width = CInt(y)
+        Me.imgLocalStorage.Width = y
 
-        Me.imgWebStorage.Left = CInt(x)
+        Me.imgWebStorage.Left = x
         ' The web banner is set 10 pixels wider than the remote pane, so at a width of 920 it ends
         ' at 930.
-        Me.imgWebStorage.Width = CInt(y + 10)
+        Me.imgWebStorage.Width = y + 10
     End Sub
 
     Private Sub uploadButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles uploadButton.Click
@@ -559,8 +559,8 @@ Partial Public Class FileBrowserForm
         ' size of 1440 by 520.
         Dim x As Integer = CInt(rect.Width / 8)
         Dim y As Integer = CInt(rect.Height / 4)
-        Dim w As Integer = CInt(rect.Width - (x * 2))
-        Dim h As Integer = CInt(rect.Height - (y * 2))
+        Dim w As Integer = rect.Width - (x * 2)
+        Dim h As Integer = rect.Height - (y * 2)
         Me.Location = New Point(x, y)
         Me.Size = New Size(w, h)
 
