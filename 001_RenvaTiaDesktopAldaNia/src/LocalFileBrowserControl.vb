@@ -776,7 +776,7 @@ Public Class LocalFileBrowserControl
             Return False
         End If
         If UploadMode = TransferType.FileShare Then
-            ' FA-2212, obtain window handle for progress form BEFORE it renders, and then force focus onto progress form
+            ' Obtain the window handle for the progress form BEFORE it renders, and then force focus onto it
             Dim progressDialog As ProgressForm = New UploadProgressForm
             progressDialog.Focus()
             FAGlobalStore.GetLinkFiles(uploadItems.ToArray, Nothing, progressDialog)
