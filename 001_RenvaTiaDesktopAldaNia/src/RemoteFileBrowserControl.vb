@@ -1099,7 +1099,7 @@ Public Class RemoteFileBrowserControl
 
         If String.IsNullOrEmpty(fileName) = False Then
             Dim pad As New FaxDialog(fileName)
-            Dim dlgResult As DialogResult = pad.ShowDialog()
+            pad.ShowDialog()
             pad.Dispose()
         End If
     End Sub
