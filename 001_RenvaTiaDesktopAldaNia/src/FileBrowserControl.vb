@@ -103,19 +103,19 @@ Public Class FileBrowserControl
     End Function 'dateCompareFunc
 
     ''' <summary>
-    ''' Sorts strArray from intBottom to intTop in place, using the middle element as pivot. Column
+    ''' Sorts itemArray from intBottom to intTop in place, using the middle element as pivot. Column
     ''' and direction come from _sortColumnID and _sortDirection, so set those first. Text keys are
     ''' compared lower-cased. Descending flips each comparison rather than reversing afterwards.
     ''' Items with equal keys may change order.
     ''' </summary>
-    Private Sub QuickSort(ByVal strArray() As IBrowserTreeItem, ByVal intBottom As Integer, ByVal intTop As Integer)
+    Private Sub QuickSort(ByVal itemArray() As IBrowserTreeItem, ByVal intBottom As Integer, ByVal intTop As Integer)
 
         'Assign section bottom and top section values
         Dim BottomSectionCounter As Integer = intBottom
         Dim TopSectionCounter As Integer = intTop
 
         'Set the section pivot point value
-        Dim Pivot As IBrowserTreeItem = strArray((intBottom + intTop) \ 2)
+        Dim Pivot As IBrowserTreeItem = itemArray((intBottom + intTop) \ 2)
 
         ' The inner scans stop at intTop and intBottom, so they never read outside the section
         ' even when every key lies on one side of the pivot. For example, with five items, bottom
@@ -127,40 +127,40 @@ Public Class FileBrowserControl
                 Case ComponentModel.ListSortDirection.Ascending
                     Select Case _sortColumnID
                         Case AlneTro.SortColumnID.Name
-                            Do While ((strArray(BottomSectionCounter).Name.ToLower() < Pivot.Name.ToLower()) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).Name.ToLower() < Pivot.Name.ToLower()) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.Sizes
-                            Do While ((strArray(BottomSectionCounter).Size < Pivot.Size) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).Size < Pivot.Size) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.FileType
-                            Do While ((strArray(BottomSectionCounter).ItemType.ToLower() < Pivot.ItemType.ToLower()) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).ItemType.ToLower() < Pivot.ItemType.ToLower()) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.LastModified
                             ' dateCompareFunc returns only -1, 0 or 1, so testing for = -1 or = 1
                             ' is enough.
-                            Do While ((dateCompareFunc(strArray(BottomSectionCounter).LastModified, Pivot.LastModified) = -1) And (BottomSectionCounter < intTop))
+                            Do While ((dateCompareFunc(itemArray(BottomSectionCounter).LastModified, Pivot.LastModified) = -1) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                     End Select
                 Case Else '.Descending
                     Select Case _sortColumnID
                         Case AlneTro.SortColumnID.Name
-                            Do While ((strArray(BottomSectionCounter).NameValue.ToLower() > Pivot.NameValue.ToLower()) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).NameValue.ToLower() > Pivot.NameValue.ToLower()) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.Sizes
-                            Do While ((strArray(BottomSectionCounter).Size > Pivot.Size) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).Size > Pivot.Size) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.FileType
-                            Do While ((strArray(BottomSectionCounter).ItemType.ToLower() > Pivot.ItemType.ToLower()) And (BottomSectionCounter < intTop))
+                            Do While ((itemArray(BottomSectionCounter).ItemType.ToLower() > Pivot.ItemType.ToLower()) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                         Case AlneTro.SortColumnID.LastModified
-                            Do While ((dateCompareFunc(strArray(BottomSectionCounter).LastModified, Pivot.LastModified) = 1) And (BottomSectionCounter < intTop))
+                            Do While ((dateCompareFunc(itemArray(BottomSectionCounter).LastModified, Pivot.LastModified) = 1) And (BottomSectionCounter < intTop))
                                 BottomSectionCounter += 1
                             Loop
                     End Select
@@ -171,38 +171,38 @@ Public Class FileBrowserControl
                 Case ComponentModel.ListSortDirection.Ascending
                     Select Case _sortColumnID
                         Case AlneTro.SortColumnID.Name
-                            Do While ((Pivot.NameValue.ToLower() < strArray(TopSectionCounter).NameValue.ToLower()) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.NameValue.ToLower() < itemArray(TopSectionCounter).NameValue.ToLower()) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.Sizes
-                            Do While ((Pivot.Size < strArray(TopSectionCounter).Size) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.Size < itemArray(TopSectionCounter).Size) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.FileType
-                            Do While ((Pivot.ItemType.ToLower() < strArray(TopSectionCounter).ItemType.ToLower()) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.ItemType.ToLower() < itemArray(TopSectionCounter).ItemType.ToLower()) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.LastModified
-                            Do While ((dateCompareFunc(Pivot.LastModified, strArray(TopSectionCounter).LastModified) = -1) And (TopSectionCounter > intBottom))
+                            Do While ((dateCompareFunc(Pivot.LastModified, itemArray(TopSectionCounter).LastModified) = -1) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                     End Select
                 Case Else
                     Select Case _sortColumnID
                         Case AlneTro.SortColumnID.Name
-                            Do While ((Pivot.NameValue.ToLower() > strArray(TopSectionCounter).NameValue.ToLower()) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.NameValue.ToLower() > itemArray(TopSectionCounter).NameValue.ToLower()) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.Sizes
-                            Do While ((Pivot.Size > strArray(TopSectionCounter).Size) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.Size > itemArray(TopSectionCounter).Size) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.FileType
-                            Do While ((Pivot.ItemType.ToLower() > strArray(TopSectionCounter).ItemType.ToLower()) And (TopSectionCounter > intBottom))
+                            Do While ((Pivot.ItemType.ToLower() > itemArray(TopSectionCounter).ItemType.ToLower()) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                         Case AlneTro.SortColumnID.LastModified
-                            Do While ((dateCompareFunc(Pivot.LastModified, strArray(TopSectionCounter).LastModified) = 1) And (TopSectionCounter > intBottom))
+                            Do While ((dateCompareFunc(Pivot.LastModified, itemArray(TopSectionCounter).LastModified) = 1) And (TopSectionCounter > intBottom))
                                 TopSectionCounter -= 1
                             Loop
                     End Select
@@ -211,9 +211,9 @@ Public Class FileBrowserControl
             'Swap Values here or adjust indexes as appropriate.
             If BottomSectionCounter < TopSectionCounter Then
                 Dim TempObj As IBrowserTreeItem
-                TempObj = strArray(BottomSectionCounter)
-                strArray(BottomSectionCounter) = strArray(TopSectionCounter)
-                strArray(TopSectionCounter) = TempObj
+                TempObj = itemArray(BottomSectionCounter)
+                itemArray(BottomSectionCounter) = itemArray(TopSectionCounter)
+                itemArray(TopSectionCounter) = TempObj
             End If
             ' Both counters step past the swapped pair. Once they cross,
             ' intBottom..TopSectionCounter and BottomSectionCounter..intTop are left to sort.
@@ -225,12 +225,12 @@ Public Class FileBrowserControl
 
         'Sort the section from intBottom to TopSectionCounter recursively
         If (intBottom < TopSectionCounter) Then
-            QuickSort(strArray, intBottom, TopSectionCounter)
+            QuickSort(itemArray, intBottom, TopSectionCounter)
         End If
 
         'Sort the section from BottomSectionCounter to intTop recursively
         If (BottomSectionCounter < intTop) Then
-            QuickSort(strArray, BottomSectionCounter, intTop)
+            QuickSort(itemArray, BottomSectionCounter, intTop)
         End If
     End Sub 'QuickSort
 
@@ -247,10 +247,10 @@ Public Class FileBrowserControl
         End If
 
         Dim arrayLen As Integer
-        Dim dirArr() As AlneTro.IBrowserTreeItem = Nothing
-        Dim dirList As New List(Of AlneTro.IBrowserTreeItem)
-        Dim childArray() As AlneTro.IBrowserTreeItem = Nothing
-        Dim childList As New List(Of AlneTro.IBrowserTreeItem)
+        Dim fileArray() As AlneTro.IBrowserTreeItem = Nothing
+        Dim fileList As New List(Of AlneTro.IBrowserTreeItem)
+        Dim folderArray() As AlneTro.IBrowserTreeItem = Nothing
+        Dim folderList As New List(Of AlneTro.IBrowserTreeItem)
 
         If (sourceList IsNot Nothing) Then
             arrayLen = sourceList.Count
@@ -261,11 +261,11 @@ Public Class FileBrowserControl
                 Return sourceList.ToArray()
             Else
                 For Each aChild As AlneTro.IBrowserTreeItem In sourceList
-                    ' Folders go into childList and files into dirList.
+                    ' Folders go into folderList and files into fileList.
                     If (aChild.IsFolder) Then
-                        childList.Add(aChild)
+                        folderList.Add(aChild)
                     Else
-                        dirList.Add(aChild)
+                        fileList.Add(aChild)
                     End If
                 Next aChild
             End If
@@ -278,9 +278,9 @@ Public Class FileBrowserControl
             Else
                 For Each aChild As AlneTro.IBrowserTreeItem In sourceArray
                     If (aChild.IsFolder) Then
-                        childList.Add(aChild)
+                        folderList.Add(aChild)
                     Else
-                        dirList.Add(aChild)
+                        fileList.Add(aChild)
                     End If
                 Next
             End If
@@ -288,61 +288,61 @@ Public Class FileBrowserControl
 
         Dim iRet As Integer = 0
 
-        If (dirList.Count > 0) Then
-            dirArr = dirList.ToArray()
+        If (fileList.Count > 0) Then
+            fileArray = fileList.ToArray()
         End If
-        If ((dirArr IsNot Nothing) AndAlso (dirArr.Length > 1)) Then
-            QuickSort(dirArr, 0, dirArr.Length - 1)
-        End If
-
-        If (childList.Count > 0) Then
-
-            childArray = childList.ToArray()
-        End If
-        If ((childArray IsNot Nothing) AndAlso (childArray.Length > 1)) Then
-            QuickSort(childArray, 0, childArray.Length - 1)
+        If ((fileArray IsNot Nothing) AndAlso (fileArray.Length > 1)) Then
+            QuickSort(fileArray, 0, fileArray.Length - 1)
         End If
 
-        If (dirArr IsNot Nothing) Then
-            iRet += dirArr.Length
+        If (folderList.Count > 0) Then
+
+            folderArray = folderList.ToArray()
         End If
-        If (childArray IsNot Nothing) Then
-            iRet += childArray.Length
+        If ((folderArray IsNot Nothing) AndAlso (folderArray.Length > 1)) Then
+            QuickSort(folderArray, 0, folderArray.Length - 1)
+        End If
+
+        If (fileArray IsNot Nothing) Then
+            iRet += fileArray.Length
+        End If
+        If (folderArray IsNot Nothing) Then
+            iRet += folderArray.Length
         End If
 
         If (_sortDirection = ComponentModel.ListSortDirection.Ascending) Then
-            If (dirArr IsNot Nothing) Then
-                If (childArray Is Nothing) Then
-                    Return (dirArr)
+            If (fileArray IsNot Nothing) Then
+                If (folderArray Is Nothing) Then
+                    Return (fileArray)
                 Else
                     Dim copy As Integer = 0
-                    Dim iD1Length As Integer = childArray.Length
+                    Dim iD1Length As Integer = folderArray.Length
                     ' Grows the folder array to the combined length and appends the files. With 3
                     ' folders and 2 files, iRet = 5, the array is resized to indices 0..4, and the
                     ' files land at 3 and 4.
-                    ReDim Preserve childArray(iRet - 1)
-                    For Each it As IBrowserTreeItem In dirArr
-                        childArray(iD1Length + copy) = it
+                    ReDim Preserve folderArray(iRet - 1)
+                    For Each it As IBrowserTreeItem In fileArray
+                        folderArray(iD1Length + copy) = it
                         copy += 1
                     Next
                 End If
             End If
-            Return (childArray)
+            Return (folderArray)
         Else 'Descending
-            If (childArray IsNot Nothing) Then
-                If (dirArr Is Nothing) Then
-                    Return (childArray)
+            If (folderArray IsNot Nothing) Then
+                If (fileArray Is Nothing) Then
+                    Return (folderArray)
                 Else
                     Dim copy As Integer = 0
-                    Dim iD1Length As Integer = dirArr.Length
-                    ReDim Preserve dirArr(iRet - 1)
-                    For Each it As IBrowserTreeItem In childArray
-                        dirArr(iD1Length + copy) = it
+                    Dim iD1Length As Integer = fileArray.Length
+                    ReDim Preserve fileArray(iRet - 1)
+                    For Each it As IBrowserTreeItem In folderArray
+                        fileArray(iD1Length + copy) = it
                         copy += 1
                     Next
                 End If
             End If
-            Return (dirArr)
+            Return (fileArray)
         End If
 
     End Function
@@ -428,32 +428,32 @@ Public Class FileBrowserControl
                     e.CellData.Value = dirItem.ItemType
                 Case "sizeColumn"
                     If (dirItem.Size.HasValue) Then
-                        Dim iCalledSize As Double = CType(dirItem.Size, Double)
+                        Dim displaySize As Double = CType(dirItem.Size, Double)
                         Dim strSizeForm As String = "{0} bytes"
-                        Dim strOneDigit As String = "N00"
+                        Dim strNumberFormat As String = "N00"
                         ' Units are binary. 1,572,864 bytes is at least 1048576, so it shows as
                         ' "1.50 MB". Under 1024 there are no decimals and the unit is "bytes"; 0
                         ' or 1 uses "byte". The N formats use current-culture separators.
                         If (CType(dirItem.Size, Double) >= 1099511627776) Then
-                            strOneDigit = "N02"
+                            strNumberFormat = "N02"
                             strSizeForm = "{0} TB"
-                            iCalledSize /= (1099511627776)
+                            displaySize /= (1099511627776)
                         ElseIf (CType(dirItem.Size, Double) >= 1073741824) Then
-                            strOneDigit = "N02"
+                            strNumberFormat = "N02"
                             strSizeForm = "{0} GB"
-                            iCalledSize /= (1073741824)
+                            displaySize /= (1073741824)
                         ElseIf (CType(dirItem.Size, Double) >= 1048576) Then
-                            strOneDigit = "N02"
+                            strNumberFormat = "N02"
                             strSizeForm = "{0} MB"
-                            iCalledSize /= (1048576)
+                            displaySize /= (1048576)
                         ElseIf (CType(dirItem.Size, Double) >= 1024) Then
-                            strOneDigit = "N02"
+                            strNumberFormat = "N02"
                             strSizeForm = "{0} KB"
-                            iCalledSize /= (1024)
+                            displaySize /= (1024)
                         ElseIf (dirItem.Size.Value <= 1) Then
                             strSizeForm = "{0} byte"
                         End If
-                        e.CellData.Value = String.Format(strSizeForm, iCalledSize.ToString(strOneDigit))
+                        e.CellData.Value = String.Format(strSizeForm, displaySize.ToString(strNumberFormat))
                     End If
                 Case "lastModifiedColumn"
                     If (dirItem.LastModified.HasValue) Then
@@ -559,9 +559,9 @@ Public Class FileBrowserControl
 #Region "Renamed methods"
 
     ''' <summary>
-    ''' The local names differ from the parameters they fill. SelectedItems receives the highlighted
-    ''' but unchecked items, and HighlightedItems every highlighted item. fileCount and folderCount
-    ''' start as checked counts; selectedFileCount and selectedDirCount return highlighted counts.
+    ''' HighlightedItems receives every highlighted item, and notCheckedSelectedItems those of them
+    ''' left unchecked. fileCount and folderCount start as checked counts; selectedFileCount and
+    ''' selectedDirCount return highlighted counts.
     ''' </summary>
     Public Function GetSelectionList(ByVal opName As String, _
                                     ByRef fileCount As Integer, _
@@ -573,14 +573,13 @@ Public Class FileBrowserControl
         Dim iTotalFolders As Integer = 0
         Dim iFolderId As Integer = 0
         Dim aDR As DialogResult
-        Dim ActionItems As List(Of IBrowserTreeItem)
-        Dim allCheckedItems As New List(Of IBrowserTreeItem)
-        Dim SelectedItems As New List(Of IBrowserTreeItem)
+        Dim notSelectedCheckedItems As New List(Of IBrowserTreeItem)
+        Dim notCheckedSelectedItems As New List(Of IBrowserTreeItem)
         Dim HighlightedItems As New List(Of IBrowserTreeItem)
         Dim CheckedItems As New List(Of IBrowserTreeItem)
 
         Dim aString As String
-        CollectCheckedSelectedItems(filesTreeControl.RootItem, False, allCheckedItems, SelectedItems, HighlightedItems, CheckedItems, iTotalFiles, iTotalFolders, selectedFileCount, selectedDirCount, iFolderId, skipProtectedItems)
+        CollectCheckedSelectedItems(filesTreeControl.RootItem, False, notSelectedCheckedItems, notCheckedSelectedItems, HighlightedItems, CheckedItems, iTotalFiles, iTotalFolders, selectedFileCount, selectedDirCount, iFolderId, skipProtectedItems)
         fileCount = iTotalFiles
         folderCount = iTotalFolders
 
@@ -589,18 +588,18 @@ Public Class FileBrowserControl
         ' asking.
         If (HasCheckBoxes) Then
             If ((iTotalFiles + iTotalFolders > 0) AndAlso (Not silent)) Then ' there is something to be processed  
-                If (SelectedItems.Count > 0) Then
+                If (notCheckedSelectedItems.Count > 0) Then
                     aDR = DialogResult.OK
                     aString = String.Format("You have items that are selected with the checkmark AND you have an item that is highlighted,{0}but not checked.{1}{2}Continue with all of the items selected?{3}   (Note: choosing {4}No{5} will do this action only on the Checked items)", vbNewLine, vbNewLine, vbNewLine, vbNewLine, ControlChars.Quote, ControlChars.Quote)
                     aDR = MessageBox.Show(aString, opName, MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
                     If (aDR = DialogResult.Yes) Then
-                        CheckedItems.AddRange(SelectedItems)
+                        CheckedItems.AddRange(notCheckedSelectedItems)
                         fileCount += selectedFileCount
                         folderCount += selectedDirCount
                     End If
                 End If
             Else
-                CheckedItems.AddRange(SelectedItems)
+                CheckedItems.AddRange(notCheckedSelectedItems)
                 fileCount += selectedFileCount
                 folderCount += selectedDirCount
             End If
@@ -609,15 +608,13 @@ Public Class FileBrowserControl
             ' isSameFolder is not assigned.
             fileCount = selectedFileCount
             folderCount = selectedDirCount
-            Return (SelectedItems)
+            Return (notCheckedSelectedItems)
         End If
 
         ' Also True when nothing was chosen, since folderId is still 0.
         isSameFolder = (iFolderId >= 0)
 
-        ActionItems = CheckedItems
-
-        Return (ActionItems)
+        Return (CheckedItems)
 
     End Function
 
@@ -754,15 +751,14 @@ Public Class FileBrowserControl
         Dim iTotalFiles As Integer = 0
         Dim iTotalFolders As Integer = 0
         Dim iDirFolderId As Integer = 0
-        Dim notCheckedItems As New List(Of IBrowserTreeItem)
+        Dim notCheckedSelectedItems As New List(Of IBrowserTreeItem)
         Dim SelectedItems As New List(Of IBrowserTreeItem)
         Dim CheckedItems As New List(Of IBrowserTreeItem)
         Dim iSelectedFileCount As Integer = 0
         Dim iSelectedDirCount As Integer = 0
-        Dim allCheckedItems As New List(Of IBrowserTreeItem)
+        Dim notSelectedCheckedItems As New List(Of IBrowserTreeItem)
 
-        CollectCheckedSelectedItems(filesTreeControl.RootItem, False, allCheckedItems, notCheckedItems, SelectedItems, CheckedItems, iTotalFiles, iTotalFolders, iSelectedFileCount, iSelectedDirCount, iDirFolderId, False)
-        Dim countCheckedItem As Integer = (CheckedItems.Count + SelectedItems.Count)
+        CollectCheckedSelectedItems(filesTreeControl.RootItem, False, notSelectedCheckedItems, notCheckedSelectedItems, SelectedItems, CheckedItems, iTotalFiles, iTotalFolders, iSelectedFileCount, iSelectedDirCount, iDirFolderId, False)
         If ((iSelectedFileCount + iSelectedDirCount) <> 1) Then
             If (Not String.IsNullOrEmpty(errorMessage)) Then
                 MessageBox.Show(errorMessage)
@@ -1058,8 +1054,6 @@ Public Class FileBrowserControl
         If (aNode Is Nothing) Then Return True
         If (aNode.VirtualTreeRow Is Nothing) Then Return True
 
-        Dim nodeitem As IBrowserTreeItem = aNode
-
         ' Only expanded folders descend. Children are read before this node refreshes, so the
         ' recursion uses the pre-refresh list, and each child refreshes before its parent.
         If (aNode.VirtualTreeRow.Expanded = True) Then
@@ -1180,8 +1174,8 @@ Public Class FileBrowserControl
     ''' case-sensitive.
     ''' </summary>
     Public Function GetTreeRowByPath(ByVal aPath As String) As Infralution.Controls.VirtualTree.Row
-        Dim rowAsSelection As Infralution.Controls.VirtualTree.Row = filesTreeControl.RootRow
-        Dim prevRow As Infralution.Controls.VirtualTree.Row = Nothing
+        Dim currentRow As Infralution.Controls.VirtualTree.Row = filesTreeControl.RootRow
+        Dim foundRow As Infralution.Controls.VirtualTree.Row = Nothing
         If (aPath Is Nothing) Then
             Return (Nothing)
         End If
@@ -1200,31 +1194,31 @@ Public Class FileBrowserControl
             aPath = aPath.Substring(0, aPath.Length - 1)
         End If
         Do While True
-            Dim treeItem As IBrowserTreeItem = rowAsSelection.Item
+            Dim treeItem As IBrowserTreeItem = currentRow.Item
             If (treeItem Is Nothing = False) Then
                 If (Object.Equals(treeItem.Path, aPath)) Then
-                    prevRow = rowAsSelection
+                    foundRow = currentRow
                     Exit Do
                 End If
                 If (treeItem.ChildrenLoaded) Then
                     Dim child As IBrowserTreeItem = Nothing
                     Dim iIndex As Integer
-                    For iIndex = 0 To rowAsSelection.ChildItems.Count - 1
+                    For iIndex = 0 To currentRow.ChildItems.Count - 1
                         ' The longest matching path wins, so a root such as "/" does not hide the home folder beside it.
-                        If (aPath.StartsWith(CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem).Path, StringComparison.OrdinalIgnoreCase)) AndAlso (child Is Nothing OrElse CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem).Path.Length > child.Path.Length) Then
-                            child = CType(rowAsSelection.ChildItems.Item(iIndex), IBrowserTreeItem)
+                        If (aPath.StartsWith(CType(currentRow.ChildItems.Item(iIndex), IBrowserTreeItem).Path, StringComparison.OrdinalIgnoreCase)) AndAlso (child Is Nothing OrElse CType(currentRow.ChildItems.Item(iIndex), IBrowserTreeItem).Path.Length > child.Path.Length) Then
+                            child = CType(currentRow.ChildItems.Item(iIndex), IBrowserTreeItem)
                         End If
                     Next
                     If (child Is Nothing = False) Then
-                        rowAsSelection = rowAsSelection.ChildRow(child)
+                        currentRow = currentRow.ChildRow(child)
                     Else
-                        rowAsSelection = Nothing
+                        currentRow = Nothing
                     End If
                 Else
-                    rowAsSelection = Nothing
+                    currentRow = Nothing
                 End If
             End If
-            If (rowAsSelection IsNot Nothing) And (prevRow Is Nothing) Then
+            If (currentRow IsNot Nothing) And (foundRow Is Nothing) Then
                 Continue Do
             Else
                 Exit Do
@@ -1232,7 +1226,7 @@ Public Class FileBrowserControl
         Loop
 
 
-        Return (prevRow)
+        Return (foundRow)
     End Function
 #End Region
 
@@ -1559,13 +1553,13 @@ Public Class FileBrowserControl
         Private Sub deleteProgressDialog_OperationCanceled(ByVal sender As Object, ByVal e As System.EventArgs) Handles deleteProgressDialog.OperationCanceled
             If (Not backgroundWorker Is Nothing) Then
                 ' CancelAsync only raises CancellationPending, and PerformDelete has to poll it.
-                ' The timer set below is one-shot (a period of -1 means no repeat) and runs on a
+                ' The timer set below is one-shot (an infinite period means no repeat) and runs on a
                 ' pool thread, so its callback posts to the UI thread. After 5000 ms the owner
                 ' form is re-enabled whether or not the work has stopped.
                 backgroundWorker.CancelAsync()
 
                 'If the background operation does not return by five seconds, abort anyway
-                abortTimer = New Threading.Timer(AddressOf AsyncAbortDialog, Nothing, 5000, -1)
+                abortTimer = New Threading.Timer(AddressOf AsyncAbortDialog, Nothing, 5000, Threading.Timeout.Infinite)
 
             Else
                 Me.ReleaseOperation()
