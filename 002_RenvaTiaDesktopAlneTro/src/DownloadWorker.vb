@@ -50,7 +50,7 @@ Public Class DownloadWorker
     ''' Downloads a single file given a file item and target local directory
     ''' and reports progress back to client caller
     ''' </summary>
-    Protected Function DownloadSingleFile(ByVal downloadItem As DownloadFileItem, ByVal localTargetDir As String, ByVal _fileIndex As Integer, _
+    Protected Function DownloadSingleFile(ByVal downloadItem As DownloadFileItem, ByVal localTargetDir As String, ByVal fileIndex As Integer, _
     ByVal sender As BackgroundWorker, ByVal e As System.ComponentModel.DoWorkEventArgs) As Boolean
         Dim service As New MelraTo.MELRATO
         Dim currentTime As DateTime = DateTime.Now
@@ -78,7 +78,7 @@ Public Class DownloadWorker
             End If
 
             'Report back to the progress bar, download starting         
-            Dim _pI As ProgressInfo = New ProgressInfo(fileName, 0, downloadItem.Size, _fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
+            Dim _pI As ProgressInfo = New ProgressInfo(fileName, 0, downloadItem.Size, fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
             0, currentTime, currentTime, False, "Downloading")
             ' This first report at 0 bytes shows the file name before any data arrives.
             sender.ReportProgress(_pI.TotalProgressPercent, _pI)
@@ -140,7 +140,7 @@ Public Class DownloadWorker
                     speed = (1000 / ts.TotalMilliseconds) * byteSize
                 End If
 
-                _pI = New ProgressInfo(fileName, byteSize, downloadItem.Size, _fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
+                _pI = New ProgressInfo(fileName, byteSize, downloadItem.Size, fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
             speed, _progressStartTime, currentTime, False, "Downloading")
                 sender.ReportProgress(_pI.TotalProgressPercent, _pI)
                 bytesRead = stream.Read(b, 0, ChunkSize)
@@ -290,7 +290,7 @@ Public Class DownloadWorker
     ''' <summary>
     ''' Downloads a specific folder
     ''' </summary>
-    Protected Function DownloadFolder(ByVal downloadItem As DownloadFileItem, ByVal localTargetDir As String, ByRef _fileIndex As Integer, _
+    Protected Function DownloadFolder(ByVal downloadItem As DownloadFileItem, ByVal localTargetDir As String, ByRef fileIndex As Integer, _
         ByVal sender As BackgroundWorker, ByVal e As System.ComponentModel.DoWorkEventArgs) As Boolean
 
         Dim listedItems As List(Of MELRATO.Item) = Nothing
@@ -357,7 +357,7 @@ Public Class DownloadWorker
             End If
 
             ' A subfolder's outcome is not kept. Its files update the counters themselves.
-            result = DownloadFolder(New DownloadFileItem(folderItem), destinationDirectory, _fileIndex, sender, e)
+            result = DownloadFolder(New DownloadFileItem(folderItem), destinationDirectory, fileIndex, sender, e)
         Next
 
         For Each fileItem As MELRATO.Item In filesToProcess
@@ -368,8 +368,8 @@ Public Class DownloadWorker
                 Return True
             End If
 
-            result = DownloadSingleFile(New DownloadFileItem(fileItem), destinationDirectory, _fileIndex, sender, e)
-            _fileIndex += 1
+            result = DownloadSingleFile(New DownloadFileItem(fileItem), destinationDirectory, fileIndex, sender, e)
+            fileIndex += 1
             If result Then
                 _numberOfTransferredFiles += 1
             Else

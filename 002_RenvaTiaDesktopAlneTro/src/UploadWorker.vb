@@ -285,13 +285,13 @@ Public Class UploadWorker : Inherits TransferWorker
     ''' </summary>
     ''' <param name="folderPath">The folder path.</param>
     ''' <param name="targetDir">The target dir.</param>
-    ''' <param name="_fileIndex">Index of the _file.</param>
+    ''' <param name="fileIndex">Index of the file.</param>
     ''' <param name="sender">The sender.</param>
     ''' <param name="e">The <see cref="System.ComponentModel.DoWorkEventArgs"/> instance containing the event data.</param>
     ''' <returns></returns>
     Protected Function UploadFolder(ByVal folderPath As String, _
                                       ByVal targetDir As String, _
-                                      ByRef _fileIndex As Integer, _
+                                      ByRef fileIndex As Integer, _
                                       ByVal sender As System.ComponentModel.BackgroundWorker, _
                                       ByVal e As System.ComponentModel.DoWorkEventArgs) As Boolean
 
@@ -345,10 +345,10 @@ Public Class UploadWorker : Inherits TransferWorker
             If e.Cancel Then Return True
             If sender.CancellationPending = True Then Return True
 
-            ' _fileIndex is passed ByRef through the recursion, so numbering continues across
+            ' fileIndex is passed ByRef through the recursion, so numbering continues across
             ' all folders.
             result = UploadFolder(io.Path.Combine(folderPath, dir.Name), _
-                                   completeTargetDir, _fileIndex, sender, e)
+                                   completeTargetDir, fileIndex, sender, e)
 
             '-- if any errors then enable the salvage button.
             If Not result Then
@@ -363,8 +363,8 @@ Public Class UploadWorker : Inherits TransferWorker
             ' UploadSingleFile takes the index ByVal, so the caller advances it after each
             ' file.
             result = UploadSingleFile(io.Path.Combine(folderPath, file.Name), _
-                                        completeTargetDir, _fileIndex, sender, e)
-            _fileIndex += 1
+                                        completeTargetDir, fileIndex, sender, e)
+            fileIndex += 1
 
             If result Then
                 _numberOfTransferredFiles += 1
@@ -383,13 +383,13 @@ Public Class UploadWorker : Inherits TransferWorker
     ''' </summary>
     ''' <param name="fullPath">The full path.</param>
     ''' <param name="targetDir">The target dir.</param>
-    ''' <param name="_fileIndex">Index of the _file.</param>
+    ''' <param name="fileIndex">Index of the file.</param>
     ''' <param name="sender">The sender.</param>
     ''' <param name="e">The <see cref="System.ComponentModel.DoWorkEventArgs"/> instance containing the event data.</param>
     ''' <returns></returns>
     Protected Function UploadSingleFile(ByVal fullPath As String, _
                                           ByVal targetDir As String, _
-                                          ByVal _fileIndex As Integer, _
+                                          ByVal fileIndex As Integer, _
                                           ByVal sender As System.ComponentModel.BackgroundWorker, _
                                           ByVal e As System.ComponentModel.DoWorkEventArgs) As Boolean
         Dim avgSpeed As Double = 0
@@ -437,7 +437,7 @@ Public Class UploadWorker : Inherits TransferWorker
                                                   fileNameInPath, _
                                                   fileInfo.Length, _
                                                   fileInfo.Length, _
-                                                  _fileIndex, _totalTransferredBytes, _numberOfFiles, _
+                                                  fileIndex, _totalTransferredBytes, _numberOfFiles, _
                                                   _numberOfTransferredFiles, _numberOfSkippedFiles, _
                                                   _sizeOfAllFiles, 0D, startTime, startTime, _
                                                   False, "Uploading")
@@ -485,7 +485,7 @@ Public Class UploadWorker : Inherits TransferWorker
                                               fileNameInPath, _
                                               0, _
                                               fileInfo.Length, _
-                                              _fileIndex, _totalTransferredBytes, _numberOfFiles, _
+                                              fileIndex, _totalTransferredBytes, _numberOfFiles, _
                                               _numberOfTransferredFiles, _numberOfSkippedFiles, _
                                               _sizeOfAllFiles, avgSpeed, _progressStartTime, startTime, _
                                               False, "Uploading")
@@ -544,7 +544,7 @@ Public Class UploadWorker : Inherits TransferWorker
                                            fileNameInPath, _
                                            numberOfBytesWritten, _
                                            fileInfo.Length, _
-                                           _fileIndex, _totalTransferredBytes, _numberOfFiles, _
+                                           fileIndex, _totalTransferredBytes, _numberOfFiles, _
                                            _numberOfTransferredFiles, _numberOfSkippedFiles, _
                                            _sizeOfAllFiles, avgSpeed, _progressStartTime, startTime, _
                                             False, "Uploading")
@@ -662,7 +662,7 @@ Public Class UploadWorker : Inherits TransferWorker
                                                fileNameInPath, _
                                                numberOfBytesWritten, _
                                                fileInfo.Length, _
-                                               _fileIndex, _totalTransferredBytes, _numberOfFiles, _
+                                               fileIndex, _totalTransferredBytes, _numberOfFiles, _
                                                _numberOfTransferredFiles, _numberOfSkippedFiles, _
                                                _sizeOfAllFiles, avgSpeed, _progressStartTime, startTime, _
                                                 False, "Uploading")
