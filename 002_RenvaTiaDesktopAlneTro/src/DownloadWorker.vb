@@ -78,10 +78,10 @@ Public Class DownloadWorker
             End If
 
             'Report back to the progress bar, download starting         
-            Dim _pI As ProgressInfo = New ProgressInfo(fileName, 0, downloadItem.Size, fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
+            Dim progress As ProgressInfo = New ProgressInfo(fileName, 0, downloadItem.Size, fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
             0, currentTime, currentTime, False, "Downloading")
             ' This first report at 0 bytes shows the file name before any data arrives.
-            sender.ReportProgress(_pI.TotalProgressPercent, _pI)
+            sender.ReportProgress(progress.TotalProgressPercent, progress)
 
             Dim downloadFileInfo As DownloadFileResult = service.DownloadFile(Me.CurrentToken, filePath)
 
@@ -140,9 +140,9 @@ Public Class DownloadWorker
                     speed = (1000 / ts.TotalMilliseconds) * byteSize
                 End If
 
-                _pI = New ProgressInfo(fileName, byteSize, downloadItem.Size, fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
+                progress = New ProgressInfo(fileName, byteSize, downloadItem.Size, fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
             speed, _progressStartTime, currentTime, False, "Downloading")
-                sender.ReportProgress(_pI.TotalProgressPercent, _pI)
+                sender.ReportProgress(progress.TotalProgressPercent, progress)
                 bytesRead = stream.Read(b, 0, ChunkSize)
             End While
 
@@ -221,8 +221,8 @@ Public Class DownloadWorker
             End If
         Next
 
-        Dim _index As Integer = 0
-        While _index < Items.Length
+        Dim index As Integer = 0
+        While index < Items.Length
 
             If e.Cancel Then
                 Exit While
@@ -232,7 +232,7 @@ Public Class DownloadWorker
                 Exit While
             End If
 
-            Dim currentItem As DownloadFileItem = Items(_index)
+            Dim currentItem As DownloadFileItem = Items(index)
 
             Dim destName As String = Nothing
             Dim deleteRemoteFolder As Boolean = False
@@ -243,12 +243,12 @@ Public Class DownloadWorker
             ' Nothing entries and entries with an empty path are skipped and not counted as
             ' errors.
             If currentItem Is Nothing Then
-                _index += 1
+                index += 1
                 Continue While
             End If
 
             If String.IsNullOrEmpty(currentItem.FullPath) Then
-                _index += 1
+                index += 1
                 Continue While
             End If
 
@@ -266,7 +266,7 @@ Public Class DownloadWorker
                 End If
             End If
 
-            _index += 1
+            index += 1
         End While
 
         ' Buffered per-file errors become the worker's error message.
