@@ -400,7 +400,7 @@ Public Class UploadWorker : Inherits TransferWorker
         Dim progress As ProgressInfo = Nothing
         Dim fileName As String = Nothing
         Dim result As Boolean = Nothing
-        Dim salvageNeeded As Boolean = Nothing
+        Dim alreadyUploaded As Boolean = Nothing
         Dim success As Boolean
         Dim fileStream As FileStream = Nothing
 
@@ -425,10 +425,10 @@ Public Class UploadWorker : Inherits TransferWorker
         Try
             Try
                 ' True means this source and target pair was recorded as already uploaded, so
-                ' the file is skipped. If the check throws, salvageNeeded stays False and the
+                ' the file is skipped. If the check throws, alreadyUploaded stays False and the
                 ' file is uploaded again.
-                salvageNeeded = dbWrapper.CheckUploadDatabase(fullPath, fileName, CurrentToken)
-                If (salvageNeeded) Then
+                alreadyUploaded = dbWrapper.CheckUploadDatabase(fullPath, fileName, CurrentToken)
+                If (alreadyUploaded) Then
                     ' Skipped bytes still count toward the total, so the overall percentage
                     ' can reach 100 when files are skipped.
                     _totalTransferredBytes += fileInfo.Length
@@ -453,13 +453,13 @@ Public Class UploadWorker : Inherits TransferWorker
             '-- assume success
             result = True
 
-            If (salvageNeeded) Then
+            If (alreadyUploaded) Then
                 _numberOfSkippedFiles += 1
             Else
                 Dim transferTime As DateTime = DateTime.Now
 
-                Dim fileNameByte(0 To ChunkSize - 1) As Byte
-                Dim faQuickCommand As New RenvaTia.Desktop.AlneTro.MelraTo.MELRATO
+                Dim chunkBytes(0 To ChunkSize - 1) As Byte
+                Dim apiClient As New RenvaTia.Desktop.AlneTro.MelraTo.MELRATO
 
                 fileStream = fileInfo.OpenRead()
 
@@ -473,7 +473,7 @@ Public Class UploadWorker : Inherits TransferWorker
                 '-- initialize these two variables.  They are the chunk based
                 '-- variables that decide how we compress
                 Dim numberOfBytesRead As Long = 0
-                Dim fileReadCopy As Boolean = False
+                Dim gzipChunks As Boolean = False
 
                 Dim transferResults As RenvaTia.Desktop.AlneTro.MelraTo.UploadFileResult = Nothing
                 Dim copyDone As Boolean = False
@@ -499,11 +499,11 @@ Public Class UploadWorker : Inherits TransferWorker
                     Dim transferStartTime As DateTime = DateTime.Now
                     ' For an empty file this is a zero-length array. The read then returns 0,
                     ' which matches the length, so the empty file is uploaded in one call.
-                    Dim fileByteNode(0 To fileInfo.Length - 1) As Byte
+                    Dim fileBytes(0 To fileInfo.Length - 1) As Byte
 
-                    fileByteNode.Initialize()
+                    fileBytes.Initialize()
 
-                    Dim nBytesRead As Integer = fileStream.Read(fileByteNode, 0, fileInfo.Length)
+                    Dim nBytesRead As Integer = fileStream.Read(fileBytes, 0, fileInfo.Length)
                     ' A short read is treated as a failed file. Nothing is sent in that case.
                     If nBytesRead <> fileInfo.Length Then
                         _errorBuffer.Append("Error while reading " & fileNameInPath & " read " & nBytesRead.ToString() & " bytes instead of " & fileInfo.Length & "!\n")
@@ -511,7 +511,7 @@ Public Class UploadWorker : Inherits TransferWorker
                     End If
                     If result Then
                         '-- the file is done 
-                        transferResults = faQuickCommand.UploadFile(CurrentToken, fileName, fileByteNode)
+                        transferResults = apiClient.UploadFile(CurrentToken, fileName, fileBytes)
                         If Not String.IsNullOrEmpty(transferResults.ErrorMessage) Then
                             '-- error
                             _errorBuffer.Append(transferResults.ErrorMessage)
@@ -567,9 +567,9 @@ Public Class UploadWorker : Inherits TransferWorker
 
                     '-- read the first chunk
                     Dim transferStartTime As DateTime = DateTime.Now
-                    nBytesRead = fileStream.Read(fileNameByte, 0, ChunkSize)
+                    nBytesRead = fileStream.Read(chunkBytes, 0, ChunkSize)
 
-                    ' The first chunk is already in fileNameByte and is sent on the first loop
+                    ' The first chunk is already in chunkBytes and is sent on the first loop
                     ' without being read again.
                     If workingWithFirstChunk = False Then
                         workingWithFirstChunk = True
@@ -581,13 +581,13 @@ Public Class UploadWorker : Inherits TransferWorker
                         ' file is sent gzipped; otherwise every chunk is sent raw.
                         Dim c As GZipStream = New GZipStream(b, Compression.CompressionMode.Compress, True)
 
-                        c.Write(fileNameByte, 0, fileNameByte.Length)
+                        c.Write(chunkBytes, 0, chunkBytes.Length)
                         ' Close flushes the gzip footer into the memory stream. The leaveOpen
                         ' argument of True keeps the memory stream usable, so its length is
                         ' only read after Close.
                         c.Close()
                         If b.Length < ChunkSize Then
-                            fileReadCopy = True
+                            gzipChunks = True
                         End If
                     End If
 
@@ -604,30 +604,30 @@ Public Class UploadWorker : Inherits TransferWorker
                         End If
 
                         '-- check if we are copying this puppy ...
-                        Dim copyIt As Boolean = fileReadCopy
+                        Dim copyIt As Boolean = gzipChunks
 
                         ' set flag to compare the first chunk of the file
                         If copyIt Then
                             Dim b As Stream = New MemoryStream()
                             Dim c As GZipStream = New GZipStream(b, Compression.CompressionMode.Compress, True)
 
-                            c.Write(fileNameByte, 0, fileNameByte.Length)
+                            c.Write(chunkBytes, 0, chunkBytes.Length)
                             ' As with the test above, the gzip data is only complete after
                             ' Close. The memory stream stays open so it can be rewound and
                             ' copied out.
                             c.Close()
-                            Dim fileNameByte1(0 To b.Length - 1) As Byte
+                            Dim gzipBytes(0 To b.Length - 1) As Byte
                             b.Position = 0
 
-                            Dim nBytesRead1 As Integer = b.Read(fileNameByte1, 0, b.Length)
+                            Dim nBytesRead1 As Integer = b.Read(gzipBytes, 0, b.Length)
                             ' The offset is numberOfBytesWritten, which counts uncompressed
                             ' file bytes. nBytesRead gives the real length of this chunk even
                             ' though a gzipped payload is sent.
-                            transferResults = faQuickCommand.AppendChunkGZip(CurrentToken, fileName, fileNameByte1, numberOfBytesWritten, nBytesRead, (nLoop + 1) >= nMaxLoop)
+                            transferResults = apiClient.AppendChunkGZip(CurrentToken, fileName, gzipBytes, numberOfBytesWritten, nBytesRead, (nLoop + 1) >= nMaxLoop)
                         Else
                             ' The last argument is True only on the final loop, when nLoop + 1
                             ' reaches nMaxLoop. It marks the end of the file.
-                            transferResults = faQuickCommand.AppendChunk(CurrentToken, fileName, fileNameByte, numberOfBytesWritten, nBytesRead, (nLoop + 1) >= nMaxLoop)
+                            transferResults = apiClient.AppendChunk(CurrentToken, fileName, chunkBytes, numberOfBytesWritten, nBytesRead, (nLoop + 1) >= nMaxLoop)
                         End If
 
                         ' Any error text from the service ends this file. Chunks already sent
@@ -671,11 +671,11 @@ Public Class UploadWorker : Inherits TransferWorker
                         '-- end cosmetic functionality
 
 
-                        ReDim fileNameByte(0 To ChunkSize - 1)
+                        ReDim chunkBytes(0 To ChunkSize - 1)
                         ' ReDim gives a fresh zero-filled buffer. A short final read therefore
                         ' leaves zeros in the tail rather than bytes from the previous chunk,
                         ' and nBytesRead carries the real length.
-                        nBytesRead = fileStream.Read(fileNameByte, 0, ChunkSize)
+                        nBytesRead = fileStream.Read(chunkBytes, 0, ChunkSize)
                         nLoop = nLoop + 1
                     End While
                 End If
