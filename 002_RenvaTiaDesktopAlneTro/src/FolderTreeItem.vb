@@ -290,11 +290,10 @@ Partial Public Class FolderTreeItem
             ' in a single loop for minimal aggregate iterations
             '****************************************************************************************
             If dirs Is Nothing OrElse files Is Nothing Then Exit Sub
-            ' newDirs collects every item to add, both folders and files. newFiles collects
-            ' existing children to remove. If either disk read failed, the method has already
-            ' returned without raising either change notification.
-            Dim newDirs As List(Of IBrowserTreeItem) = New List(Of IBrowserTreeItem)
-            Dim newFiles As List(Of IBrowserTreeItem) = New List(Of IBrowserTreeItem)
+            ' New folders and new files both go to itemsToAdd. If either disk read failed, the
+            ' method has already returned without raising either change notification.
+            Dim itemsToAdd As List(Of IBrowserTreeItem) = New List(Of IBrowserTreeItem)
+            Dim itemsToRemove As List(Of IBrowserTreeItem) = New List(Of IBrowserTreeItem)
             Dim checkStateHolder As CheckState = CheckState
 
             ' If a new directory has been added on the hardisk, add
@@ -318,7 +317,7 @@ Partial Public Class FolderTreeItem
                     If checkStateHolder <> CheckState.Indeterminate Then
                         dirItem.CheckState = checkStateHolder
                     End If
-                    newDirs.Add(dirItem)
+                    itemsToAdd.Add(dirItem)
                 End If
             Next
 
@@ -341,7 +340,7 @@ Partial Public Class FolderTreeItem
                     If checkStateHolder <> CheckState.Indeterminate Then
                         fileItem.CheckState = checkStateHolder
                     End If
-                    newDirs.Add(fileItem)
+                    itemsToAdd.Add(fileItem)
                 End If
             Next
             '****************************************************************************************
@@ -349,11 +348,11 @@ Partial Public Class FolderTreeItem
             ' If a Folder or File  is no longer on the hardisk, 
             ' remove the node from the treeview.
             For Each child As IBrowserTreeItem In _children
-                Dim matchingLocalDir As Object = Nothing
+                Dim matchingLocalItem As Object = Nothing
                 If TypeOf (child) Is FolderTreeItem Then
                     For Each dir As DirectoryInfo In dirs
                         If CType(child, FolderTreeItem).DirectoryInfo.FullName = dir.FullName Then
-                            matchingLocalDir = dir
+                            matchingLocalItem = dir
                             Exit For
                         End If
                     Next
@@ -361,15 +360,15 @@ Partial Public Class FolderTreeItem
 
                     For Each file As FileInfo In files
                         If CType(child, FileTreeItem).FileInfo.FullName = file.FullName Then
-                            matchingLocalDir = file
+                            matchingLocalItem = file
                             Exit For
                         End If
                     Next
                 End If
                 ' A child that is neither a FolderTreeItem nor a FileTreeItem never finds a match,
                 ' so it is always removed here.
-                If matchingLocalDir Is Nothing Then
-                    newFiles.Add(child)
+                If matchingLocalItem Is Nothing Then
+                    itemsToRemove.Add(child)
                 End If
 
 
@@ -377,15 +376,15 @@ Partial Public Class FolderTreeItem
 
             ' The array is rebuilt only when something was added or removed. New items go to the
             ' end, and the sort below fixes their place.
-            If newDirs.Count > 0 Or newFiles.Count > 0 Then
+            If itemsToAdd.Count > 0 Or itemsToRemove.Count > 0 Then
                 Dim newChildrenList As New List(Of IBrowserTreeItem)(_children)
 
-                For Each newDirItem As IBrowserTreeItem In newDirs
-                    newChildrenList.Add(newDirItem)
+                For Each newItem As IBrowserTreeItem In itemsToAdd
+                    newChildrenList.Add(newItem)
                 Next
 
                 ' Remove items that are no longer on the disk.
-                For Each item As IBrowserTreeItem In newFiles
+                For Each item As IBrowserTreeItem In itemsToRemove
                     newChildrenList.Remove(item)
                     ' Removed nodes are disposed, so they must not be used again after a refresh.
                     item.Dispose()
