@@ -136,8 +136,8 @@ Public Class AldaNiaDBWrapper
 
         Dim lmod_date As UInt64 = 0
         Dim lreal_size As UInt64 = 0
-        Dim lreal_mod_date As UInt64 = 0
         Dim rmod_date As UInt64 = 0
+        Dim lreal_mod_date As UInt64 = 0
         Dim numlines As Integer = 0
 
         Dim WebService As New MelraTo.MELRATO
@@ -146,7 +146,7 @@ Public Class AldaNiaDBWrapper
             curToken = FAGlobalStore.VerifyCurrentToken
         End If
         ' A count of zero or less counts as no record.
-        numlines = FALookupUploadRecord(localPath, remotePath, lmod_date, lreal_mod_date, lreal_size, rmod_date)
+        numlines = FALookupUploadRecord(localPath, remotePath, lmod_date, rmod_date, lreal_size, lreal_mod_date)
         If numlines > 0 Then
             Dim remote_real_mod_date As UInt64 = 0
             Dim remote_real_size As UInt64 = 0
@@ -164,7 +164,7 @@ Public Class AldaNiaDBWrapper
                 Return False
             End If
             'check file date-time on remote as well
-            If (rmod_date = lmod_date And remote_real_mod_date = lreal_mod_date) Then
+            If (lreal_mod_date = lmod_date And remote_real_mod_date = rmod_date) Then
                 Return True
 
             End If
