@@ -292,7 +292,7 @@ Public Class FAGlobalStore
         sToken = Nothing
         If GetLoginDataCallback IsNot Nothing Then
             Dim loginSuccess As Boolean
-            Dim exceptionID As Exception
+            Dim lastException As Exception
             Dim sUserName As String = Nothing
             Dim sPassword As String = Nothing
             Dim sStoredUserName As String = Nothing
@@ -303,7 +303,7 @@ Public Class FAGlobalStore
             Dim rkey As RegistryKey = Nothing
             Dim bKeepUserName As Boolean = False
             Dim bKeepPassword As Boolean = False
-            exceptionID = Nothing
+            lastException = Nothing
             Dim nAttempts As Integer = 0
 
             'look in our registry
@@ -337,7 +337,7 @@ Public Class FAGlobalStore
 
             Do
                 If String.IsNullOrEmpty(sUserName) Or String.IsNullOrEmpty(sPassword) Or nAttempts > 0 Or forceDialog Then
-                    loginSuccess = GetLoginDataCallback(sUserName, sPassword, bKeepUserName, bKeepPassword, exceptionID) = DialogResult.OK
+                    loginSuccess = GetLoginDataCallback(sUserName, sPassword, bKeepUserName, bKeepPassword, lastException) = DialogResult.OK
                 Else
                     loginSuccess = True
                 End If
@@ -375,13 +375,13 @@ Public Class FAGlobalStore
                         End If
                     End If
                 Catch ex As Exception
-                    exceptionID = ex
+                    lastException = ex
 
                 End Try
 
-                If Not exceptionID Is Nothing AndAlso exceptionID.Message.Contains("api.renvatia.com") Then
+                If Not lastException Is Nothing AndAlso lastException.Message.Contains("api.renvatia.com") Then
                     loginSuccess = False
-                    errorMessage = exceptionID.Message
+                    errorMessage = lastException.Message
                 End If
 
                 nAttempts += 1
@@ -432,20 +432,20 @@ Public Class FAGlobalStore
 
         Dim objProxy As MelraTo.MELRATO = New MelraTo.MELRATO
         Dim liResult As ListItemsResult = Nothing
-        Dim exceptionID As String = Nothing
+        Dim listError As String = Nothing
 
         Try
             liResult = objProxy.ListItems(sToken, path, 999, 0)
-            If Not String.IsNullOrEmpty(liResult.ErrorMessage) Then exceptionID = liResult.ErrorMessage
+            If Not String.IsNullOrEmpty(liResult.ErrorMessage) Then listError = liResult.ErrorMessage
         Catch ex As Exception
-            exceptionID = ex.Message
+            listError = ex.Message
         End Try
 
-        If exceptionID IsNot Nothing Then
-            MessageBox.Show("Could not list the contents of " & path & " reason: " & exceptionID)
+        If listError IsNot Nothing Then
+            MessageBox.Show("Could not list the contents of " & path & " reason: " & listError)
             Return Nothing
         Else
-            Dim folderCount As Integer
+            Dim nextPage As Integer
             Dim listTmp As New List(Of Item)
 
             For Each item As Item In liResult.Items
@@ -464,9 +464,9 @@ Public Class FAGlobalStore
                 End If
             Next
 
-            folderCount = liResult.PageNum
+            nextPage = liResult.PageNum
 
-            For i As Integer = folderCount To liResult.PageCount - 1
+            For i As Integer = nextPage To liResult.PageCount - 1
                 liResult = objProxy.ListItems(gsToken, path, 999, i)
                 If Not String.IsNullOrEmpty(liResult.ErrorMessage) Then
                     Throw FAExceptionBase.CreateTypedException(liResult.ErrorMessage)
@@ -893,7 +893,7 @@ Public Class FAGlobalStore
         Dim i
         Dim intUserDrives As Integer
         Dim strUserDriveList() As String
-        Dim MyObject
+        Dim mappedDrives
         Dim CurrentMapping As String
         Dim NetObject
         Dim MapOk As Boolean
@@ -905,12 +905,12 @@ Public Class FAGlobalStore
         Dim FAdrive As String
 
         NetObject = CreateObject("WScript.Network")
-        MyObject = NetObject.EnumNetworkDrives()
+        mappedDrives = NetObject.EnumNetworkDrives()
 
         ' Check whether account been mapped 
-        If MyObject.count > 0 Then
-            For i = 0 To MyObject.Count - 1
-                CurrentMapping = MyObject.Item(i).ToString.ToLower
+        If mappedDrives.count > 0 Then
+            For i = 0 To mappedDrives.Count - 1
+                CurrentMapping = mappedDrives.Item(i).ToString.ToLower
 
                 If InStr(CurrentMapping, "webfolder.renvatia.com") > 0 Then
                     Return True
