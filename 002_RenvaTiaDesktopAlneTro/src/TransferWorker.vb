@@ -31,7 +31,7 @@ Public MustInherit Class TransferWorker
     Get
       ' True only when the subclass marked the run a total success and no error was counted;
       ' either condition alone gives False.
-      Return CType(If(_isTotalSuccess = True AndAlso _errorCount = 0, 1, 0), Boolean)
+      Return _isTotalSuccess = True AndAlso _errorCount = 0
     End Get
   End Property
   Public ReadOnly Property ErrorMessage() As String
@@ -69,7 +69,7 @@ Public MustInherit Class TransferWorker
       ' Speed is bytes per second, given only after more than one second and some bytes, so a
       ' zero or tiny duration never divides. Example: 10,485,760 bytes over 4 seconds gives
       ' 2,621,440.
-      Return If(CType(If(_totalTimeOfProgress.TotalSeconds > 1 AndAlso _totalTransferredBytes > 0, 1, 0), Boolean),
+      Return If(_totalTimeOfProgress.TotalSeconds > 1 AndAlso _totalTransferredBytes > 0,
                 _totalTransferredBytes / _totalTimeOfProgress.TotalSeconds,
                 0)
     End Get
