@@ -4,8 +4,7 @@ Public Class UploadFileItem
 
   Public Sub New(ByVal fileName As String)
     ' The FileInfo constructor throws for a null, empty or malformed path.
-    Dim fi As New System.IO.FileInfo(fileName)
-    _fileInfo = fi
+    _fileInfo = New System.IO.FileInfo(fileName)
   End Sub
 
   Public Sub New(ByVal fileInfo As FileInfo)

@@ -603,11 +603,8 @@ Public Class UploadWorker : Inherits TransferWorker
                             Return True
                         End If
 
-                        '-- check if we are copying this puppy ...
-                        Dim copyIt As Boolean = gzipChunks
-
-                        ' set flag to compare the first chunk of the file
-                        If copyIt Then
+                        '-- send this chunk gzipped if the first chunk compressed well
+                        If gzipChunks Then
                             Dim b As Stream = New MemoryStream()
                             Dim c As GZipStream = New GZipStream(b, Compression.CompressionMode.Compress, True)
 
