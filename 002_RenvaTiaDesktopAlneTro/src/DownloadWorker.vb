@@ -276,10 +276,6 @@ Public Class DownloadWorker
 
         _totalTimeOfProgress = DateTime.Now.Subtract(_progressStartTime)
 
-        Dim _transferType As TransferType = TransferType.Download
-        If Me._isOpenOp Then
-            _transferType = TransferType.DownloadAndOpen
-        End If
         ' Total success requires no cancellation and no failed file. The True returned below only
         ' means the work ended.
         _isTotalSuccess = Not (e.Cancel Or sender.CancellationPending Or _errorCount <> 0)

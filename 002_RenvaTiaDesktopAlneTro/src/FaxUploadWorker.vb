@@ -10,7 +10,6 @@ Public Class FaxUploadWorker
     Protected Overrides Function AsyncWork(ByVal sender As System.ComponentModel.BackgroundWorker, ByVal e As System.ComponentModel.DoWorkEventArgs) As Boolean
 
         Dim api As New MelraTo.MELRATO
-        Dim output As New System.Text.StringBuilder
 
         ' Without a token the server is never contacted. The error text is set and True is
         ' still returned, so callers must check the error message, not the return value.
@@ -37,7 +36,7 @@ Public Class FaxUploadWorker
         End If
 
         'Upload the item
-        Dim success = MyBase.AsyncWork(sender, e)
+        MyBase.AsyncWork(sender, e)
         'Fail or cancel?
         If sender.CancellationPending Then
             ' Cleared on cancel so that RemotePath reads empty after a cancelled job.
@@ -46,7 +45,6 @@ Public Class FaxUploadWorker
         End If
 
         Dim item As UploadFileItem = Me.Items(0)
-        Dim output2 As String = String.Empty
 
 
         Return True

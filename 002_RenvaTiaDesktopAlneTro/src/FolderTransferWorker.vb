@@ -240,8 +240,6 @@ Public Class SendLinkWorker
             Return True
         End If
 
-        Dim myresult As Boolean = False
-
         Dim uploadPathResult As ClientGetUploadPathResult = apiClient.ClientGetUploadPath(CurrentToken)
 
         ' Stops before any upload when the server cannot give an upload path.
@@ -259,7 +257,7 @@ Public Class SendLinkWorker
 
         ' The base upload runs only after TargetPath holds the server upload path, because the
         ' files are uploaded into that folder.
-        myresult = MyBase.AsyncWork(sender, e)
+        MyBase.AsyncWork(sender, e)
 
         ' A cancelled upload sends no link.
         If (sender.CancellationPending) Then

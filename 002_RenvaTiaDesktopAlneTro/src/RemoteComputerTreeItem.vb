@@ -48,8 +48,6 @@ Public Class RemoteComputerTreeItem
         Else
           newChildren = New List(Of IBrowserTreeItem)
 
-          Dim currentState As CheckState = Me.CheckState
-
           Dim newVolume As RemoteFolderTreeItem
           For Each volume As RenvaTia.Desktop.AlneTro.MelraTo.UserVolume In volumes
             newVolume = New RemoteFolderTreeItem(volume, Me, _controlObject)

@@ -262,8 +262,6 @@ Public Class UploadWorker : Inherits TransferWorker
             End If
         Next
 
-        Dim errorMessage As String = String.Empty
-
         If _errorCount > 0 Then
             ' The buffered error text is taken only if errors were counted and the buffer
             ' holds more than one character.
@@ -401,7 +399,6 @@ Public Class UploadWorker : Inherits TransferWorker
         Dim fileName As String = Nothing
         Dim result As Boolean = Nothing
         Dim alreadyUploaded As Boolean = Nothing
-        Dim success As Boolean
         Dim fileStream As FileStream = Nothing
 
         If e.Cancel Then Return True
@@ -476,7 +473,6 @@ Public Class UploadWorker : Inherits TransferWorker
                 Dim gzipChunks As Boolean = False
 
                 Dim transferResults As RenvaTia.Desktop.AlneTro.MelraTo.UploadFileResult = Nothing
-                Dim copyDone As Boolean = False
 
                 '-- dont let this happen, in a async mode even if we have canceled
                 '-- we will in turn still be executing a copy
