@@ -10,11 +10,10 @@ Public Class RemoteFileTreeItem
 
     Dim shfi As New SHFILEINFO()
     Try
-      ' Icon, SmallIcon, UseFileAttributes, TypeName, DisplayName
-      flags = &H711UI
+      flags = SHGFI_ICON Or SHGFI_SMALLICON Or SHGFI_USEFILEATTRIBUTES Or SHGFI_TYPENAME Or SHGFI_DISPLAYNAME
       ' With UseFileAttributes, the shell takes the icon and type from the name alone, so the
       ' remote path need not exist on disk.
-      SHGetFileInfo("c:" & path, 128UI, shfi, CUInt(Marshal.SizeOf(shfi)), flags)
+      SHGetFileInfo("c:" & path, FILE_ATTRIBUTE_NORMAL, shfi, CUInt(Marshal.SizeOf(shfi)), flags)
       ' The clone is kept so the shell's handle can be destroyed in Finally while the returned
       ' icon stays usable.
       icon = CType(Drawing.Icon.FromHandle(shfi.hIcon).Clone, Drawing.Icon)
