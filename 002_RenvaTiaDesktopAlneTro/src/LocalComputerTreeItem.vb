@@ -49,8 +49,7 @@ Public Class LocalComputerTreeItem
 
   Public ReadOnly Property ItemType As String Implements IBrowserTreeItem.ItemType
     Get
-      ' dropped "TcsDriveObject" in favor of "System folder"
-      Return "System folder"
+      Return BrowserTreeItem.SystemFolderType
     End Get
   End Property
 

@@ -107,8 +107,7 @@ Public Class RemoteComputerTreeItem
 
   Public ReadOnly Property ItemType As String Implements IBrowserTreeItem.ItemType
     Get
-      ' dropped "TcsDriveObject" in favor of "System folder"
-      Return "System folder"
+      Return BrowserTreeItem.SystemFolderType
     End Get
   End Property
 
