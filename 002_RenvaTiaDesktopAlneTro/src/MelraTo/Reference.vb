@@ -45,9 +45,6 @@ Namespace MelraTo
                 Return Me.errorMessageField
             End Get
             Set
-                ' This Set has no parameter list, so VB supplies the implicit parameter named
-                ' value. It behaves the same as the explicit Set(ByVal value As String) in the
-                ' other classes.
                 Me.errorMessageField = value
             End Set
         End Property
