@@ -50,7 +50,7 @@ Public Class DownloadWorker
     ''' Downloads a single file given a file item and target local directory
     ''' and reports progress back to client caller
     ''' </summary>
-    Protected Function DownloadSingleFile(ByVal downloadItem As DownloadFileItem, ByVal localTargetDir As String, ByVal _fileIndex As Integer, _
+    Protected Function DownloadSingleFile(ByVal downloadItem As DownloadFileItem, ByVal localTargetDir As String, ByVal fileIndex As Integer, _
     ByVal sender As BackgroundWorker, ByVal e As System.ComponentModel.DoWorkEventArgs) As Boolean
         Dim service As New MelraTo.MELRATO
         Dim currentTime As DateTime = DateTime.Now
@@ -78,10 +78,10 @@ Public Class DownloadWorker
             End If
 
             'Report back to the progress bar, download starting         
-            Dim _pI As ProgressInfo = New ProgressInfo(fileName, 0, downloadItem.Size, _fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
+            Dim progress As ProgressInfo = New ProgressInfo(fileName, 0, downloadItem.Size, fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
             0, currentTime, currentTime, False, "Downloading")
             ' This first report at 0 bytes shows the file name before any data arrives.
-            sender.ReportProgress(_pI.TotalProgressPercent, _pI)
+            sender.ReportProgress(progress.TotalProgressPercent, progress)
 
             Dim downloadFileInfo As DownloadFileResult = service.DownloadFile(Me.CurrentToken, filePath)
 
@@ -140,9 +140,9 @@ Public Class DownloadWorker
                     speed = (1000 / ts.TotalMilliseconds) * byteSize
                 End If
 
-                _pI = New ProgressInfo(fileName, byteSize, downloadItem.Size, _fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
+                progress = New ProgressInfo(fileName, byteSize, downloadItem.Size, fileIndex, _totalTransferredBytes, _numberOfFiles, _numberOfTransferredFiles, _numberOfSkippedFiles, _sizeOfAllFiles, _
             speed, _progressStartTime, currentTime, False, "Downloading")
-                sender.ReportProgress(_pI.TotalProgressPercent, _pI)
+                sender.ReportProgress(progress.TotalProgressPercent, progress)
                 bytesRead = stream.Read(b, 0, ChunkSize)
             End While
 
@@ -221,8 +221,8 @@ Public Class DownloadWorker
             End If
         Next
 
-        Dim _index As Integer = 0
-        While _index < Items.Length
+        Dim index As Integer = 0
+        While index < Items.Length
 
             If e.Cancel Then
                 Exit While
@@ -232,7 +232,7 @@ Public Class DownloadWorker
                 Exit While
             End If
 
-            Dim currentItem As DownloadFileItem = Items(_index)
+            Dim currentItem As DownloadFileItem = Items(index)
 
             Dim destName As String = Nothing
             Dim deleteRemoteFolder As Boolean = False
@@ -243,12 +243,12 @@ Public Class DownloadWorker
             ' Nothing entries and entries with an empty path are skipped and not counted as
             ' errors.
             If currentItem Is Nothing Then
-                _index += 1
+                index += 1
                 Continue While
             End If
 
             If String.IsNullOrEmpty(currentItem.FullPath) Then
-                _index += 1
+                index += 1
                 Continue While
             End If
 
@@ -266,7 +266,7 @@ Public Class DownloadWorker
                 End If
             End If
 
-            _index += 1
+            index += 1
         End While
 
         ' Buffered per-file errors become the worker's error message.
@@ -276,10 +276,6 @@ Public Class DownloadWorker
 
         _totalTimeOfProgress = DateTime.Now.Subtract(_progressStartTime)
 
-        Dim _transferType As TransferType = TransferType.Download
-        If Me._isOpenOp Then
-            _transferType = TransferType.DownloadAndOpen
-        End If
         ' Total success requires no cancellation and no failed file. The True returned below only
         ' means the work ended.
         _isTotalSuccess = Not (e.Cancel Or sender.CancellationPending Or _errorCount <> 0)
@@ -290,7 +286,7 @@ Public Class DownloadWorker
     ''' <summary>
     ''' Downloads a specific folder
     ''' </summary>
-    Protected Function DownloadFolder(ByVal downloadItem As DownloadFileItem, ByVal localTargetDir As String, ByRef _fileIndex As Integer, _
+    Protected Function DownloadFolder(ByVal downloadItem As DownloadFileItem, ByVal localTargetDir As String, ByRef fileIndex As Integer, _
         ByVal sender As BackgroundWorker, ByVal e As System.ComponentModel.DoWorkEventArgs) As Boolean
 
         Dim listedItems As List(Of MELRATO.Item) = Nothing
@@ -357,7 +353,7 @@ Public Class DownloadWorker
             End If
 
             ' A subfolder's outcome is not kept. Its files update the counters themselves.
-            result = DownloadFolder(New DownloadFileItem(folderItem), destinationDirectory, _fileIndex, sender, e)
+            result = DownloadFolder(New DownloadFileItem(folderItem), destinationDirectory, fileIndex, sender, e)
         Next
 
         For Each fileItem As MELRATO.Item In filesToProcess
@@ -368,8 +364,8 @@ Public Class DownloadWorker
                 Return True
             End If
 
-            result = DownloadSingleFile(New DownloadFileItem(fileItem), destinationDirectory, _fileIndex, sender, e)
-            _fileIndex += 1
+            result = DownloadSingleFile(New DownloadFileItem(fileItem), destinationDirectory, fileIndex, sender, e)
+            fileIndex += 1
             If result Then
                 _numberOfTransferredFiles += 1
             Else

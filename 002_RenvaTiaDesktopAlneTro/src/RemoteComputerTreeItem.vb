@@ -48,8 +48,6 @@ Public Class RemoteComputerTreeItem
         Else
           newChildren = New List(Of IBrowserTreeItem)
 
-          Dim currentState As CheckState = Me.CheckState
-
           Dim newVolume As RemoteFolderTreeItem
           For Each volume As RenvaTia.Desktop.AlneTro.MelraTo.UserVolume In volumes
             newVolume = New RemoteFolderTreeItem(volume, Me, _controlObject)
@@ -109,8 +107,7 @@ Public Class RemoteComputerTreeItem
 
   Public ReadOnly Property ItemType As String Implements IBrowserTreeItem.ItemType
     Get
-      ' dropped "TcsDriveObject" in favor of "System folder"
-      Return "System folder"
+      Return BrowserTreeItem.SystemFolderType
     End Get
   End Property
 
