@@ -217,6 +217,13 @@ Public Class RemoteFileBrowserControl
         If folder Is Nothing Then
             Exit Sub
         End If
+        ' A file has nothing to list and is added as it stands.
+        If String.Compare(folder.Type, "file", True) = 0 Then
+            If ListContainsFileItem(listOfFileSystemInfo, folder) = False Then
+                listOfFileSystemInfo.Add(folder)
+            End If
+            Exit Sub
+        End If
 
         ' A folder's server path is Path and Name concatenated directly; no separator is inserted
         ' here. Any failure while listing drops to the Catch, which still adds the folder itself
